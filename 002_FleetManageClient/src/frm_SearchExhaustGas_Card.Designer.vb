@@ -1,0 +1,466 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frm_SearchExhaustGas_Card
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents mnu_Delete As System.Windows.Forms.ContextMenu
+    Friend WithEvents ToolBar1 As System.Windows.Forms.ToolBar
+    Friend WithEvents ToolBarButton1 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton2 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton3 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton4 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton5 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton8 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton6 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton7 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents dt_From_EDate As Janus.Windows.CalendarCombo.CalendarCombo
+    Friend WithEvents dt_To_EDate As Janus.Windows.CalendarCombo.CalendarCombo
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents cmb_Vehicle As TorlafenSelectTextBoxVehicle
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents dt_From_CDate As Janus.Windows.CalendarCombo.CalendarCombo
+    Friend WithEvents dt_To_CDate As Janus.Windows.CalendarCombo.CalendarCombo
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents txt_PlateNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cmb_Count As Janus.Windows.EditControls.UIComboBox
+    Friend WithEvents bt_Clear As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents bt_Search As System.Windows.Forms.Button
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents GridEX1 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents bt_Show_Columns As System.Windows.Forms.Button
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim GridEXLayout1 As Janus.Windows.GridEX.GridEXLayout
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frm_SearchExhaustGas_Card))
+        Dim StringFormat1 As System.Drawing.StringFormat = New System.Drawing.StringFormat
+        GridEXLayout1 = New Janus.Windows.GridEX.GridEXLayout
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.mnu_Delete = New System.Windows.Forms.ContextMenu
+        Me.ToolBar1 = New System.Windows.Forms.ToolBar
+        Me.ToolBarButton1 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton2 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton3 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton4 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton5 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton8 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton6 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton7 = New System.Windows.Forms.ToolBarButton
+        Me.TabControl1 = New System.Windows.Forms.TabControl
+        Me.TabPage1 = New System.Windows.Forms.TabPage
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.dt_From_EDate = New Janus.Windows.CalendarCombo.CalendarCombo
+        Me.dt_To_EDate = New Janus.Windows.CalendarCombo.CalendarCombo
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.cmb_Vehicle = New Fleet_Manage.Client.TorlafenSelectTextBoxVehicle
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.dt_From_CDate = New Janus.Windows.CalendarCombo.CalendarCombo
+        Me.dt_To_CDate = New Janus.Windows.CalendarCombo.CalendarCombo
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.txt_PlateNo = New System.Windows.Forms.TextBox
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.cmb_Count = New Janus.Windows.EditControls.UIComboBox
+        Me.bt_Clear = New System.Windows.Forms.Button
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.bt_Search = New System.Windows.Forms.Button
+        Me.TabPage2 = New System.Windows.Forms.TabPage
+        Me.GridEX1 = New Janus.Windows.GridEX.GridEX
+        Me.bt_Show_Columns = New System.Windows.Forms.Button
+        Me.TabControl1.SuspendLayout()
+        Me.TabPage1.SuspendLayout()
+        Me.TabPage2.SuspendLayout()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'ImageList1
+        '
+        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
+        Me.ImageList1.Images.SetKeyName(0, "")
+        Me.ImageList1.Images.SetKeyName(1, "")
+        Me.ImageList1.Images.SetKeyName(2, "")
+        Me.ImageList1.Images.SetKeyName(3, "")
+        Me.ImageList1.Images.SetKeyName(4, "")
+        Me.ImageList1.Images.SetKeyName(5, "")
+        Me.ImageList1.Images.SetKeyName(6, "")
+        Me.ImageList1.Images.SetKeyName(7, "")
+        '
+        'ToolBar1
+        '
+        Me.ToolBar1.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.ToolBarButton1, Me.ToolBarButton2, Me.ToolBarButton3, Me.ToolBarButton4, Me.ToolBarButton5, Me.ToolBarButton8, Me.ToolBarButton6, Me.ToolBarButton7})
+        Me.ToolBar1.DropDownArrows = True
+        Me.ToolBar1.ImageList = Me.ImageList1
+        Me.ToolBar1.Location = New System.Drawing.Point(0, 0)
+        Me.ToolBar1.Name = "ToolBar1"
+        Me.ToolBar1.ShowToolTips = True
+        Me.ToolBar1.Size = New System.Drawing.Size(651, 28)
+        Me.ToolBar1.TabIndex = 1
+        '
+        'ToolBarButton1
+        '
+        Me.ToolBarButton1.ImageIndex = 0
+        Me.ToolBarButton1.Name = "ToolBarButton1"
+        Me.ToolBarButton1.Tag = "NEW"
+        Me.ToolBarButton1.ToolTipText = "Νέο"
+        '
+        'ToolBarButton2
+        '
+        Me.ToolBarButton2.ImageIndex = 1
+        Me.ToolBarButton2.Name = "ToolBarButton2"
+        Me.ToolBarButton2.Tag = "EDIT"
+        Me.ToolBarButton2.ToolTipText = "Διόρθωση"
+        '
+        'ToolBarButton3
+        '
+        Me.ToolBarButton3.ImageIndex = 3
+        Me.ToolBarButton3.Name = "ToolBarButton3"
+        Me.ToolBarButton3.Tag = "CARD"
+        Me.ToolBarButton3.ToolTipText = "Εναλλαγή Καρτέλα-Λίστα"
+        '
+        'ToolBarButton4
+        '
+        Me.ToolBarButton4.Name = "ToolBarButton4"
+        Me.ToolBarButton4.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
+        '
+        'ToolBarButton5
+        '
+        Me.ToolBarButton5.ImageIndex = 4
+        Me.ToolBarButton5.Name = "ToolBarButton5"
+        Me.ToolBarButton5.Tag = "REFRESH"
+        Me.ToolBarButton5.ToolTipText = "Ανανέωση"
+        '
+        'ToolBarButton8
+        '
+        Me.ToolBarButton8.ImageIndex = 6
+        Me.ToolBarButton8.Name = "ToolBarButton8"
+        Me.ToolBarButton8.Tag = "HELP"
+        Me.ToolBarButton8.ToolTipText = "Βοήθεια"
+        '
+        'ToolBarButton6
+        '
+        Me.ToolBarButton6.Name = "ToolBarButton6"
+        Me.ToolBarButton6.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
+        '
+        'ToolBarButton7
+        '
+        Me.ToolBarButton7.ImageIndex = 5
+        Me.ToolBarButton7.Name = "ToolBarButton7"
+        Me.ToolBarButton7.Tag = "CLOSE"
+        Me.ToolBarButton7.ToolTipText = "Κλείσιμο"
+        '
+        'TabControl1
+        '
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Controls.Add(Me.TabPage2)
+        Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl1.Location = New System.Drawing.Point(0, 28)
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(651, 328)
+        Me.TabControl1.TabIndex = 0
+        '
+        'TabPage1
+        '
+        Me.TabPage1.Controls.Add(Me.Label1)
+        Me.TabPage1.Controls.Add(Me.dt_From_EDate)
+        Me.TabPage1.Controls.Add(Me.dt_To_EDate)
+        Me.TabPage1.Controls.Add(Me.Label3)
+        Me.TabPage1.Controls.Add(Me.Label7)
+        Me.TabPage1.Controls.Add(Me.cmb_Vehicle)
+        Me.TabPage1.Controls.Add(Me.Label6)
+        Me.TabPage1.Controls.Add(Me.dt_From_CDate)
+        Me.TabPage1.Controls.Add(Me.dt_To_CDate)
+        Me.TabPage1.Controls.Add(Me.Label5)
+        Me.TabPage1.Controls.Add(Me.txt_PlateNo)
+        Me.TabPage1.Controls.Add(Me.Label4)
+        Me.TabPage1.Controls.Add(Me.cmb_Count)
+        Me.TabPage1.Controls.Add(Me.bt_Clear)
+        Me.TabPage1.Controls.Add(Me.Label2)
+        Me.TabPage1.Controls.Add(Me.bt_Search)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Size = New System.Drawing.Size(643, 302)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "Αναζήτηση (F8)"
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(16, 104)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(168, 20)
+        Me.Label1.TabIndex = 38
+        Me.Label1.Text = "Ημ/νία Επόμενου Ελέγχου  Από"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'dt_From_EDate
+        '
+        Me.dt_From_EDate.CustomFormat = "dd/MM/yyyy"
+        Me.dt_From_EDate.DateFormat = Janus.Windows.CalendarCombo.DateFormat.Custom
+        '
+        '
+        '
+        Me.dt_From_EDate.DropDownCalendar.Location = New System.Drawing.Point(0, 0)
+        Me.dt_From_EDate.DropDownCalendar.Name = ""
+        Me.dt_From_EDate.DropDownCalendar.Size = New System.Drawing.Size(164, 167)
+        Me.dt_From_EDate.DropDownCalendar.TabIndex = 0
+        Me.dt_From_EDate.DropDownCalendar.VisualStyle = Janus.Windows.CalendarCombo.VisualStyle.Office2003
+        Me.dt_From_EDate.Location = New System.Drawing.Point(188, 104)
+        Me.dt_From_EDate.Name = "dt_From_EDate"
+        Me.dt_From_EDate.NullButtonText = "Κενή"
+        Me.dt_From_EDate.ShowNullButton = True
+        Me.dt_From_EDate.Size = New System.Drawing.Size(100, 20)
+        Me.dt_From_EDate.TabIndex = 5
+        Me.dt_From_EDate.TodayButtonText = "Σήμερα"
+        '
+        'dt_To_EDate
+        '
+        Me.dt_To_EDate.CustomFormat = "dd/MM/yyyy"
+        Me.dt_To_EDate.DateFormat = Janus.Windows.CalendarCombo.DateFormat.Custom
+        '
+        '
+        '
+        Me.dt_To_EDate.DropDownCalendar.Location = New System.Drawing.Point(0, 0)
+        Me.dt_To_EDate.DropDownCalendar.Name = ""
+        Me.dt_To_EDate.DropDownCalendar.Size = New System.Drawing.Size(164, 167)
+        Me.dt_To_EDate.DropDownCalendar.TabIndex = 0
+        Me.dt_To_EDate.DropDownCalendar.VisualStyle = Janus.Windows.CalendarCombo.VisualStyle.Office2003
+        Me.dt_To_EDate.Location = New System.Drawing.Point(504, 104)
+        Me.dt_To_EDate.Name = "dt_To_EDate"
+        Me.dt_To_EDate.NullButtonText = "Κενή"
+        Me.dt_To_EDate.ShowNullButton = True
+        Me.dt_To_EDate.Size = New System.Drawing.Size(100, 20)
+        Me.dt_To_EDate.TabIndex = 6
+        Me.dt_To_EDate.TodayButtonText = "Σήμερα"
+        '
+        'Label3
+        '
+        Me.Label3.Location = New System.Drawing.Point(468, 103)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(32, 20)
+        Me.Label3.TabIndex = 37
+        Me.Label3.Text = "Έως"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label7
+        '
+        Me.Label7.Location = New System.Drawing.Point(124, 52)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(60, 20)
+        Me.Label7.TabIndex = 34
+        Me.Label7.Text = "Όχημα"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'cmb_Vehicle
+        '
+        Me.cmb_Vehicle.BoundID = Nothing
+        Me.cmb_Vehicle.BoundText = ""
+        Me.cmb_Vehicle.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(161, Byte))
+        Me.cmb_Vehicle.Location = New System.Drawing.Point(188, 52)
+        Me.cmb_Vehicle.Name = "cmb_Vehicle"
+        Me.cmb_Vehicle.ReadOnly = False
+        Me.cmb_Vehicle.Size = New System.Drawing.Size(212, 24)
+        Me.cmb_Vehicle.TabIndex = 1
+        '
+        'Label6
+        '
+        Me.Label6.Location = New System.Drawing.Point(68, 80)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(116, 20)
+        Me.Label6.TabIndex = 32
+        Me.Label6.Text = "Ημ/νία Ελέγχου   Από"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'dt_From_CDate
+        '
+        Me.dt_From_CDate.CustomFormat = "dd/MM/yyyy"
+        Me.dt_From_CDate.DateFormat = Janus.Windows.CalendarCombo.DateFormat.Custom
+        '
+        '
+        '
+        Me.dt_From_CDate.DropDownCalendar.Location = New System.Drawing.Point(0, 0)
+        Me.dt_From_CDate.DropDownCalendar.Name = ""
+        Me.dt_From_CDate.DropDownCalendar.Size = New System.Drawing.Size(164, 167)
+        Me.dt_From_CDate.DropDownCalendar.TabIndex = 0
+        Me.dt_From_CDate.DropDownCalendar.VisualStyle = Janus.Windows.CalendarCombo.VisualStyle.Office2003
+        Me.dt_From_CDate.Location = New System.Drawing.Point(188, 80)
+        Me.dt_From_CDate.Name = "dt_From_CDate"
+        Me.dt_From_CDate.NullButtonText = "Κενή"
+        Me.dt_From_CDate.ShowNullButton = True
+        Me.dt_From_CDate.Size = New System.Drawing.Size(100, 20)
+        Me.dt_From_CDate.TabIndex = 3
+        Me.dt_From_CDate.TodayButtonText = "Σήμερα"
+        '
+        'dt_To_CDate
+        '
+        Me.dt_To_CDate.CustomFormat = "dd/MM/yyyy"
+        Me.dt_To_CDate.DateFormat = Janus.Windows.CalendarCombo.DateFormat.Custom
+        '
+        '
+        '
+        Me.dt_To_CDate.DropDownCalendar.Location = New System.Drawing.Point(0, 0)
+        Me.dt_To_CDate.DropDownCalendar.Name = ""
+        Me.dt_To_CDate.DropDownCalendar.Size = New System.Drawing.Size(164, 167)
+        Me.dt_To_CDate.DropDownCalendar.TabIndex = 0
+        Me.dt_To_CDate.DropDownCalendar.VisualStyle = Janus.Windows.CalendarCombo.VisualStyle.Office2003
+        Me.dt_To_CDate.Location = New System.Drawing.Point(504, 80)
+        Me.dt_To_CDate.Name = "dt_To_CDate"
+        Me.dt_To_CDate.NullButtonText = "Κενή"
+        Me.dt_To_CDate.ShowNullButton = True
+        Me.dt_To_CDate.Size = New System.Drawing.Size(100, 20)
+        Me.dt_To_CDate.TabIndex = 4
+        Me.dt_To_CDate.TodayButtonText = "Σήμερα"
+        '
+        'Label5
+        '
+        Me.Label5.Location = New System.Drawing.Point(468, 80)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(32, 20)
+        Me.Label5.TabIndex = 29
+        Me.Label5.Text = "Έως"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'txt_PlateNo
+        '
+        Me.txt_PlateNo.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.txt_PlateNo.Location = New System.Drawing.Point(504, 52)
+        Me.txt_PlateNo.Name = "txt_PlateNo"
+        Me.txt_PlateNo.Size = New System.Drawing.Size(100, 20)
+        Me.txt_PlateNo.TabIndex = 2
+        '
+        'Label4
+        '
+        Me.Label4.Location = New System.Drawing.Point(408, 52)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(92, 20)
+        Me.Label4.TabIndex = 12
+        Me.Label4.Text = "Αρ.Κυκλοφορίας"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'cmb_Count
+        '
+        Me.cmb_Count.Location = New System.Drawing.Point(188, 164)
+        Me.cmb_Count.Name = "cmb_Count"
+        Me.cmb_Count.Size = New System.Drawing.Size(88, 20)
+        StringFormat1.Alignment = System.Drawing.StringAlignment.Near
+        StringFormat1.FormatFlags = CType(((System.Drawing.StringFormatFlags.FitBlackBox Or System.Drawing.StringFormatFlags.NoWrap) _
+                        Or System.Drawing.StringFormatFlags.NoClip), System.Drawing.StringFormatFlags)
+        StringFormat1.HotkeyPrefix = System.Drawing.Text.HotkeyPrefix.None
+        StringFormat1.LineAlignment = System.Drawing.StringAlignment.Center
+        StringFormat1.Trimming = System.Drawing.StringTrimming.Character
+        Me.cmb_Count.StringFormat = StringFormat1
+        Me.cmb_Count.TabIndex = 9
+        Me.cmb_Count.VisualStyle = Janus.Windows.UI.VisualStyle.Office2003
+        '
+        'bt_Clear
+        '
+        Me.bt_Clear.Location = New System.Drawing.Point(544, 224)
+        Me.bt_Clear.Name = "bt_Clear"
+        Me.bt_Clear.Size = New System.Drawing.Size(75, 23)
+        Me.bt_Clear.TabIndex = 10
+        Me.bt_Clear.Text = "Καθαρισμός"
+        '
+        'Label2
+        '
+        Me.Label2.Location = New System.Drawing.Point(48, 164)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(136, 23)
+        Me.Label2.TabIndex = 6
+        Me.Label2.Text = "Πλήθος Αποτελεσμάτων"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'bt_Search
+        '
+        Me.bt_Search.Location = New System.Drawing.Point(544, 256)
+        Me.bt_Search.Name = "bt_Search"
+        Me.bt_Search.Size = New System.Drawing.Size(75, 24)
+        Me.bt_Search.TabIndex = 11
+        Me.bt_Search.Text = "Αναζήτηση"
+        '
+        'TabPage2
+        '
+        Me.TabPage2.Controls.Add(Me.GridEX1)
+        Me.TabPage2.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage2.Name = "TabPage2"
+        Me.TabPage2.Size = New System.Drawing.Size(643, 302)
+        Me.TabPage2.TabIndex = 1
+        Me.TabPage2.Text = "Αποτελέσματα"
+        Me.TabPage2.Visible = False
+        '
+        'GridEX1
+        '
+        Me.GridEX1.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[True]
+        Me.GridEX1.AlternatingColors = True
+        Me.GridEX1.AlternatingRowFormatStyle.BackColor = System.Drawing.Color.Lavender
+        Me.GridEX1.BuiltInTextsData = "<LocalizableData ID=""LocalizableStrings"" Collection=""true""><RecordNavigator>Εγγρα" & _
+            "φή:|Από</RecordNavigator></LocalizableData>"
+        Me.GridEX1.ContextMenu = Me.mnu_Delete
+        GridEXLayout1.LayoutString = resources.GetString("GridEXLayout1.LayoutString")
+        Me.GridEX1.DesignTimeLayout = GridEXLayout1
+        Me.GridEX1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.GridEX1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(161, Byte))
+        Me.GridEX1.GroupByBoxVisible = False
+        Me.GridEX1.Location = New System.Drawing.Point(0, 0)
+        Me.GridEX1.Name = "GridEX1"
+        Me.GridEX1.RecordNavigator = True
+        Me.GridEX1.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
+        Me.GridEX1.Size = New System.Drawing.Size(643, 302)
+        Me.GridEX1.TabIndex = 0
+        '
+        'bt_Show_Columns
+        '
+        Me.bt_Show_Columns.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.bt_Show_Columns.Location = New System.Drawing.Point(536, 4)
+        Me.bt_Show_Columns.Name = "bt_Show_Columns"
+        Me.bt_Show_Columns.Size = New System.Drawing.Size(112, 22)
+        Me.bt_Show_Columns.TabIndex = 2
+        Me.bt_Show_Columns.Text = "Εμφάνιση Στηλών"
+        '
+        'frm_SearchExhaustGas_Card
+        '
+        Me.AcceptButton = Me.bt_Search
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(651, 356)
+        Me.Controls.Add(Me.bt_Show_Columns)
+        Me.Controls.Add(Me.TabControl1)
+        Me.Controls.Add(Me.ToolBar1)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Name = "frm_SearchExhaustGas_Card"
+        Me.ShowInTaskbar = False
+        Me.Text = "Κάρτα Καυσαερίων"
+        Me.TabControl1.ResumeLayout(False)
+        Me.TabPage1.ResumeLayout(False)
+        Me.TabPage1.PerformLayout()
+        Me.TabPage2.ResumeLayout(False)
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+
+End Class

@@ -1,0 +1,491 @@
+Partial Class frm_SearchVehicles
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txt_Name As System.Windows.Forms.TextBox
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents bt_Search As System.Windows.Forms.Button
+    Friend WithEvents bt_Clear As System.Windows.Forms.Button
+    Friend WithEvents cmb_Count As Janus.Windows.EditControls.UIComboBox
+    Friend WithEvents tbt_New As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tbt_Edit As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tbt_Card As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tbt_Sep1 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tbt_Refresh As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBar1 As System.Windows.Forms.ToolBar
+    Friend WithEvents ToolBarButton1 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton2 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton3 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton4 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton5 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents GridEX1 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents ToolBarButton6 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton7 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton8 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents cmb_IsActive As Janus.Windows.EditControls.UIComboBox
+    Friend WithEvents txt_Categ As System.Windows.Forms.TextBox
+    Friend WithEvents txt_Manuf As System.Windows.Forms.TextBox
+    Friend WithEvents txt_PlateNo As System.Windows.Forms.TextBox
+    Friend WithEvents txt_Type As System.Windows.Forms.TextBox
+    Friend WithEvents cmb_Dep_ID As TorlafenSelectTextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents mnu_Delete As System.Windows.Forms.ContextMenu
+    Friend WithEvents bt_Show_Columns As System.Windows.Forms.Button
+
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim StringFormat1 As System.Drawing.StringFormat = New System.Drawing.StringFormat
+        Dim StringFormat2 As System.Drawing.StringFormat = New System.Drawing.StringFormat
+        Dim GridEXLayout1 As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frm_SearchVehicles))
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.txt_Name = New System.Windows.Forms.TextBox
+        Me.bt_Search = New System.Windows.Forms.Button
+        Me.TabControl1 = New System.Windows.Forms.TabControl
+        Me.TabPage1 = New System.Windows.Forms.TabPage
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.cmb_Dep_ID = New TorlafenSelectTextBox
+        Me.cmb_IsActive = New Janus.Windows.EditControls.UIComboBox
+        Me.txt_Type = New System.Windows.Forms.TextBox
+        Me.txt_PlateNo = New System.Windows.Forms.TextBox
+        Me.txt_Manuf = New System.Windows.Forms.TextBox
+        Me.txt_Categ = New System.Windows.Forms.TextBox
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.cmb_Count = New Janus.Windows.EditControls.UIComboBox
+        Me.bt_Clear = New System.Windows.Forms.Button
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.TabPage2 = New System.Windows.Forms.TabPage
+        Me.GridEX1 = New Janus.Windows.GridEX.GridEX
+        Me.mnu_Delete = New System.Windows.Forms.ContextMenu
+        Me.tbt_New = New System.Windows.Forms.ToolBarButton
+        Me.tbt_Edit = New System.Windows.Forms.ToolBarButton
+        Me.tbt_Card = New System.Windows.Forms.ToolBarButton
+        Me.tbt_Sep1 = New System.Windows.Forms.ToolBarButton
+        Me.tbt_Refresh = New System.Windows.Forms.ToolBarButton
+        Me.ToolBar1 = New System.Windows.Forms.ToolBar
+        Me.ToolBarButton1 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton2 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton3 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton4 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton5 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton8 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton6 = New System.Windows.Forms.ToolBarButton
+        Me.ToolBarButton7 = New System.Windows.Forms.ToolBarButton
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.bt_Show_Columns = New System.Windows.Forms.Button
+        Me.TabControl1.SuspendLayout()
+        Me.TabPage1.SuspendLayout()
+        Me.TabPage2.SuspendLayout()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(92, 48)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(76, 23)
+        Me.Label1.TabIndex = 2
+        Me.Label1.Text = "Περιγραφή"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'txt_Name
+        '
+        Me.txt_Name.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.txt_Name.Location = New System.Drawing.Point(172, 48)
+        Me.txt_Name.Name = "txt_Name"
+        Me.txt_Name.Size = New System.Drawing.Size(156, 21)
+        Me.txt_Name.TabIndex = 1
+        '
+        'bt_Search
+        '
+        Me.bt_Search.Location = New System.Drawing.Point(625, 386)
+        Me.bt_Search.Name = "bt_Search"
+        Me.bt_Search.Size = New System.Drawing.Size(75, 24)
+        Me.bt_Search.TabIndex = 9
+        Me.bt_Search.Text = "Αναζήτηση"
+        '
+        'TabControl1
+        '
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Controls.Add(Me.TabPage2)
+        Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl1.Location = New System.Drawing.Point(0, 28)
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(732, 454)
+        Me.TabControl1.TabIndex = 0
+        '
+        'TabPage1
+        '
+        Me.TabPage1.Controls.Add(Me.Label8)
+        Me.TabPage1.Controls.Add(Me.cmb_Dep_ID)
+        Me.TabPage1.Controls.Add(Me.cmb_IsActive)
+        Me.TabPage1.Controls.Add(Me.txt_Type)
+        Me.TabPage1.Controls.Add(Me.txt_PlateNo)
+        Me.TabPage1.Controls.Add(Me.txt_Manuf)
+        Me.TabPage1.Controls.Add(Me.txt_Categ)
+        Me.TabPage1.Controls.Add(Me.Label7)
+        Me.TabPage1.Controls.Add(Me.Label6)
+        Me.TabPage1.Controls.Add(Me.Label5)
+        Me.TabPage1.Controls.Add(Me.Label4)
+        Me.TabPage1.Controls.Add(Me.Label3)
+        Me.TabPage1.Controls.Add(Me.cmb_Count)
+        Me.TabPage1.Controls.Add(Me.bt_Clear)
+        Me.TabPage1.Controls.Add(Me.Label2)
+        Me.TabPage1.Controls.Add(Me.txt_Name)
+        Me.TabPage1.Controls.Add(Me.bt_Search)
+        Me.TabPage1.Controls.Add(Me.Label1)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Size = New System.Drawing.Size(724, 428)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "Αναζήτηση (F8)"
+        '
+        'Label8
+        '
+        Me.Label8.Location = New System.Drawing.Point(68, 132)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(100, 20)
+        Me.Label8.TabIndex = 16
+        Me.Label8.Text = "Υπηρεσία"
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'cmb_Dep_ID
+        '
+        Me.cmb_Dep_ID.BoundID = Nothing
+        Me.cmb_Dep_ID.BoundText = ""
+        Me.cmb_Dep_ID.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(161, Byte))
+        Me.cmb_Dep_ID.Location = New System.Drawing.Point(172, 132)
+        Me.cmb_Dep_ID.Name = "cmb_Dep_ID"
+        Me.cmb_Dep_ID.ReadOnly = False
+        Me.cmb_Dep_ID.Size = New System.Drawing.Size(124, 24)
+        Me.cmb_Dep_ID.TabIndex = 15
+        '
+        'cmb_IsActive
+        '
+        Me.cmb_IsActive.Location = New System.Drawing.Point(472, 76)
+        Me.cmb_IsActive.Name = "cmb_IsActive"
+        Me.cmb_IsActive.Size = New System.Drawing.Size(96, 21)
+        StringFormat1.Alignment = System.Drawing.StringAlignment.Near
+        StringFormat1.FormatFlags = CType(((System.Drawing.StringFormatFlags.FitBlackBox Or System.Drawing.StringFormatFlags.NoClip) _
+                    Or System.Drawing.StringFormatFlags.NoWrap), System.Drawing.StringFormatFlags)
+        StringFormat1.HotkeyPrefix = System.Drawing.Text.HotkeyPrefix.None
+        StringFormat1.LineAlignment = System.Drawing.StringAlignment.Center
+        StringFormat1.Trimming = System.Drawing.StringTrimming.Character
+        Me.cmb_IsActive.StringFormat = StringFormat1
+        Me.cmb_IsActive.TabIndex = 4
+        '
+        'txt_Type
+        '
+        Me.txt_Type.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.txt_Type.Location = New System.Drawing.Point(472, 104)
+        Me.txt_Type.Name = "txt_Type"
+        Me.txt_Type.Size = New System.Drawing.Size(96, 21)
+        Me.txt_Type.TabIndex = 6
+        '
+        'txt_PlateNo
+        '
+        Me.txt_PlateNo.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.txt_PlateNo.Location = New System.Drawing.Point(472, 48)
+        Me.txt_PlateNo.Name = "txt_PlateNo"
+        Me.txt_PlateNo.Size = New System.Drawing.Size(96, 21)
+        Me.txt_PlateNo.TabIndex = 2
+        '
+        'txt_Manuf
+        '
+        Me.txt_Manuf.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.txt_Manuf.Location = New System.Drawing.Point(172, 104)
+        Me.txt_Manuf.Name = "txt_Manuf"
+        Me.txt_Manuf.Size = New System.Drawing.Size(124, 21)
+        Me.txt_Manuf.TabIndex = 5
+        '
+        'txt_Categ
+        '
+        Me.txt_Categ.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.txt_Categ.Location = New System.Drawing.Point(172, 76)
+        Me.txt_Categ.Name = "txt_Categ"
+        Me.txt_Categ.Size = New System.Drawing.Size(124, 21)
+        Me.txt_Categ.TabIndex = 3
+        '
+        'Label7
+        '
+        Me.Label7.Location = New System.Drawing.Point(388, 104)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(80, 20)
+        Me.Label7.TabIndex = 14
+        Me.Label7.Text = "Τύπος"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label6
+        '
+        Me.Label6.Location = New System.Drawing.Point(376, 79)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(92, 16)
+        Me.Label6.TabIndex = 13
+        Me.Label6.Text = "Κατάσταση"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label5
+        '
+        Me.Label5.Location = New System.Drawing.Point(368, 51)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(100, 16)
+        Me.Label5.TabIndex = 12
+        Me.Label5.Text = "Αρ. Κυκλοφορίας"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label4
+        '
+        Me.Label4.Location = New System.Drawing.Point(68, 105)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(100, 20)
+        Me.Label4.TabIndex = 11
+        Me.Label4.Text = "Κατασκευαστής"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label3
+        '
+        Me.Label3.Location = New System.Drawing.Point(108, 77)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(60, 20)
+        Me.Label3.TabIndex = 10
+        Me.Label3.Text = "Κατηγορία"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'cmb_Count
+        '
+        Me.cmb_Count.Location = New System.Drawing.Point(172, 188)
+        Me.cmb_Count.Name = "cmb_Count"
+        Me.cmb_Count.Size = New System.Drawing.Size(88, 21)
+        StringFormat2.Alignment = System.Drawing.StringAlignment.Near
+        StringFormat2.FormatFlags = CType(((System.Drawing.StringFormatFlags.FitBlackBox Or System.Drawing.StringFormatFlags.NoClip) _
+                    Or System.Drawing.StringFormatFlags.NoWrap), System.Drawing.StringFormatFlags)
+        StringFormat2.HotkeyPrefix = System.Drawing.Text.HotkeyPrefix.None
+        StringFormat2.LineAlignment = System.Drawing.StringAlignment.Center
+        StringFormat2.Trimming = System.Drawing.StringTrimming.Character
+        Me.cmb_Count.StringFormat = StringFormat2
+        Me.cmb_Count.TabIndex = 7
+        Me.cmb_Count.VisualStyle = Janus.Windows.UI.VisualStyle.Office2003
+        '
+        'bt_Clear
+        '
+        Me.bt_Clear.Location = New System.Drawing.Point(625, 354)
+        Me.bt_Clear.Name = "bt_Clear"
+        Me.bt_Clear.Size = New System.Drawing.Size(75, 23)
+        Me.bt_Clear.TabIndex = 8
+        Me.bt_Clear.Text = "Καθαρισμός"
+        '
+        'Label2
+        '
+        Me.Label2.Location = New System.Drawing.Point(40, 188)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(128, 23)
+        Me.Label2.TabIndex = 6
+        Me.Label2.Text = "Πλήθος Αποτελεσμάτων"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TabPage2
+        '
+        Me.TabPage2.Controls.Add(Me.GridEX1)
+        Me.TabPage2.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage2.Name = "TabPage2"
+        Me.TabPage2.Size = New System.Drawing.Size(724, 428)
+        Me.TabPage2.TabIndex = 1
+        Me.TabPage2.Text = "Αποτελέσματα"
+        '
+        'GridEX1
+        '
+        Me.GridEX1.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX1.AlternatingColors = True
+        Me.GridEX1.AlternatingRowFormatStyle.BackColor = System.Drawing.Color.Lavender
+        Me.GridEX1.BuiltInTextsData = "<LocalizableData ID=""LocalizableStrings"" Collection=""true""><RecordNavigator>Εγγ" & _
+            "ραφή:|Από</RecordNavigator></LocalizableData>"
+        Me.GridEX1.ContextMenu = Me.mnu_Delete
+        GridEXLayout1.LayoutString = resources.GetString("GridEXLayout1.LayoutString")
+        Me.GridEX1.DesignTimeLayout = GridEXLayout1
+        Me.GridEX1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.GridEX1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(161, Byte))
+        Me.GridEX1.GroupByBoxVisible = False
+        Me.GridEX1.Location = New System.Drawing.Point(0, 0)
+        Me.GridEX1.Name = "GridEX1"
+        Me.GridEX1.RecordNavigator = True
+        Me.GridEX1.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
+        Me.GridEX1.Size = New System.Drawing.Size(724, 428)
+        Me.GridEX1.TabIndex = 0
+        '
+        'tbt_New
+        '
+        Me.tbt_New.ImageIndex = 0
+        Me.tbt_New.Name = "tbt_New"
+        Me.tbt_New.Tag = "NEW"
+        Me.tbt_New.ToolTipText = "Νέο"
+        '
+        'tbt_Edit
+        '
+        Me.tbt_Edit.ImageIndex = 1
+        Me.tbt_Edit.Name = "tbt_Edit"
+        Me.tbt_Edit.Tag = "EDIT"
+        Me.tbt_Edit.ToolTipText = "Διόρθωση"
+        '
+        'tbt_Card
+        '
+        Me.tbt_Card.ImageIndex = 3
+        Me.tbt_Card.Name = "tbt_Card"
+        Me.tbt_Card.Tag = "CARD"
+        Me.tbt_Card.ToolTipText = "Εναλλαγή Καρτέλα-Λίστα"
+        '
+        'tbt_Sep1
+        '
+        Me.tbt_Sep1.Name = "tbt_Sep1"
+        Me.tbt_Sep1.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
+        '
+        'tbt_Refresh
+        '
+        Me.tbt_Refresh.ImageIndex = 4
+        Me.tbt_Refresh.Name = "tbt_Refresh"
+        Me.tbt_Refresh.Tag = "REFRESH"
+        Me.tbt_Refresh.ToolTipText = "Ανανέωση"
+        '
+        'ToolBar1
+        '
+        Me.ToolBar1.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.ToolBarButton1, Me.ToolBarButton2, Me.ToolBarButton3, Me.ToolBarButton4, Me.ToolBarButton5, Me.ToolBarButton8, Me.ToolBarButton6, Me.ToolBarButton7})
+        Me.ToolBar1.DropDownArrows = True
+        Me.ToolBar1.ImageList = Me.ImageList1
+        Me.ToolBar1.Location = New System.Drawing.Point(0, 0)
+        Me.ToolBar1.Name = "ToolBar1"
+        Me.ToolBar1.ShowToolTips = True
+        Me.ToolBar1.Size = New System.Drawing.Size(732, 28)
+        Me.ToolBar1.TabIndex = 1
+        '
+        'ToolBarButton1
+        '
+        Me.ToolBarButton1.ImageIndex = 0
+        Me.ToolBarButton1.Name = "ToolBarButton1"
+        Me.ToolBarButton1.Tag = "NEW"
+        Me.ToolBarButton1.ToolTipText = "Νέο"
+        '
+        'ToolBarButton2
+        '
+        Me.ToolBarButton2.ImageIndex = 1
+        Me.ToolBarButton2.Name = "ToolBarButton2"
+        Me.ToolBarButton2.Tag = "EDIT"
+        Me.ToolBarButton2.ToolTipText = "Διόρθωση"
+        '
+        'ToolBarButton3
+        '
+        Me.ToolBarButton3.ImageIndex = 3
+        Me.ToolBarButton3.Name = "ToolBarButton3"
+        Me.ToolBarButton3.Tag = "CARD"
+        Me.ToolBarButton3.ToolTipText = "Εναλλαγή Καρτέλα-Λίστα"
+        '
+        'ToolBarButton4
+        '
+        Me.ToolBarButton4.Name = "ToolBarButton4"
+        Me.ToolBarButton4.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
+        '
+        'ToolBarButton5
+        '
+        Me.ToolBarButton5.ImageIndex = 4
+        Me.ToolBarButton5.Name = "ToolBarButton5"
+        Me.ToolBarButton5.Tag = "REFRESH"
+        Me.ToolBarButton5.ToolTipText = "Ανανέωση"
+        '
+        'ToolBarButton8
+        '
+        Me.ToolBarButton8.ImageIndex = 6
+        Me.ToolBarButton8.Name = "ToolBarButton8"
+        Me.ToolBarButton8.Tag = "HELP"
+        Me.ToolBarButton8.ToolTipText = "Βοήθεια"
+        '
+        'ToolBarButton6
+        '
+        Me.ToolBarButton6.Name = "ToolBarButton6"
+        Me.ToolBarButton6.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
+        '
+        'ToolBarButton7
+        '
+        Me.ToolBarButton7.ImageIndex = 5
+        Me.ToolBarButton7.Name = "ToolBarButton7"
+        Me.ToolBarButton7.Tag = "CLOSE"
+        Me.ToolBarButton7.ToolTipText = "Κλείσιμο"
+        '
+        'ImageList1
+        '
+        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
+        Me.ImageList1.Images.SetKeyName(0, "")
+        Me.ImageList1.Images.SetKeyName(1, "")
+        Me.ImageList1.Images.SetKeyName(2, "")
+        Me.ImageList1.Images.SetKeyName(3, "")
+        Me.ImageList1.Images.SetKeyName(4, "")
+        Me.ImageList1.Images.SetKeyName(5, "")
+        Me.ImageList1.Images.SetKeyName(6, "")
+        Me.ImageList1.Images.SetKeyName(7, "")
+        '
+        'bt_Show_Columns
+        '
+        Me.bt_Show_Columns.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.bt_Show_Columns.Location = New System.Drawing.Point(616, 4)
+        Me.bt_Show_Columns.Name = "bt_Show_Columns"
+        Me.bt_Show_Columns.Size = New System.Drawing.Size(112, 22)
+        Me.bt_Show_Columns.TabIndex = 2
+        Me.bt_Show_Columns.Text = "Εμφάνιση Στηλών"
+        '
+        'frm_SearchVehicles
+        '
+        Me.AcceptButton = Me.bt_Search
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 14)
+        Me.ClientSize = New System.Drawing.Size(732, 482)
+        Me.Controls.Add(Me.bt_Show_Columns)
+        Me.Controls.Add(Me.TabControl1)
+        Me.Controls.Add(Me.ToolBar1)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(161, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.Name = "frm_SearchVehicles"
+        Me.ShowInTaskbar = False
+        Me.Text = "Οχήματα"
+        Me.TabControl1.ResumeLayout(False)
+        Me.TabPage1.ResumeLayout(False)
+        Me.TabPage1.PerformLayout()
+        Me.TabPage2.ResumeLayout(False)
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+#End Region
+
+End Class
