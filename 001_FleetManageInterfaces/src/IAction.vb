@@ -1,5 +1,6 @@
 Imports System
 Public Interface IAction
+    Inherits IObject
 
         Property ActionID As Object 
         ReadOnly Property ActionID_IsNull As Boolean 

@@ -1,5 +1,6 @@
 Imports System
 Public Interface IEmployee
+    Inherits IObject
     Property Empl_ID As Object
     Property Empl_FName As Object
     Property Empl_LName As Object

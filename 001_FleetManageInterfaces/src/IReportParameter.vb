@@ -4,6 +4,7 @@ Imports System
 ''' so sorting by Sequence needs an explicit conversion.
 ''' </summary>
 Public Interface IReportParameter
+    Inherits IObject
 
         Property ParameterID As Object 
         ReadOnly Property ParameterID_IsNull As Boolean 

@@ -3,6 +3,7 @@ Imports System
 ''' AppID and AppName both live on this record, each with its own null flag.
 ''' </summary>
 Public Interface IRole
+    Inherits IObject
 
         Property RoleID As Object 
         ReadOnly Property RoleID_IsNull As Boolean 

@@ -4,6 +4,7 @@ Imports System
 ''' read-only _IsNull companion that callers cannot set.
 ''' </summary>
 Public Interface IUserRight
+    Inherits IObject
 
         Property RoleID As Object 
         ReadOnly Property RoleID_IsNull As Boolean 

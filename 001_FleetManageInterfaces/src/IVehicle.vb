@@ -4,6 +4,7 @@
 ''' or WriteOnly modifier, each implementation must supply both Get and Set.
 ''' </summary>
 Public Interface IVehicle
+    Inherits IObject
     '***************************************************************
     ' Αρχή TABLE Vehicle
     '***************************************************************

@@ -3,6 +3,7 @@
 ''' and needs both Get and Set.
 ''' </summary>
 Public Interface IVehicle_Categ
+    Inherits IObject
 
     '***************************************************************
     ' Αρχή TABLE VEHICLE_CATEGORIES

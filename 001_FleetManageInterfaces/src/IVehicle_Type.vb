@@ -3,6 +3,7 @@
 ''' a column note or an As clause, so any value passes the compiler.
 ''' </summary>
 Public Interface IVehicle_Type
+    Inherits IObject
     '****************************************************************
     ' Αρχή TABLE VEHICLE_TYPE
     '****************************************************************

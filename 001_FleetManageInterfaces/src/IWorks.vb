@@ -3,6 +3,7 @@
 ''' Get and Set for each, and the compiler checks neither value's type.
 ''' </summary>
 Public Interface IWorks
+    Inherits IObject
 
     '***************************************************************
     ' Αρχή TABLE Works

@@ -93,6 +93,7 @@ End Interface
 ''' so any one of them can be Nothing on its own.
 ''' </summary>
 Public Interface IKteo
+    Inherits IObject
     Property Kteo_ID As Object
     Property Kteo_Vehicle_ID As Object
     Property Kteo_CheckDate As Object
@@ -120,6 +121,7 @@ Public Interface IExhaustGas_Card
 End Interface
 
 Public Interface IInsurance
+    Inherits IObject
     Property Insurance_ID As Object
     Property Insur_Co_ID As Object
     Property Vehicle_ID As Object
@@ -149,6 +151,7 @@ End Interface
 ''' members. The contract does not derive any of them from the others.
 ''' </summary>
 Public Interface IFuel_Purchase
+    Inherits IObject
     Property F_Purchase_ID As Object
     Property Vehicle_ID As Object
     Property Fuel_Type_ID As Object
@@ -180,6 +183,7 @@ End Interface
 ''' present.
 ''' </summary>
 Public Interface IEvent
+    Inherits IObject
     Property Event_ID As Object
     Property Event_Type_ID As Object
     Property Action_ID As Object
@@ -191,6 +195,7 @@ Public Interface IEvent
 End Interface
 
 Public Interface IEvent_Type
+    Inherits IObject
     Property Event_Type_ID As Object
     Property Event_Type_Descr As Object
 
@@ -231,6 +236,7 @@ End Interface
 ''' require the end values to follow the start values.
 ''' </summary>
 Public Interface IF_Action
+    Inherits IObject
     Property Action_ID As Object
     Property Action_Type_ID As Object
     Property Action_Date_Start As Object

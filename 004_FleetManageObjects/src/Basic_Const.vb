@@ -343,10 +343,9 @@ End Class
     End Property
 
     ''' <summary>
-    ''' Filled from d.DOY_Descr of the join. It is not part of IGaz_Station and is not listed in
-    ''' Item or Value.
+    ''' Filled from d.DOY_Descr of the join. It is not listed in Item or Value.
     ''' </summary>
-    Public Property GazSt_DOY_Descr() As Object
+    Public Property GazSt_DOY_Descr() As Object Implements Fleet_Manage.Interfaces.IGaz_Station.GazSt_DOY_Descr
         Get
             If _GazSt_DOY_Descr Is Nothing Then
                 Return Nothing
@@ -722,7 +721,7 @@ End Class
         End Set
     End Property
 
-    Public Property Gar_DOY_Descr() As Object
+    Public Property Gar_DOY_Descr() As Object Implements Fleet_Manage.Interfaces.IGarage.Gar_DOY_Descr
         Get
             If _Gar_DOY_Descr Is Nothing Then
                 Return Nothing

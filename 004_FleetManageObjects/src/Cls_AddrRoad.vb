@@ -22,7 +22,7 @@ Public Class AddrRoad
         End Set
     End Property
 
-    Public ReadOnly Property area_IsNull() As Boolean
+    Public ReadOnly Property area_IsNull() As Boolean Implements IAddrRoad.area_IsNull
         Get
             Return (_area Is Nothing)
         End Get
@@ -38,7 +38,7 @@ Public Class AddrRoad
         End Set
     End Property
 
-    Public ReadOnly Property no_IsNull() As Boolean
+    Public ReadOnly Property no_IsNull() As Boolean Implements IAddrRoad.no_IsNull
         Get
             Return (_no Is Nothing)
         End Get
@@ -53,7 +53,7 @@ Public Class AddrRoad
         End Set
     End Property
 
-    Public ReadOnly Property nomos_IsNull() As Boolean
+    Public ReadOnly Property nomos_IsNull() As Boolean Implements IAddrRoad.nomos_IsNull
         Get
             Return (_nomos Is Nothing)
         End Get
@@ -68,7 +68,7 @@ Public Class AddrRoad
         End Set
     End Property
 
-    Public ReadOnly Property perif_IsNull() As Boolean
+    Public ReadOnly Property perif_IsNull() As Boolean Implements IAddrRoad.perif_IsNull
         Get
             Return (_perif Is Nothing)
         End Get
@@ -83,7 +83,7 @@ Public Class AddrRoad
         End Set
     End Property
 
-    Public ReadOnly Property street_IsNull() As Boolean
+    Public ReadOnly Property street_IsNull() As Boolean Implements IAddrRoad.street_IsNull
         Get
             Return (_street Is Nothing)
         End Get
@@ -105,7 +105,7 @@ Public Class AddrRoad
     ''' <summary>
     ''' True only for Nothing. A DBNull value counts as present and makes the zip read throw.
     ''' </summary>
-    Public ReadOnly Property zip_IsNull() As Boolean
+    Public ReadOnly Property zip_IsNull() As Boolean Implements IAddrRoad.zip_IsNull
         Get
             Return (_zip Is Nothing)
         End Get

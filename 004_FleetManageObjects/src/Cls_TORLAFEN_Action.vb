@@ -75,7 +75,7 @@ Public Class Action
     ''' <summary>
     ''' True only for Nothing. A DBNull value counts as present.
     ''' </summary>
-    Public ReadOnly Property ActionID_IsNull() As Boolean
+    Public ReadOnly Property ActionID_IsNull() As Boolean Implements IAction.ActionID_IsNull
         Get
             Return (_ActionID Is Nothing)
         End Get
@@ -94,7 +94,7 @@ Public Class Action
         End Set
     End Property
 
-    Public ReadOnly Property ActionDescr_IsNull() As Boolean
+    Public ReadOnly Property ActionDescr_IsNull() As Boolean Implements IAction.ActionDescr_IsNull
         Get
             Return (_ActionDescr Is Nothing)
         End Get
@@ -113,7 +113,7 @@ Public Class Action
         End Set
     End Property
 
-    Public ReadOnly Property AppID_IsNull() As Boolean
+    Public ReadOnly Property AppID_IsNull() As Boolean Implements IAction.AppID_IsNull
         Get
             Return (_AppID Is Nothing)
         End Get
@@ -132,23 +132,22 @@ Public Class Action
         End Set
     End Property
 
-    Public ReadOnly Property ActionDateIn_IsNull() As Boolean
+    Public ReadOnly Property ActionDateIn_IsNull() As Boolean Implements IAction.ActionDateIn_IsNull
         Get
             Return (_ActionDateIn Is Nothing)
         End Get
     End Property
 
-    Public ReadOnly Property AppNAme_IsNull() As Boolean
+    Public ReadOnly Property AppNAme_IsNull() As Boolean Implements IAction.AppNAme_IsNull
         Get
             Return (_AppName Is Nothing)
         End Get
     End Property
 
     ''' <summary>
-    ''' Belongs to neither the interface nor Item and Value. It is only filled from the joined
-    ''' column.
+    ''' Not among Item and Value. It is only filled from the joined column.
     ''' </summary>
-    Public Property AppName() As Object
+    Public Property AppName() As Object Implements IAction.AppName
         Get
             If AppNAme_IsNull Then
                 Return Nothing

@@ -510,10 +510,10 @@ Imports Fleet_Manage.Interfaces
     End Property
 #End Region
     ''' <summary>
-    ''' Vardia has no Implements clause and no Try block. A value that cannot become a String, such
+    ''' Vardia has no Try block. A value that cannot become a String, such
     ''' as DBNull, throws to the caller, and Value(17) throws with it.
     ''' </summary>
-    Public Property Vardia() As Object
+    Public Property Vardia() As Object Implements IF_Action.Vardia
         Get
             If f_Vardia Is Nothing Then
                 Return (Nothing)

@@ -532,11 +532,11 @@ Public Class Fuel_Purchase
     End Property
 
     ''' <summary>
-    ''' Not part of IFuel_Purchase and not among the columns Item and Value expose. It is filled
+    ''' Not among the columns Item and Value expose. It is filled
     ''' from the computed column in SQL_Script. It returns Single, which holds about seven
     ''' significant digits, so 123456.78 from the decimal(10,2) column displays as 123456.8.
     ''' </summary>
-    Public Property Synolo() As Object
+    Public Property Synolo() As Object Implements Fleet_Manage.Interfaces.IFuel_Purchase.Synolo
         Get
             If _Synolo Is Nothing Then
                 Return Nothing

@@ -125,7 +125,7 @@ Public Class Ota_Params
         Value = _Arr(i, 1)
     End Function
 
-    Public ReadOnly Property Ota_IsDImos_IsNull() As Boolean
+    Public ReadOnly Property Ota_IsDImos_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_IsDImos_IsNull
         Get
             Ota_IsDImos_IsNull = _Ota_IsDimos Is Nothing
         End Get
@@ -134,7 +134,7 @@ Public Class Ota_Params
     ''' Declared without a type, so it is Object. An unset value returns Nothing rather than False,
     ''' and callers can tell unset from False.
     ''' </summary>
-    Public Property Ota_IsDimos
+    Public Property Ota_IsDimos Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_IsDimos
         Get
             ' Only Nothing counts as null. Any other stored value, DBNull included, goes through
             ' the cast and throws if it cannot convert to Boolean.
@@ -149,12 +149,12 @@ Public Class Ota_Params
         End Set
     End Property
 
-    Public ReadOnly Property Ota_Text_IsNull() As Boolean
+    Public ReadOnly Property Ota_Text_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_Text_IsNull
         Get
             Ota_Text_IsNull = (_Ota_Text Is Nothing)
         End Get
     End Property
-    Public Property Ota_Text()
+    Public Property Ota_Text() Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_Text
         Get
             If Ota_Text_IsNull Then
                 ' Assigning to the property name and falling through returns Nothing, the same as
@@ -168,12 +168,12 @@ Public Class Ota_Params
             _Ota_Text = Value
         End Set
     End Property
-    Public ReadOnly Property Ota_Name_IsNull() As Boolean
+    Public ReadOnly Property Ota_Name_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_Name_IsNull
         Get
             Ota_Name_IsNull = (_Ota_Name Is Nothing)
         End Get
     End Property
-    Public Property Ota_Name()
+    Public Property Ota_Name() Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_Name
         Get
             If Ota_Name_IsNull Then
                 Return Nothing
@@ -185,12 +185,12 @@ Public Class Ota_Params
             _Ota_Name = Value
         End Set
     End Property
-    Public ReadOnly Property Ota_Name_Gen_IsNull() As Boolean
+    Public ReadOnly Property Ota_Name_Gen_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_Name_Gen_IsNull
         Get
             Ota_Name_Gen_IsNull = (_Ota_Name_Gen Is Nothing)
         End Get
     End Property
-    Public Property Ota_Name_Gen()
+    Public Property Ota_Name_Gen() Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_Name_Gen
         Get
             If Ota_Name_Gen_IsNull Then
                 Return Nothing
@@ -202,12 +202,12 @@ Public Class Ota_Params
             _Ota_Name_Gen = Value
         End Set
     End Property
-    Public ReadOnly Property Ota_Nomarxia_IsNull() As Boolean
+    Public ReadOnly Property Ota_Nomarxia_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_Nomarxia_IsNull
         Get
             Ota_Nomarxia_IsNull = (_Ota_Nomarxia Is Nothing)
         End Get
     End Property
-    Public Property Ota_Nomarxia()
+    Public Property Ota_Nomarxia() Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_Nomarxia
         Get
             If Ota_Nomarxia_IsNull Then
                 Return Nothing
@@ -219,12 +219,12 @@ Public Class Ota_Params
             _Ota_Nomarxia = Value
         End Set
     End Property
-    Public ReadOnly Property Ota_Perifereia_IsNull() As Boolean
+    Public ReadOnly Property Ota_Perifereia_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_Perifereia_IsNull
         Get
             Ota_Perifereia_IsNull = (_Ota_Perifereia Is Nothing)
         End Get
     End Property
-    Public Property Ota_Perifereia()
+    Public Property Ota_Perifereia() Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_Perifereia
         Get
             If Ota_Perifereia_IsNull Then
                 Return Nothing
@@ -236,12 +236,12 @@ Public Class Ota_Params
             _Ota_Perifereia = Value
         End Set
     End Property
-    Public ReadOnly Property Ota_DD_ID_IsNull() As Boolean
+    Public ReadOnly Property Ota_DD_ID_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_DD_ID_IsNull
         Get
             Ota_DD_ID_IsNull = (_Ota_DD_ID Is Nothing)
         End Get
     End Property
-    Public Property Ota_DD_ID
+    Public Property Ota_DD_ID Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_DD_ID
         Get
             If Ota_DD_ID_IsNull Then
                 Return Nothing
@@ -253,7 +253,7 @@ Public Class Ota_Params
             _Ota_DD_ID = Value
         End Set
     End Property
-    Public ReadOnly Property Ota_ID_IsNull() As Boolean
+    Public ReadOnly Property Ota_ID_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_ID_IsNull
         Get
             Ota_ID_IsNull = (_Ota_ID Is Nothing)
         End Get
@@ -261,7 +261,7 @@ Public Class Ota_Params
     ''' <summary>
     ''' Object-typed like the rest, so an unset id returns Nothing rather than 0.
     ''' </summary>
-    Public Property Ota_ID
+    Public Property Ota_ID Implements Fleet_Manage.Interfaces.IOTA_Params.Ota_ID
         Get
             If Ota_ID_IsNull Then
                 Return Nothing
@@ -273,12 +273,12 @@ Public Class Ota_Params
             _Ota_ID = Value
         End Set
     End Property
-    Public ReadOnly Property OtaDescr_IsNull() As Boolean
+    Public ReadOnly Property OtaDescr_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.OtaDescr_IsNull
         Get
             OtaDescr_IsNull = (_OtaDescr Is Nothing)
         End Get
     End Property
-    Public Property OtaDescr()
+    Public Property OtaDescr() Implements Fleet_Manage.Interfaces.IOTA_Params.OtaDescr
         Get
             If OtaDescr_IsNull Then
                 Return Nothing
@@ -290,12 +290,12 @@ Public Class Ota_Params
             _OtaDescr = Value
         End Set
     End Property
-    Public ReadOnly Property OtaDDDescr_IsNull() As Boolean
+    Public ReadOnly Property OtaDDDescr_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.OtaDDDescr_IsNull
         Get
             OtaDDDescr_IsNull = (_OtaDDDescr Is Nothing)
         End Get
     End Property
-    Public Property OtaDDDescr()
+    Public Property OtaDDDescr() Implements Fleet_Manage.Interfaces.IOTA_Params.OtaDDDescr
         Get
             If OtaDDDescr_IsNull Then
                 Return Nothing
@@ -308,12 +308,12 @@ Public Class Ota_Params
         End Set
     End Property
 
-    Public ReadOnly Property TorlafenKeys_IsNull() As Boolean
+    Public ReadOnly Property TorlafenKeys_IsNull() As Boolean Implements Fleet_Manage.Interfaces.IOTA_Params.TorlafenKeys_IsNull
         Get
             TorlafenKeys_IsNull = (_TorlafenKeys Is Nothing)
         End Get
     End Property
-    Public Property TorlafenKeys()
+    Public Property TorlafenKeys() Implements Fleet_Manage.Interfaces.IOTA_Params.TorlafenKeys
         Get
             If TorlafenKeys_IsNull Then
                 Return Nothing
@@ -325,7 +325,7 @@ Public Class Ota_Params
             _TorlafenKeys = Value
         End Set
     End Property
-    Public Property Place()
+    Public Property Place() Implements Fleet_Manage.Interfaces.IOTA_Params.Place
         Get
             If _Place Is Nothing Then
                 Return Nothing
@@ -340,7 +340,7 @@ Public Class Ota_Params
     ''' <summary>
     ''' Returned as a string, so a stored 30 reads as "30".
     ''' </summary>
-    Public Property Days_B_Expiration()
+    Public Property Days_B_Expiration() Implements Fleet_Manage.Interfaces.IOTA_Params.Days_B_Expiration
         Get
             If _Days_B_Expiration Is Nothing Then
                 Return Nothing
@@ -352,7 +352,7 @@ Public Class Ota_Params
             _Days_B_Expiration = Value
         End Set
     End Property
-    Public Property Def_GazSt_ID()
+    Public Property Def_GazSt_ID() Implements Fleet_Manage.Interfaces.IOTA_Params.Def_GazSt_ID
         Get
             ' Unlike the other getters, a stored value that cannot convert to Integer yields
             ' Nothing here instead of throwing.
@@ -370,7 +370,7 @@ Public Class Ota_Params
             f_Def_GazSt_ID = Value
         End Set
     End Property
-    Public Property Def_GazSt_Descr()
+    Public Property Def_GazSt_Descr() Implements Fleet_Manage.Interfaces.IOTA_Params.Def_GazSt_Descr
         Get
             If f_Def_GazSt_Descr Is Nothing Then
                 Return Nothing
