@@ -25,7 +25,7 @@ Partial Public Class Load_Data
 
         oCmd = New SqlCommand("SELECT " & UserRole.SelectStatement & _
                               " WHERE  T1.UserID=@UserID AND " & _
-                              " RoleID=@RoleID", _
+                              " T1.RoleID=@RoleID", _
                               oConn)
         ' The keys are sent as Decimal parameters even though they arrive as Long.
         Dim oParamUserID As SqlParameter = New SqlParameter("@UserID", SqlDbType.Decimal)

@@ -16,7 +16,7 @@ Partial Public Class Provide_Data
         cm = New SqlClient.SqlCommand
 
         cm.Connection = cn
-        cm.CommandText = "INSERT INTO Ota( IsDimos , OtaDescr , NomosID , NomarxID , OtaPopul , IsSpecialLix , Kod_Eklog " & _
+        cm.CommandText = "INSERT INTO Torlafen_Ota( IsDimos , OtaDescr , NomosID , NomarxID , OtaPopul , IsSpecialLix , Kod_Eklog " & _
                          ") VALUES (@IsDimos ,@OtaDescr ,@NomosID ,@NomarxID ,@OtaPopul ,@IsSpecialLix ,@Kod_Eklog " & _
                          ")"
 
@@ -90,7 +90,7 @@ Partial Public Class Provide_Data
         cm = New SqlClient.SqlCommand
 
         cm.Connection = cn
-        cm.CommandText = "UPDATE Ota SET IsDimos=@IsDimos, OtaDescr=@OtaDescr, NomosID=@NomosID, NomarxID=@NomarxID, " & _
+        cm.CommandText = "UPDATE Torlafen_Ota SET IsDimos=@IsDimos, OtaDescr=@OtaDescr, NomosID=@NomosID, NomarxID=@NomarxID, " & _
                          "OtaPopul=@OtaPopul, IsSpecialLix=@IsSpecialLix, Kod_Eklog=@Kod_Eklog" & _
                         " WHERE  OtaID=@OtaID"
 
@@ -166,7 +166,7 @@ Partial Public Class Provide_Data
         cm = New SqlClient.SqlCommand
 
         cm.Connection = cn
-        cm.CommandText = " DELETE FROM Ota" & _
+        cm.CommandText = " DELETE FROM Torlafen_Ota" & _
                         " WHERE  OtaID=@OtaID"
 
 
@@ -201,7 +201,7 @@ Partial Public Class Provide_Data
         cm = New SqlClient.SqlCommand
 
         cm.Connection = cn
-        cm.CommandText = "INSERT INTO DD( OtaID , DDDescr , DDXaraktir , DDPopul , DDIsEdra , DDIsDimos " & _
+        cm.CommandText = "INSERT INTO Torlafen_DD( OtaID , DDDescr , DDXaraktir , DDPopul , DDIsEdra , DDIsDimos " & _
                          ") VALUES (@OtaID ,@DDDescr ,@DDXaraktir ,@DDPopul ,@DDIsEdra ,@DDIsDimos " & _
                          ")"
 
@@ -265,7 +265,7 @@ Partial Public Class Provide_Data
         cm = New SqlClient.SqlCommand
 
         cm.Connection = cn
-        cm.CommandText = "UPDATE DD SET  OtaID=@OtaID, DDDescr=@DDDescr, DDXaraktir=@DDXaraktir, DDPopul=@DDPopul, " & _
+        cm.CommandText = "UPDATE Torlafen_DD SET  OtaID=@OtaID, DDDescr=@DDDescr, DDXaraktir=@DDXaraktir, DDPopul=@DDPopul, " & _
                          "DDIsEdra=@DDIsEdra, DDIsDimos=@DDIsDimos" & _
                         " WHERE  DDID=@DDID"
 
@@ -332,7 +332,7 @@ Partial Public Class Provide_Data
         cm = New SqlClient.SqlCommand
 
         cm.Connection = cn
-        cm.CommandText = " DELETE FROM DD" & _
+        cm.CommandText = " DELETE FROM Torlafen_DD" & _
                         " WHERE  DDID=@DDID"
 
 
@@ -572,7 +572,7 @@ Partial Public Class Provide_Data
         Try
 
             cm.ExecuteNonQuery()
-            res = LastIdentity(cn)
+            res = CLng(e.AppID)
         Catch ex As Exception
             Throw ex
         Finally
