@@ -398,6 +398,7 @@ Partial Friend Class SqlEngine
                       n += 1
                       rows.Add({n * 16 + code(kind), name, kind, parent})
                   End Sub
+        Dim idxRows As New List(Of Object())
         Dim objs As New List(Of String())
         Using c = Conn.CreateCommand()
             c.CommandText = "SELECT type, name FROM sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite^_%' ESCAPE '^' AND name NOT LIKE '^_^_%' ESCAPE '^' ORDER BY rowid"
@@ -410,12 +411,18 @@ Partial Friend Class SqlEngine
             If o(0) <> "table" Then Continue For
             Dim tid = CInt(rows(rows.Count - 1)(0))
             Dim def = GetDef(o(1))
+            Dim first = idxRows.Count
             For Each c In def.Cols
-                If c.PkName IsNot Nothing Then add(c.PkName, "PK", tid)
+                If c.PkName IsNot Nothing Then add(c.PkName, "PK", tid) : idxRows.Add({tid, idxRows.Count - first + 1, c.PkName})
                 If c.DefaultName IsNot Nothing Then add(c.DefaultName, "D", tid)
             Next
             For Each k In def.Cons
                 If k.Name IsNot Nothing Then add(k.Name, k.Kind, tid)
+                If k.Name IsNot Nothing AndAlso (k.Kind = "PK" OrElse k.Kind = "UQ") Then idxRows.Add({tid, idxRows.Count - first + 1, k.Name})
+            Next
+            ' CREATE INDEX keeps an index as "table.index" (see CreateIndex)
+            For Each ix In IndexNames(o(1), False)
+                idxRows.Add({tid, idxRows.Count - first + 1, ix.Key})
             Next
         Next
         Run("DELETE FROM temp.sysobjects")
@@ -430,7 +437,37 @@ Partial Friend Class SqlEngine
                 c.ExecuteNonQuery()
             Next
         End Using
+        Run("DELETE FROM temp.sysindexes")
+        Using c = Conn.CreateCommand()
+            c.CommandText = "INSERT INTO temp.sysindexes (id, indid, name) VALUES (@i, @d, @n)"
+            For Each r In idxRows
+                c.Parameters.Clear()
+                c.Parameters.Add(New SqliteParameter("@i", r(0)))
+                c.Parameters.Add(New SqliteParameter("@d", r(1)))
+                c.Parameters.Add(New SqliteParameter("@n", r(2)))
+                c.ExecuteNonQuery()
+            Next
+        End Using
     End Sub
+
+    ' The table's indexes made by CREATE INDEX (only the unique ones when asked): name -> its columns.
+    Private Function IndexNames(tbl As String, uniqueOnly As Boolean) As Dictionary(Of String, List(Of String))
+        Dim r As New Dictionary(Of String, List(Of String))
+        Using c = Conn.CreateCommand()
+            c.CommandText = "SELECT il.name, ii.name FROM pragma_index_list(@t) il, pragma_index_info(il.name) ii WHERE il.origin = 'c' AND (il.""unique"" = 1 OR @u = 0) ORDER BY il.name, ii.seqno"
+            c.Parameters.Add(New SqliteParameter("@t", tbl))
+            c.Parameters.Add(New SqliteParameter("@u", If(uniqueOnly, 1, 0)))
+            Using rd = c.ExecuteReader()
+                While rd.Read()
+                    Dim n = rd.GetString(0)
+                    n = n.Substring(n.IndexOf("."c) + 1)
+                    If Not r.ContainsKey(n) Then r(n) = New List(Of String)
+                    r(n).Add(rd.GetString(1))
+                End While
+            End Using
+        End Using
+        Return r
+    End Function
 
     ' Names of the constraint and its parent behind SQLite's "FOREIGN KEY constraint failed" (the statement is run
     ' again with deferred checks inside a savepoint that is rolled back).
@@ -468,11 +505,11 @@ Partial Friend Class SqlEngine
             If k IsNot Nothing AndAlso k.Name IsNot Nothing Then fkName = k.Name
         End If
         If verb <> "DELETE" AndAlso child IsNot Nothing AndAlso String.Equals(child, target, StringComparison.OrdinalIgnoreCase) Then
-            Return New SqlError(547, "The " & verb & " statement conflicted with the FOREIGN KEY constraint """ & fkName & """. The conflict occurred in database """ &
-                                CurrentDb & """, table ""dbo." & parent & """, column '" & toCol & "'.")
+            Return New SqlError(547, verb & " statement conflicted with COLUMN FOREIGN KEY constraint '" & fkName & "'. The conflict occurred in database '" &
+                                CurrentDb & "', table '" & parent & "', column '" & toCol & "'.")
         End If
-        Return New SqlError(547, "The " & verb & " statement conflicted with the REFERENCE constraint """ & fkName & """. The conflict occurred in database """ &
-                            CurrentDb & """, table ""dbo." & If(child, target) & """, column '" & fromCol & "'.")
+        Return New SqlError(547, verb & " statement conflicted with COLUMN REFERENCE constraint '" & fkName & "'. The conflict occurred in database '" &
+                            CurrentDb & "', table '" & If(child, target) & "', column '" & fromCol & "'.")
     End Function
 
     ' SQL Server's number and text for a SQLite error.
@@ -509,6 +546,9 @@ Partial Friend Class SqlEngine
                                             "'. Cannot insert duplicate key in object 'dbo." & tbl & "'.")
                     End If
                 Next
+                For Each ix In IndexNames(tbl, True)
+                    If same(ix.Value) Then Return New SqlError(2601, "Cannot insert duplicate key row in object 'dbo." & tbl & "' with unique index '" & ix.Key & "'.")
+                Next
             End If
             Return New SqlError(2601, "Cannot insert duplicate key row in object 'dbo." & tbl & "' with unique index.")
         End If
@@ -519,8 +559,13 @@ Partial Friend Class SqlEngine
         End If
         If m.Contains("CHECK constraint failed") Then Return New SqlError(547, "The statement conflicted with the CHECK constraint. The conflict occurred in database """ & CurrentDb & """, table ""dbo." & target & """.")
         If m.Contains("already exists") Then
+            If m.StartsWith("index ") Then
+                ' "index table.name already exists" (see CreateIndex)
+                Dim ix = m.Substring(6, m.IndexOf(" already exists") - 6).Trim(""""c)
+                Return New SqlError(1913, "The operation failed because an index or statistics with name '" & ix.Substring(ix.IndexOf("."c) + 1) &
+                                    "' already exists on table 'dbo." & ix.Substring(0, Math.Max(0, ix.IndexOf("."c))) & "'.")
+            End If
             Dim n = If(m.Contains(""""), m.Split(""""c)(1), m)
-            If m.StartsWith("index") Then Return New SqlError(1913, "The operation failed because an index or statistics with name '" & n.Substring(n.IndexOf("."c) + 1) & "' already exists.")
             Return New SqlError(2714, "There is already an object named '" & n & "' in the database.")
         End If
         If m.Contains("no such function:") Then Return New SqlError(195, "'" & tail("no such function:") & "' is not a recognized built-in function name.")

@@ -80,6 +80,7 @@ Partial Friend Class SqlEngine
         Run("PRAGMA busy_timeout = 10000")
         Run("PRAGMA foreign_keys = ON")
         Run("CREATE TEMP TABLE sysobjects (id int, name nvarchar(128) COLLATE GREEK_CI_AS, xtype nvarchar(2), type nvarchar(2), parent_obj int, uid int, crdate datetime)")
+        Run("CREATE TEMP TABLE sysindexes (id int, indid smallint, name nvarchar(128) COLLATE GREEK_CI_AS)")
         Run("CREATE TEMP TABLE sysdatabases (dbid smallint, name nvarchar(128) COLLATE GREEK_CI_AS, filename nvarchar(260), crdate datetime)")
         Run("CREATE TEMP TABLE sysprocesses (spid smallint, dbid smallint, loginame nvarchar(128), hostname nvarchar(128), program_name nvarchar(128), status nvarchar(30), cmd nvarchar(16))")
     End Sub

@@ -12,13 +12,14 @@ Public Class TdsServer
     Private ReadOnly _dataFolder As String
     Friend ReadOnly Login As String, Password As String
     Private _port As Integer
+    Private ReadOnly _instance As String
     Private _listener As TcpListener
     Private _udp As UdpClient
     Private ReadOnly _sessions As New List(Of TdsSession)
     Private _nextSpid As Integer = 51
 
-    Public Sub New(port As Integer, dataFolder As String, login As String, password As String)
-        _port = port : _dataFolder = Path.GetFullPath(dataFolder) : Me.Login = login : Me.Password = password
+    Public Sub New(port As Integer, dataFolder As String, login As String, password As String, Optional instance As String = "FLEET")
+        _port = port : _dataFolder = Path.GetFullPath(dataFolder) : Me.Login = login : Me.Password = password : _instance = instance
     End Sub
 
     Public ReadOnly Property Port As Integer
@@ -198,14 +199,16 @@ Public Class TdsServer
         End While
     End Sub
 
-    ' SQL Server Browser: CLNT_BCAST_EX/CLNT_UCAST_EX (2/3) or CLNT_UCAST_INST (4) -> SVR_RESP with this server.
+    ' SQL Server Browser: CLNT_BCAST_EX/CLNT_UCAST_EX (2/3), or CLNT_UCAST_INST (4) naming this server's instance
+    ' (any case) -> SVR_RESP with this server's named instance and its tcp port.
     Private Sub BrowserLoop()
         While True
             Try
                 Dim from As New IPEndPoint(IPAddress.Any, 0)
                 Dim req = _udp.Receive(from)
                 If req.Length = 0 OrElse req(0) < 2 OrElse req(0) > 4 Then Continue While
-                Dim text = "ServerName;" & Environment.MachineName & ";InstanceName;MSSQLSERVER;IsClustered;No;Version;14.0.1000.169;tcp;" & _port & ";;"
+                If req(0) = 4 AndAlso Not String.Equals(Encoding.ASCII.GetString(req, 1, req.Length - 1).TrimEnd(ChrW(0)), _instance, StringComparison.OrdinalIgnoreCase) Then Continue While
+                Dim text = "ServerName;" & Environment.MachineName & ";InstanceName;" & _instance & ";IsClustered;No;Version;14.0.1000.169;tcp;" & _port & ";;"
                 Dim body = Encoding.ASCII.GetBytes(text)
                 Dim resp(body.Length + 2) As Byte
                 resp(0) = 5 : resp(1) = CByte(body.Length And 255) : resp(2) = CByte(body.Length >> 8)

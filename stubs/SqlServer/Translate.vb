@@ -332,7 +332,7 @@ Partial Friend Class SqlEngine
     End Function
 
     Private Sub NoteSys(name As String)
-        If name.Equals("sysobjects", StringComparison.OrdinalIgnoreCase) Then needSys = True
+        If name.Equals("sysobjects", StringComparison.OrdinalIgnoreCase) OrElse name.Equals("sysindexes", StringComparison.OrdinalIgnoreCase) Then needSys = True
         If name.Equals("sysdatabases", StringComparison.OrdinalIgnoreCase) OrElse name.Equals("sysprocesses", StringComparison.OrdinalIgnoreCase) Then needMaster = True
     End Sub
 End Class
