@@ -15,6 +15,27 @@ Public Class API
         tagPrint = 9
         tagSearch = 10
         tagHelp = 11
+        ' Other names the edit forms use for the same twelve buttons, each given the value of the
+        ' button whose work its handler does: move, delete, close, close and return to the search
+        ' form (F8), print. tagSelect is an empty case and takes the Help value.
+        tagMoveFirst = tagFirst
+        tagMovePrevious = tagPrevious
+        tagMoveNext = tagNext
+        tagMoveLast = tagLast
+        tagDeleteRecord = tagDelete
+        tagExit = tagClose
+        tagCancel = tagClose
+        tagTreeview = tagSearch
+        tagQuit = tagSearch
+        tagBack = tagSearch
+        tagCalculator = tagSearch
+        tagHire = tagSearch
+        tagNewFromDep = tagSearch
+        tagAdd_ADT = tagSearch
+        tagAdmin = tagSearch
+        tagCloseandSearch = tagSearch
+        tagShowReports = tagPrint
+        tagSelect = tagHelp
     End Enum
     Public Shared UserActions As ActionCollection
     Public Shared ConnectionMode As String = "DATABASE"

@@ -107,7 +107,7 @@ Public Class frm_EditAction
         '
     End Sub
 
-    Private Sub ToolBar1_ButtonClick(ByVal sTag As Fleet_Manage.API.ButtonTag) Handles Toolbar1.ButtonClick
+    Private Sub ToolBar1_ButtonClick(ByVal sTag As API.ButtonTag) Handles Toolbar1.ButtonClick
         Select Case sTag
             Case API.ButtonTag.tagNext
                 Call MoveNext()

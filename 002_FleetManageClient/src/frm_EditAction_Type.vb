@@ -82,7 +82,7 @@ Public Class frm_EditAction_Type
                 ' real ID and the Save reload can find the record.
                 txt_ID.Text = _NewID
                 o.Action_Type_ID = txt_ID.Text
-                Trace("Insert", OLD_o, o)
+                Globals.Trace("Insert", OLD_o, o)
                 ' Grows IDs by one slot, since ReDim takes the upper bound. With 3 IDs the new
                 ' upper bound is 3, the length becomes 4 and the new ID lands at index 3.
                 If IDs Is Nothing Then ReDim IDs(0) Else ReDim Preserve IDs(IDs.Length)
@@ -93,7 +93,7 @@ Public Class frm_EditAction_Type
                 o.Action_Type_Descr = txt_Descr.Text
 
                 Provide_Data.UpdateSqlAction_Type(o)
-                Trace("UpDate", OLD_o, o)
+                Globals.Trace("UpDate", OLD_o, o)
 
             End If
             ChangesMade = True
@@ -183,7 +183,7 @@ Public Class frm_EditAction_Type
             Provide_Data.DeleteSqlAction_Type(CLng(txt_ID.Text))
             Dim o As New Action_Type
             o.Action_Type_ID = txt_ID.Text
-            Trace("Delete", OLD_o, o)
+            Globals.Trace("Delete", OLD_o, o)
             ' ChangesMade tells the caller the stored list changed. The window closes instead of
             ' moving on, and IDs still holds the deleted ID.
             ChangesMade = True

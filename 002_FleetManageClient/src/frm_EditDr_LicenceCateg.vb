@@ -27,7 +27,7 @@ Public Class frm_EditDr_LicenceCateg
             Me.Changed = False
             EnableFields(False)
         Else
-            InitData(Nothing)
+            InitData(CType(Nothing, Objects.Dr_LicenceCateg))
             Me.Changed = False
             EnableFields(True)
         End If
@@ -79,7 +79,7 @@ Public Class frm_EditDr_LicenceCateg
                 ' InitData(CInt(txt_ID.Text)), finds the inserted row.
                 txt_ID.Text = Id
                 o.Dr_LCateg_ID = txt_ID.Text
-                Trace("Insert", OLD_o, o)
+                Globals.Trace("Insert", OLD_o, o)
 
                 ' The new id is appended so navigation reaches it. For example, IDs of length 3
                 ' grows to 4, the id goes to index 3 and CurrentIndex becomes 3.
@@ -95,7 +95,7 @@ Public Class frm_EditDr_LicenceCateg
                 o.Dr_LCateg_ID = txt_ID.Text
                 o.Dr_LCateg_Descr = txt_Descr.Text
                 UpdateSqlDr_LicenceCateg(o)
-                Trace("UpDate", OLD_o, o)
+                Globals.Trace("UpDate", OLD_o, o)
             End If
             ' Once any save or delete succeeds, this stays True; nothing here resets it.
             ChangesMade = True
@@ -176,7 +176,7 @@ Public Class frm_EditDr_LicenceCateg
                 DeleteSqlDr_LicenceCateg(CLng(txt_ID.Text))
                 Dim o As New Objects.Dr_LicenceCateg
                 o.Dr_LCateg_ID = txt_ID.Text
-                Trace("Delete", OLD_o, o)
+                Globals.Trace("Delete", OLD_o, o)
                 ChangesMade = True
                 Me.Close()
             Catch ex As Exception

@@ -55,7 +55,7 @@ Public Class frm_EditExhaustGas_Card
 
         Else
             'Insert all controls here
-            InitData(Nothing)
+            InitData(CType(Nothing, ExhaustGas_Card))
             Changed = False
             EnableFields(True)
         End If
@@ -249,7 +249,7 @@ Public Class frm_EditExhaustGas_Card
 #Region " Delete Record "
     Private Sub NewRecord()
         If Toolbar1.bt_New.Enabled Then
-            InitData(Nothing)
+            InitData(CType(Nothing, ExhaustGas_Card))
             Changed = False
             EnableFields(True)
 

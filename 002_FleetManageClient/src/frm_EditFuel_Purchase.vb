@@ -243,7 +243,7 @@ Public Class frm_EditFuel_Purchase
                 txt_ID.Text = new_id
                 o.F_Purchase_ID = txt_ID.Text
                 'Saving for Trace
-                Trace("Insert", OLD_o, o)
+                Globals.Trace("Insert", OLD_o, o)
 
                 'Save IDs for Navigation Property
                 If IDs Is Nothing Then
@@ -294,7 +294,7 @@ Public Class frm_EditFuel_Purchase
 
                 UpdateSqlFuel_Purchase(o)
                 'Saving for Trace
-                Trace("UpDate", OLD_o, o)
+                Globals.Trace("UpDate", OLD_o, o)
 
             End If
             ChangesMade = True
@@ -385,7 +385,7 @@ Public Class frm_EditFuel_Purchase
             Provide_Data.DeleteSqlFuel_Purchase(CLng(txt_ID.Text))
             Dim o As New Fuel_Purchase
             o.F_Purchase_ID = txt_ID.Text
-            Trace("Delete", OLD_o, o)
+            Globals.Trace("Delete", OLD_o, o)
             ChangesMade = True
             Me.Close()
         Catch ex As Exception

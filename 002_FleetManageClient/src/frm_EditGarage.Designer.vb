@@ -30,13 +30,13 @@ Partial Class frm_EditGarage
         Me.Label9 = New System.Windows.Forms.Label
         Me.txt_tel = New System.Windows.Forms.TextBox
         Me.txt_ID = New System.Windows.Forms.TextBox
-        Me.cmb_Descr = New Fleet_Manage.TorlafenParamTextBox
-        Me.cmb_DOY = New Fleet_Manage.TorlafenSelectTextBox
+        Me.cmb_Descr = New Fleet_Manage.Client.TorlafenParamTextBox
+        Me.cmb_DOY = New Fleet_Manage.Client.TorlafenSelectTextBox
         Me.Label10 = New System.Windows.Forms.Label
         Me.Label11 = New System.Windows.Forms.Label
         Me.txt_Contact = New System.Windows.Forms.TextBox
-        Me.cmb_Addr = New Fleet_Manage.TorlafenSelectAddress_Zip
-        Me.txt_afm = New Fleet_Manage.Torlafen_NumericTextBox
+        Me.cmb_Addr = New Fleet_Manage.Client.TorlafenSelectAddress_Zip
+        Me.txt_afm = New Fleet_Manage.Client.Torlafen_NumericTextBox
         Me.SuspendLayout()
         '
         'ImageList1
@@ -225,13 +225,13 @@ Partial Class frm_EditGarage
         Me.txt_afm.Location = New System.Drawing.Point(132, 292)
         Me.txt_afm.Name = "txt_afm"
         Me.txt_afm.Num_Border_Style = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.txt_afm.Num_Decimal_Points = Fleet_Manage.Torlafen_NumericTextBox.Decimal_Digits.Zero
+        Me.txt_afm.Num_Decimal_Points = Fleet_Manage.Client.Torlafen_NumericTextBox.Decimal_Digits.Zero
         Me.txt_afm.Num_Format_Thousands = False
         Me.txt_afm.Num_Range_Max = 0
         Me.txt_afm.Num_Range_Min = 0
         Me.txt_afm.Num_Size = 0
         Me.txt_afm.Num_Text = ""
-        Me.txt_afm.Num_Type = Fleet_Manage.Torlafen_NumericTextBox.NType.Num_Integer
+        Me.txt_afm.Num_Type = Fleet_Manage.Client.Torlafen_NumericTextBox.NType.Num_Integer
         Me.txt_afm.ReadOnly = False
         Me.txt_afm.Size = New System.Drawing.Size(120, 24)
         Me.txt_afm.TabIndex = 6
@@ -300,11 +300,11 @@ Partial Class frm_EditGarage
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents txt_tel As System.Windows.Forms.TextBox
     Friend WithEvents txt_ID As System.Windows.Forms.TextBox
-    Friend WithEvents cmb_DOY As Fleet_Manage.TorlafenSelectTextBox
+    Friend WithEvents cmb_DOY As Fleet_Manage.Client.TorlafenSelectTextBox
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents txt_Contact As System.Windows.Forms.TextBox
-    Friend WithEvents cmb_Addr As Fleet_Manage.TorlafenSelectAddress_Zip
-    Friend WithEvents txt_afm As Fleet_Manage.Torlafen_NumericTextBox
-    Friend WithEvents cmb_Descr As Fleet_Manage.TorlafenParamTextBox
+    Friend WithEvents cmb_Addr As Fleet_Manage.Client.TorlafenSelectAddress_Zip
+    Friend WithEvents txt_afm As Fleet_Manage.Client.Torlafen_NumericTextBox
+    Friend WithEvents cmb_Descr As Fleet_Manage.Client.TorlafenParamTextBox
 End Class

@@ -147,7 +147,7 @@ Public Class frm_EditGarage
                 txt_ID.Text = lKey
                 o.Gar_ID = txt_ID.Text
 
-                Trace("Insert", Me.OLD_o, o)
+                Globals.Trace("Insert", Me.OLD_o, o)
 
                 ' Grows IDs by one. VB's ReDim takes the upper bound, so a length of 3 becomes
                 ' ReDim Preserve IDs(3), which gives 4 slots with the new key at index 3.
@@ -173,7 +173,7 @@ Public Class frm_EditGarage
                 o.Gar_ContactName = txt_Contact.Text
 
                 UpdateSqlGarage(o)
-                Trace("UpDate", Me.OLD_o, o)
+                Globals.Trace("UpDate", Me.OLD_o, o)
             End If
 
             Me.ChangesMade = True
@@ -263,7 +263,7 @@ Public Class frm_EditGarage
             DeleteSqlGarage(txt_ID.Text)
             Dim o As New Garage
             o.Gar_ID = txt_ID.Text
-            Trace("Delete", Me.OLD_o, o)
+            Globals.Trace("Delete", Me.OLD_o, o)
             Me.ChangesMade = True
             Me.Close()
         Catch ex As Exception

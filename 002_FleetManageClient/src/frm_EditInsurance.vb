@@ -26,7 +26,7 @@ Public Class frm_EditInsurance
                 Changed = False
                 EnableFields(False)
         Else
-            InitData(Nothing)
+            InitData(CType(Nothing, Objects.Insurance))
             Changed = False
         EnableFields(True)
         End If

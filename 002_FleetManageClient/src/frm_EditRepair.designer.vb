@@ -18,10 +18,10 @@ Partial Class frm_EditRepair
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Friend WithEvents cmb_Vehicle As Fleet_Manage.TorlafenSelectTextBoxVehicle
+    Friend WithEvents cmb_Vehicle As Fleet_Manage.Client.TorlafenSelectTextBoxVehicle
 	Friend WithEvents Label2 As System.Windows.Forms.Label
 	Friend WithEvents Label1 As System.Windows.Forms.Label
-	Friend WithEvents cmb_Garage As Fleet_Manage.TorlafenSelectTextBox
+	Friend WithEvents cmb_Garage As Fleet_Manage.Client.TorlafenSelectTextBox
 	Friend WithEvents dt_Date As Janus.Windows.CalendarCombo.CalendarCombo
 	Friend WithEvents Label5 As System.Windows.Forms.Label
 	Friend WithEvents Label3 As System.Windows.Forms.Label
@@ -40,19 +40,19 @@ Partial Class frm_EditRepair
 	Friend WithEvents txt_Amount_Work As Janus.Windows.GridEX.EditControls.NumericEditBox
 	Friend WithEvents txt_Amount As Janus.Windows.GridEX.EditControls.NumericEditBox
 	Friend WithEvents Label13 As System.Windows.Forms.Label
-	Friend WithEvents txt_R_AA As Fleet_Manage.Torlafen_NumericTextBox
+	Friend WithEvents txt_R_AA As Fleet_Manage.Client.Torlafen_NumericTextBox
 	Friend WithEvents txt_R_Group As System.Windows.Forms.TextBox
 	Friend WithEvents txt_R_KA As System.Windows.Forms.TextBox
 	Friend WithEvents Label10 As System.Windows.Forms.Label
 	Friend WithEvents Label11 As System.Windows.Forms.Label
 	Friend WithEvents ubt_Add_RepairsText As Janus.Windows.EditControls.UIButton
-	Friend WithEvents txt_Num_Repair_Km As Fleet_Manage.Torlafen_NumericTextBox
+	Friend WithEvents txt_Num_Repair_Km As Fleet_Manage.Client.Torlafen_NumericTextBox
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frm_EditRepair))
         Dim GridEXLayout1 As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout
-        Me.cmb_Vehicle = New Fleet_Manage.TorlafenSelectTextBoxVehicle
+        Me.cmb_Vehicle = New Fleet_Manage.Client.TorlafenSelectTextBoxVehicle
         Me.Label2 = New System.Windows.Forms.Label
-        Me.cmb_Garage = New Fleet_Manage.TorlafenSelectTextBox
+        Me.cmb_Garage = New Fleet_Manage.Client.TorlafenSelectTextBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.dt_Date = New Janus.Windows.CalendarCombo.CalendarCombo
         Me.Label5 = New System.Windows.Forms.Label
@@ -72,12 +72,12 @@ Partial Class frm_EditRepair
         Me.txt_Amount_Work = New Janus.Windows.GridEX.EditControls.NumericEditBox
         Me.txt_Amount = New Janus.Windows.GridEX.EditControls.NumericEditBox
         Me.Label13 = New System.Windows.Forms.Label
-        Me.txt_R_AA = New Fleet_Manage.Torlafen_NumericTextBox
+        Me.txt_R_AA = New Fleet_Manage.Client.Torlafen_NumericTextBox
         Me.txt_R_Group = New System.Windows.Forms.TextBox
         Me.txt_R_KA = New System.Windows.Forms.TextBox
         Me.Label10 = New System.Windows.Forms.Label
         Me.Label11 = New System.Windows.Forms.Label
-        Me.txt_Num_Repair_Km = New Fleet_Manage.Torlafen_NumericTextBox
+        Me.txt_Num_Repair_Km = New Fleet_Manage.Client.Torlafen_NumericTextBox
         Me.ubt_Add_RepairsText = New Janus.Windows.EditControls.UIButton
         Me.GroupBox1.SuspendLayout()
         CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -345,13 +345,13 @@ Partial Class frm_EditRepair
         Me.txt_R_AA.Location = New System.Drawing.Point(100, 44)
         Me.txt_R_AA.Name = "txt_R_AA"
         Me.txt_R_AA.Num_Border_Style = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.txt_R_AA.Num_Decimal_Points = Fleet_Manage.Torlafen_NumericTextBox.Decimal_Digits.Zero
+        Me.txt_R_AA.Num_Decimal_Points = Fleet_Manage.Client.Torlafen_NumericTextBox.Decimal_Digits.Zero
         Me.txt_R_AA.Num_Format_Thousands = False
         Me.txt_R_AA.Num_Range_Max = 0
         Me.txt_R_AA.Num_Range_Min = 0
         Me.txt_R_AA.Num_Size = 0
         Me.txt_R_AA.Num_Text = ""
-        Me.txt_R_AA.Num_Type = Fleet_Manage.Torlafen_NumericTextBox.NType.Num_Integer
+        Me.txt_R_AA.Num_Type = Fleet_Manage.Client.Torlafen_NumericTextBox.NType.Num_Integer
         Me.txt_R_AA.ReadOnly = False
         Me.txt_R_AA.Size = New System.Drawing.Size(76, 24)
         Me.txt_R_AA.TabIndex = 0
@@ -393,13 +393,13 @@ Partial Class frm_EditRepair
         Me.txt_Num_Repair_Km.Location = New System.Drawing.Point(100, 140)
         Me.txt_Num_Repair_Km.Name = "txt_Num_Repair_Km"
         Me.txt_Num_Repair_Km.Num_Border_Style = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.txt_Num_Repair_Km.Num_Decimal_Points = Fleet_Manage.Torlafen_NumericTextBox.Decimal_Digits.Zero
+        Me.txt_Num_Repair_Km.Num_Decimal_Points = Fleet_Manage.Client.Torlafen_NumericTextBox.Decimal_Digits.Zero
         Me.txt_Num_Repair_Km.Num_Format_Thousands = True
         Me.txt_Num_Repair_Km.Num_Range_Max = 0
         Me.txt_Num_Repair_Km.Num_Range_Min = 0
         Me.txt_Num_Repair_Km.Num_Size = 0
         Me.txt_Num_Repair_Km.Num_Text = ""
-        Me.txt_Num_Repair_Km.Num_Type = Fleet_Manage.Torlafen_NumericTextBox.NType.Num_Integer
+        Me.txt_Num_Repair_Km.Num_Type = Fleet_Manage.Client.Torlafen_NumericTextBox.NType.Num_Integer
         Me.txt_Num_Repair_Km.ReadOnly = False
         Me.txt_Num_Repair_Km.Size = New System.Drawing.Size(120, 24)
         Me.txt_Num_Repair_Km.TabIndex = 5

@@ -507,8 +507,8 @@ Public Class frm_EditRepair
 		' against it.
 		OLD_RootTable = GridEX1.RootTable.Columns
 
-		If Dir(Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl") <> "" Then
-			Dim reader As System.IO.Stream = System.IO.File.OpenRead(Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
+		If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl") <> "" Then
+			Dim reader As System.IO.Stream = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
 			GridEX1.LoadLayoutFile(reader)
 			reader.Close()
 			' If a saved layout hides the first column but still lists it in the field chooser,
@@ -537,15 +537,15 @@ Public Class frm_EditRepair
 					End If
 				Next
 				If Changed Then
-					System.IO.File.Delete(Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
+					System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
 				Else
-					Dim fs As System.IO.Stream = System.IO.File.Create(Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
+					Dim fs As System.IO.Stream = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
 					GridEX1.SaveLayoutFile(fs)
 					fs.Flush()
 					fs.Close()
 				End If
 			Else
-				System.IO.File.Delete(Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
+				System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
 			End If
 
 		Catch ex As Exception

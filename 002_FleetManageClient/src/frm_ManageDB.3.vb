@@ -85,7 +85,7 @@ Partial Public Class frm_ManageDB
         Try
             ' The update file in the startup folder gates both upgrade and rebuild. Without it,
             ' both buttons are disabled.
-            If System.IO.File.Exists(Application.StartupPath & "\Update.lfw") Then
+            If System.IO.File.Exists(System.Windows.Forms.Application.StartupPath & "\Update.lfw") Then
                 txt_User_Update.Text = Globals.UserName
 
                 Con_.ConnectionString = Globals.Update_ConString
@@ -283,7 +283,7 @@ Partial Public Class frm_ManageDB
 
                     Me.Cursor = Cursors.Default
                     Label7.Text = "Αναβάθμιση..."
-                    Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
                 End If
             End If
         Catch ex As Exception
@@ -472,8 +472,8 @@ Partial Public Class frm_ManageDB
 
         ' Exit closes the forms and returns, so the next line still runs and starts a fresh
         ' process that reads the new config.
-        Application.Exit()
-        System.Diagnostics.Process.Start(Application.StartupPath & "\" & IO.Path.GetFileName(Reflection.Assembly.GetExecutingAssembly().Location))
+        System.Windows.Forms.Application.Exit()
+        System.Diagnostics.Process.Start(IO.Path.Combine(System.Windows.Forms.Application.StartupPath, IO.Path.GetFileName(Reflection.Assembly.GetExecutingAssembly().Location)))
 
     End Sub
 

@@ -328,7 +328,7 @@ Partial Public Class frm_ManageDB
                 e.Cancel = True
                 Exit Sub
             End If
-            Application.Exit()
+            System.Windows.Forms.Application.Exit()
         End If
         ' A Retry dialog result keeps the form open.
         If DialogResult = Windows.Forms.DialogResult.Retry Then

@@ -21,7 +21,7 @@ Partial Public Class frm_SearchApplications
         ShowData()
         ' The delete entry is added only with this privilege; otherwise the grid's context menu
         ' stays empty.
-        If HasAction(Privileges.Manage_Application_Lists) = True Then
+        If HasAction(Actions.Manage_Application_Lists) = True Then
             mnu_Delete.MenuItems.Add("Διαγραφή εγγραφών", New System.EventHandler(AddressOf Mass_Del))
         End If
         Me.TabControl1.SelectedIndex = 1

@@ -28,9 +28,9 @@ Public Class frm_SearchDriver
         OLD_No_GrideExColumns = GridEX1.Tables(0).Columns.Count
         OLD_RootTable = GridEX1.RootTable.Columns
         'Φορτωση layout 
-        If Dir(Application.StartupPath & "\1032\" & UserName & "_Driver.gxl") <> "" Then
+        If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Driver.gxl") <> "" Then
             Dim from As System.IO.Stream
-            from = System.IO.File.OpenRead(Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
+            from = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
             GridEX1.LoadLayoutFile(from)
             from.Close()
             ' The loop runs only when column 0 is hidden but still listed in the field chooser. It
@@ -281,16 +281,16 @@ Public Class frm_SearchDriver
                     End If
                 Next
                 If OK Then
-                    System.IO.File.Delete(Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
+                    System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
                 Else
                     Dim strm As System.IO.Stream
-                    strm = System.IO.File.Create(Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
+                    strm = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
                     GridEX1.SaveLayoutFile(strm)
                     strm.Flush()
                     strm.Close()
                 End If
             Else
-                System.IO.File.Delete(Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
+                System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
             End If
         Catch ex As Exception
         End Try

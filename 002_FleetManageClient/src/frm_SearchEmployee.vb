@@ -24,10 +24,10 @@ Public Class frm_SearchEmployee
 
         ' There is one layout file per user. When it is absent, the designer layout stays as it
         ' is.
-        If Dir(Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl") = "" Then
+        If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl") = "" Then
 
         Else
-            Dim FS As IO.Stream = IO.File.OpenRead(Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
+            Dim FS As IO.Stream = IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
             GridEX1.LoadLayoutFile(FS)
             FS.Close()
 
@@ -273,16 +273,16 @@ Public Class frm_SearchEmployee
                 Next
 
                 If Diff = True Then
-                    IO.File.Delete(Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
+                    IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
                 Else
 
-                    Dim strm As IO.Stream = IO.File.Create(Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
+                    Dim strm As IO.Stream = IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
                     GridEX1.SaveLayoutFile(strm)
                     strm.Flush()
                     strm.Close()
                 End If
             Else
-                IO.File.Delete(Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
+                IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
             End If
         Catch ex As Exception
 

@@ -18,8 +18,8 @@ Public Class frm_SearchExhaustGas_Card
         Dim Columns As Integer
         ' Each user has their own layout file, named after the user, in the "1032" folder under
         ' the startup path.
-        If Dir(Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl") <> "" Then
-            Dim s As Stream = File.OpenRead(Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
+        If Dir(System.Windows.Forms.Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl") <> "" Then
+            Dim s As Stream = File.OpenRead(System.Windows.Forms.Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
             GridEX1.LoadLayoutFile(s)
             s.Close()
 
@@ -345,13 +345,13 @@ Public Class frm_SearchExhaustGas_Card
 
                 If Changes Then
 
-                    File.Delete(Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
+                    File.Delete(System.Windows.Forms.Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
 
                 Else
 
                     Dim xstream As System.IO.Stream
                     ' File.Create overwrites any existing layout file.
-                    xstream = System.IO.File.Create(Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
+                    xstream = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
                     GridEX1.SaveLayoutFile(xstream)
                     xstream.Flush()
                     xstream.Close()
@@ -359,7 +359,7 @@ Public Class frm_SearchExhaustGas_Card
                 End If
 
             Else
-                File.Delete(Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
+                File.Delete(System.Windows.Forms.Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
             End If
         Catch ex As Exception
 

@@ -26,9 +26,9 @@ Public Class frm_SearchF_Action
 
         '/// v.2.0.0.0: Checks to see if a layout file is present for the resp. form.
         '/// -- If there is a layout file, it's loaded as normal.
-        If Dir$(Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl") <> "" Then
+        If Dir$(System.Windows.Forms.Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl") <> "" Then
             Dim objStream1 As System.IO.Stream
-            objStream1 = System.IO.File.OpenRead(Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
+            objStream1 = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
             Me.GridEX1.LoadLayoutFile(objStream1)
             objStream1.Close()
             ' Only when column 0 is hidden yet listed in the field chooser is every hidden column
@@ -415,16 +415,16 @@ Public Class frm_SearchF_Action
                 Next c
 
                 If test2 = True Then
-                    System.IO.File.Delete(Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
+                    System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
                 Else
                     Dim objStream As System.IO.Stream
-                    objStream = System.IO.File.Create(Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
+                    objStream = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
                     Me.GridEX1.SaveLayoutFile(objStream)
                     objStream.Flush()
                     objStream.Close()
                 End If
             Else
-                System.IO.File.Delete(Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
+                System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
             End If
 
         Catch ex As Exception

@@ -41,9 +41,9 @@ Public Class frm_SearchFuel_Purchase
 
         ' Each user has a separate layout file. Dir returns an empty string when the file is
         ' missing, and then the design-time layout is kept.
-        If Not Dir(Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl") = "" Then
+        If Not Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl") = "" Then
 
-            MyFilestream = System.IO.File.OpenRead(Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
+            MyFilestream = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
             GridEX1.LoadLayoutFile(MyFilestream)
             MyFilestream.Close()
 
@@ -454,11 +454,11 @@ Public Class frm_SearchFuel_Purchase
                 Next
 
                 If dummie Then
-                    System.IO.File.Delete(Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
+                    System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
                 Else
                     Dim MyFilestream As System.IO.Stream
 
-                    MyFilestream = System.IO.File.Create(Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
+                    MyFilestream = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
                     GridEX1.SaveLayoutFile(MyFilestream)
 
                     MyFilestream.Flush()
@@ -466,7 +466,7 @@ Public Class frm_SearchFuel_Purchase
                 End If
 
             Else
-                System.IO.File.Delete(Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
+                System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
             End If
 
         Catch dum As Exception

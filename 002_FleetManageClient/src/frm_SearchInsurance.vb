@@ -27,9 +27,9 @@ Public Class frm_SearchInsurance
 
         ' The layout file is per user: StartupPath\1032\<UserName>_Insurance.gxl. Without the file
         ' the designer layout stays.
-        If Dir(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl") <> "" Then
+        If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl") <> "" Then
             Dim objStream As Stream
-            objStream = File.OpenRead(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
+            objStream = File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
             Me.GridEX1.LoadLayoutFile(objStream)
             objStream.Close()
 
@@ -377,16 +377,16 @@ Public Class frm_SearchInsurance
                 Next
 
                 If Save_File = True Then
-                    System.IO.File.Delete(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
+                    System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
                 Else
                     Dim objStream As Stream
-                    objStream = System.IO.File.Create(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
+                    objStream = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
                     Me.GridEX1.SaveLayoutFile(objStream)
                     objStream.Flush()
                     objStream.Close()
                 End If
             Else
-                System.IO.File.Delete(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
+                System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
             End If
 
 

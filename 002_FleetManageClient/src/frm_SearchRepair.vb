@@ -30,10 +30,10 @@ Public Class frm_SearchRepair
 
         ' The grid layout is stored per user in the 1032 folder under the startup path. It is
         ' loaded only when that file exists; otherwise the designer layout stays.
-        If Dir(Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl", FileAttribute.Normal) <> "" Then
+        If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl", FileAttribute.Normal) <> "" Then
             Dim FS As System.IO.Stream
 
-            FS = System.IO.File.OpenRead(Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
+            FS = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
             GridEX1.LoadLayoutFile(FS)
             FS.Close()
 
@@ -366,18 +366,18 @@ Public Class frm_SearchRepair
                 Next
 
                 If Form_Layout_Off Then
-                    System.IO.File.Delete(Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
+                    System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
                 Else
 
                     ' ΑΠΟΘΗΚΕΥΣΗ ΤΩΝ ΡΥΘΜΙΣΕΩΝ
-                    FS = System.IO.File.Create(Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
+                    FS = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
                     GridEX1.SaveLayoutFile(FS)
                     FS.Flush()
                     FS.Close()
                 End If
 
             Else 'Διαφορετικό πλήθος στηλών - Διέγραψε τις ρυθμίσεις 
-                System.IO.File.Delete(Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
+                System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
             End If
         Catch ex As Exception
         End Try

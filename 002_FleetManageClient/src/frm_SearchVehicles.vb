@@ -28,9 +28,9 @@ Public Class frm_SearchVehicles
         OLD_No_GrideExColumns = GridEX1.Tables(0).Columns.Count
         OLD_RootTable = GridEX1.RootTable.Columns
         ' Restore Show/Hide Columns 
-        If Dir(Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl") <> "" Then
+        If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl") <> "" Then
             Dim str As IO.Stream
-            str = File.OpenRead(Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
+            str = File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
             GridEX1.LoadLayoutFile(str)
             str.Close()
             '
@@ -89,7 +89,7 @@ Public Class frm_SearchVehicles
     Private Sub Read_Actions()
 
         ' Hiding a column is always offered. Bulk delete is added only with the Delete action.
-        If API.HasAction(ActionId.Delete) Then
+        If API.HasAction(Actions.Delete) Then
             Me.mnu_Delete.MenuItems.Add("Απόκρυψη Στήλης", New EventHandler(AddressOf Hide_Column))
             Me.mnu_Delete.MenuItems.Add("-")
             Me.mnu_Delete.MenuItems.Add("Διαγραφή εγγραφών", New EventHandler(AddressOf Mass_Del))
@@ -97,13 +97,13 @@ Public Class frm_SearchVehicles
             Me.mnu_Delete.MenuItems.Add("Απόκρυψη Στήλης", New EventHandler(AddressOf Hide_Column))
         End If
         ' ToolBarButton1 carries the NEW tag and ToolBarButton2 the EDIT tag.
-        If API.HasAction(ActionId.Add) Then
+        If API.HasAction(Actions.Add) Then
             ToolBarButton1.Enabled = True
         Else
             ToolBarButton1.Enabled = False
         End If
 
-        If API.HasAction(ActionId.Edit) Then
+        If API.HasAction(Actions.Edit) Then
             ToolBarButton2.Enabled = True
         Else
             ToolBarButton2.Enabled = False
@@ -288,16 +288,16 @@ Public Class frm_SearchVehicles
                     If Not Me.GridEX1.RootTable.Columns(i).DataMember = OLD_RootTable.Item(i).DataMember Then Changes = True
                 Next
                 If Changes Then
-                    System.IO.File.Delete(Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
+                    System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
                 Else
                     Dim str As IO.Stream
-                    str = File.Create(Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
+                    str = File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
                     Me.GridEX1.SaveLayoutFile(str)
                     str.Flush()
                     str.Close()
                 End If
             Else
-                System.IO.File.Delete(Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
+                System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
             End If
         Catch ex As Exception
 

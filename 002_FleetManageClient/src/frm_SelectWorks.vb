@@ -44,9 +44,9 @@ Public Class frm_SelectWorks
 
         ' Each user has a layout file under StartupPath\1032. Dir returns "" when it is missing,
         ' and the designer layout then stays.
-        If Dir(Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl") <> "" Then
+        If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl") <> "" Then
             Dim GridEXLayoutFile As System.IO.Stream
-            GridEXLayoutFile = System.IO.File.OpenRead(Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
+            GridEXLayoutFile = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
             GridEX2.LoadLayoutFile(GridEXLayoutFile)
             GridEXLayoutFile.Close()
             ' When the first column is hidden and offered in the field chooser, every hidden
@@ -210,16 +210,16 @@ Public Class frm_SelectWorks
                     End If
                 Next
                 If is_changed = True Then
-                    System.IO.File.Delete(Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
+                    System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
                 Else
                     Dim GridEXLayoutFile As System.IO.Stream
-                    GridEXLayoutFile = System.IO.File.Create(Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
+                    GridEXLayoutFile = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
                     GridEX2.SaveLayoutFile(GridEXLayoutFile)
                     GridEXLayoutFile.Flush()
                     GridEXLayoutFile.Close()
                 End If
             Else
-                System.IO.File.Delete(Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
+                System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
             End If
         Catch ex As Exception
         End Try
