@@ -491,7 +491,7 @@ ALTER TABLE Repair_Works ADD CONSTRAINT Repair_Works_FK_Works FOREIGN KEY (Work_
 
 -- Rows the program assumes
 
-INSERT INTO Torlafen_App (AppID, AppName, AppText, AppVer, AppDate, IsActive) VALUES (71, 'Διαχείριση Στόλου Οχημάτων', 'Διαχείριση Στόλου Οχημάτων', '1.0', '2008-01-01', 1)
+INSERT INTO Torlafen_App (AppID, AppName, AppText, AppVer, AppDate, IsActive) VALUES (71, 'ΓΡΑΦΕΙΟ ΚΙΝΗΣΗΣ ΟΧΗΜΑΤΩΝ', 'Διαχείριση Στόλου Οχημάτων', '1.0', '2008-01-01', 1)
 
 INSERT INTO Torlafen_Action (ActionID, ActionDescr, AppID, ActionDateIn) VALUES (0, 'Διαγραφή εγγραφών', 71, '2008-01-01')
 INSERT INTO Torlafen_Action (ActionID, ActionDescr, AppID, ActionDateIn) VALUES (5, 'Νέα εγγραφή', 71, '2008-01-01')
@@ -512,6 +512,14 @@ INSERT INTO Torlafen_UserRole (UserID, RoleID) VALUES (1, 1)
 
 INSERT INTO Torlafen_DefaultValues (AppID, DefValueName, DefValue) VALUES (71, 'Oik_ConString', '')
 INSERT INTO Torlafen_DefaultValues (AppID, DefValueName, DefValue) VALUES (71, 'Oik_Connected', '0')
+
+-- The municipalities (OTA) the settings pick from (frm_LookUpOta), with their districts
+INSERT INTO Nomos (NomosDescr) VALUES ('ΑΤΤΙΚΗΣ')
+INSERT INTO Nomarxia (NomarxDescr, NomosID) VALUES ('ΑΘΗΝΩΝ', 1)
+INSERT INTO Torlafen_Ota (IsDimos, OtaDescr, NomosID, NomarxID, OtaPopul, IsSpecialLix, Kod_Eklog) VALUES (1, 'ΑΘΗΝΑΙΩΝ', 1, 1, 745514, 0, '0101')
+INSERT INTO Torlafen_Ota (IsDimos, OtaDescr, NomosID, NomarxID, OtaPopul, IsSpecialLix, Kod_Eklog) VALUES (1, 'ΖΩΓΡΑΦΟΥ', 1, 1, 76115, 0, '0102')
+INSERT INTO Torlafen_DD (OtaID, DDDescr, DDXaraktir, DDPopul, DDIsEdra, DDIsDimos) VALUES (1, 'ΑΘΗΝΑΙΩΝ', 'Δ', 745514, 1, 1)
+INSERT INTO Torlafen_DD (OtaID, DDDescr, DDXaraktir, DDPopul, DDIsEdra, DDIsDimos) VALUES (2, 'ΖΩΓΡΑΦΟΥ', 'Δ', 76115, 1, 1)
 
 INSERT INTO Torlafen_Ota_Params (OTA_IsDimos, OTA_Text, OTA_Name, OTA_Name_Gen, OTA_Nomarxia, OTA_Perifereia, OTA_DD_ID, OTA_ID, Place, Days_B_Expiration, Def_GazSt_ID, Icon_Dimou, Do_T) VALUES (1, 'ΔΗΜΟΣ', '', '', '', '', NULL, NULL, '', '', NULL, '', 0)
 

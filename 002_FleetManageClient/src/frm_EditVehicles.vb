@@ -93,6 +93,7 @@ Public Class frm_EditVehicles
             ' is filled.
             EnableFields(False)
         Else
+            Read_Actions()
             Call NewRecord()
         End If
 

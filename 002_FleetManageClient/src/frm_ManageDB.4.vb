@@ -278,19 +278,19 @@ Partial Public Class frm_ManageDB
     End Sub
 #End Region
 
-    Private Sub UiButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub UiButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiButton2.Click
         Close()
     End Sub
 
-    Private Sub UiButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub UiButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiButton1.Click
         Close()
     End Sub
 
-    Private Sub UiButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub UiButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiButton3.Click
         Close()
     End Sub
 
-    Private Sub ubt_Update_Report_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_Update_Report_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Update_Report.Click
         Dim ffrm As New frm_Update_Report
         ffrm.ShowDialog()
         Refresh()
@@ -336,11 +336,11 @@ Partial Public Class frm_ManageDB
         End If
     End Sub
 
-    Private Sub ubt_Dim_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_Dim_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Dim_Close.Click
         Close()
     End Sub
 
-    Private Sub ubt_Dim_CheckConn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_Dim_CheckConn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Dim_CheckConn.Click
         Dim cs As String = ""
         If txt_Oik_Base.Text = "" AndAlso txt_Oik_Server.Text = "" Then
             lbl_Status_Oik.Text = "Αδύνατη σύνδεση με βάση Οικονομικής."
@@ -420,7 +420,7 @@ Partial Public Class frm_ManageDB
         End Try
     End Function
 
-    Private Sub ubt_DimConn_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_DimConn_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_DimConn_Save.Click
         Dim DefVal As New DefaultValue
         Dim cs As String = ""
         ' When both server and database are empty, an empty string is saved and the link is

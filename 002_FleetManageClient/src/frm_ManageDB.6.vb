@@ -8,7 +8,7 @@ Partial Public Class frm_ManageDB
 #Region " ------------------------------ Decalarations --------------------------- "
 #End Region
     'ΔΗΜΙΟΥΡΓΕΙΑ ΜΕΡΙΚΩΝ ΠΙΝΑΚΩΝ ΤΩΡΑ ΣΤΙΣ ΡΥΘΜΙΣΕΙΣ > ΔΙΑΧΕΙΡΗΣΗ ΒΑΣΗΣ
-    Private Sub ubt_Create_Pro_Timol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_Create_Pro_Timol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Create_Pro_Timol.Click
 
         ' Turns on the pro-forma module. It rebuilds the module's three tables, creates
         ' uvw_Pro_Timol, adds the report rows that are not there yet, then enables two menu
@@ -383,7 +383,7 @@ Partial Public Class frm_ManageDB
 
     End Sub
     'BACK UP ΚΑΙ RESTORE BACK UP
-    Private Sub ubt_Exec_BackUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_Exec_BackUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Exec_BackUp.Click
 
         ' Backup handler: starts BackUp_DB on a worker thread. With no save path the user must
         ' confirm first; answering No returns before any control is disabled.
@@ -431,14 +431,14 @@ Partial Public Class frm_ManageDB
     ''' <summary>
     ''' The button is disabled while a backup or restore runs, by the handlers in this form.
     ''' </summary>
-    Private Sub ubt_Exec_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_Exec_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Exec_Close.Click
         Me.Close()
     End Sub
     ''' <summary>
     ''' Picks the .bak file for restore; only .bak files are listed. Cancelling leaves Bak_Path,
     ''' the text box and the restore button as they were.
     ''' </summary>
-    Private Sub ubt_Bak_Path_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_Bak_Path_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Bak_Path.Click
         Dim OpenFileDialog_Bak_Path As OpenFileDialog = New OpenFileDialog
 
 
@@ -457,7 +457,7 @@ Partial Public Class frm_ManageDB
     ''' Restore handler: starts Restore_DB on a worker thread after the user answers Yes to the
     ''' warning. An empty path returns without any message.
     ''' </summary>
-    Private Sub ubt_Exec_Restore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_Exec_Restore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Exec_Restore.Click
 
         If txt_Bak_Path.Text = "" Then
             Exit Sub

@@ -318,7 +318,7 @@ Partial Public Class frm_ManageDB
         ubt_Exec_SaveTo.Enabled = Button_Enabled
     End Sub
 
-    Private Sub ubt_Exec_SaveTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_Exec_SaveTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Exec_SaveTo.Click
 
         Dim mShowDialog As New FolderBrowserDialog
 
@@ -354,7 +354,7 @@ Partial Public Class frm_ManageDB
 
     End Sub
 
-    Private Sub ubt_Refresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_Refresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Refresh.Click
 
         Dim DtSQLServers As DataTable
         Dim i As Integer
@@ -386,7 +386,7 @@ Partial Public Class frm_ManageDB
 
     End Sub
 
-    Private Sub ubt_ServerConnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ubt_ServerConnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_ServerConnect.Click
 
         Dim i As Integer
 
@@ -472,7 +472,7 @@ Partial Public Class frm_ManageDB
         End If
     End Sub
 
-    Private Sub rdbServerAuthentication_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rdbServerAuthentication_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdbServerAuthentication.CheckedChanged
 
         If rdbServerAuthentication.Checked Then
             txt_UserName.Enabled = True
@@ -481,7 +481,7 @@ Partial Public Class frm_ManageDB
 
     End Sub
 
-    Private Sub rdbWindowsAuthentication_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rdbWindowsAuthentication_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdbWindowsAuthentication.CheckedChanged
 
         If rdbWindowsAuthentication.Checked Then
             txt_UserName.Enabled = False

@@ -546,7 +546,8 @@ Namespace Janus.Windows.GridEX
         End Sub
 
         Private Sub Grid_SelectionChanged(sender As Object, e As EventArgs)
-            If _loading Then Return
+            ' The inner grid clears its selection while it is disposed: no selection change then.
+            If _loading OrElse Disposing OrElse IsDisposed Then Return
             If _view <> View.TableView Then ShowCard()
             RaiseEvent SelectionChanged(Me, EventArgs.Empty)
         End Sub

@@ -169,6 +169,7 @@ Partial Friend Class SqlEngine
     End Sub
 
     Private Function Cond(t As List(Of Tok)) As Boolean
+        BeginStmt()
         Dim v = Eval("CASE WHEN " & Prep(t, 0, t.Count) & " THEN 1 ELSE 0 END")
         Return CLng(v) = 1
     End Function

@@ -35,7 +35,20 @@ Public Class DbFixture
         Globals.SetConString(MainConString)
         Globals.Oik_ConString = ConString(OikDb)
         Globals.Update_ConString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & RepoFile("002_FleetManageClient/src/Update.lfw")
+        ' As the program starts: no key file, so the tests run in demo mode.
+        Fleet_Manage.Client.Start.Check_Licence()
+        If Not Globals.Mode_Demo Then Throw New InvalidOperationException("The tests must run without a licence key.")
     End Sub
+
+    ''' <summary>
+    ''' A new main database made from FleetManage.sql, for tests that add through the forms more
+    ''' rows than demo mode lets one database hold.
+    ''' </summary>
+    Public Function FreshConString() As String
+        Dim db As String = MainDb & "_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        SqlServerStandIn.TdsServer.CreateDatabase(DataFolder, db, RepoFile("002_FleetManageClient/src/FleetManage.sql"))
+        Return ConString(db)
+    End Function
 
     Public Function ConString(ByVal db As String) As String
         Return "Persist Security Info=False;Server=127.0.0.1," & Port & ";Database=" & db & ";User ID=sa;Password=sa"
@@ -131,7 +144,7 @@ Public MustInherit Class DbTest
 
     ''' <summary>The first value of a query on the main database.</summary>
     Protected Function Scalar(ByVal sql As String) As Object
-        Using cn As New SqlConnection(Fx.MainConString)
+        Using cn As New SqlConnection(Globals.ConString)
             cn.Open()
             Using cmd As New SqlCommand(sql, cn)
                 Return cmd.ExecuteScalar()
@@ -140,7 +153,7 @@ Public MustInherit Class DbTest
     End Function
 
     Protected Sub Exec(ByVal sql As String)
-        DbFixture.Exec(Fx.MainConString, sql)
+        DbFixture.Exec(Globals.ConString, sql)
     End Sub
 
     ''' <summary>The item of a loaded collection whose key property has the given value, or Nothing.</summary>
