@@ -840,7 +840,7 @@ Partial Public Class frm_EditF_Action
         Me.Toolbar1.bt_Print.Visible = True
     End Sub
 
-    Private Sub cmb_Driver_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmb_Driver_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmb_Driver.Leave
         Dim vStartDate As String = ""
         Dim vEndDate As String = ""
 
@@ -858,7 +858,7 @@ Partial Public Class frm_EditF_Action
             End If
         End If
     End Sub
-    Private Sub cmb_Vehicle_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmb_Vehicle_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmb_Vehicle.Leave
         Dim vStartDate As String
         Dim vEndDate As String
         Dim d As Driver
