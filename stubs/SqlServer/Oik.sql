@@ -91,7 +91,7 @@ INSERT INTO OikPoli (OikPoliID, OikPoliDescr) VALUES (2, 'ΤΥΡΝΑΒΟΣ')
 
 INSERT INTO OikProm (OikPromID, OikPromEponymia, OikPromEponymo, OikPromOnoma, OikPromAddress, OikPromZip, OikPromTel, OikPromAFM, OikDoyID, OikPoliID) VALUES (1, 'ΠΕΤΡΕΛΑΙΑ ΘΕΣΣΑΛΙΑΣ Α.Ε.', '', '', 'Λεωφ. Φαρσάλων 120', '41335', '2410555111', '094012345', 1, 1)
 INSERT INTO OikProm (OikPromID, OikPromEponymia, OikPromEponymo, OikPromOnoma, OikPromAddress, OikPromZip, OikPromTel, OikPromAFM, OikDoyID, OikPoliID) VALUES (2, 'ΠΑΠΑΔΟΠΟΥΛΟΣ ΙΩΑΝΝΗΣ', 'ΠΑΠΑΔΟΠΟΥΛΟΣ', 'ΙΩΑΝΝΗΣ', 'Κύπρου 14', '40100', '2492022222', '045678901', 2, 2)
-INSERT INTO OikProm (OikPromID, OikPromEponymia, OikPromEponymo, OikPromOnoma, OikPromAddress, OikPromZip, OikPromTel, OikPromAFM, OikDoyID, OikPoliID) VALUES (3, 'ΣΥΝΕΡΓΕΙΟ ΚΑΡΑΛΗ Ο.Ε.', '', '', 'Ηρώων Πολυτεχνείου 7', '41222', '2410666333', '998877665', 1, 1)
+INSERT INTO OikProm (OikPromID, OikPromEponymia, OikPromEponymo, OikPromOnoma, OikPromAddress, OikPromZip, OikPromTel, OikPromAFM, OikDoyID, OikPoliID) VALUES (3, 'ΣΥΝΕΡΓΕΙΟ ΚΑΡΑΛΗ Ο.Ε.', '', '', 'Ηρώων Πολυτεχνείου 7', '41222', '2410666333', '998877666', 1, 1)
 
 INSERT INTO OikExoda (OikExodaID, OikExoCode, OikExoSort) VALUES (1, '20.6641', 'Προμήθεια καυσίμων και λιπαντικών για κίνηση μεταφορικών μέσων')
 INSERT INTO OikExoda (OikExodaID, OikExoCode, OikExoSort) VALUES (2, '20.6263', 'Συντήρηση και επισκευή μεταφορικών μέσων')

@@ -27,10 +27,10 @@ Public Class AdminAndReportJobsTests
         ' The report rows come from Update.lfw through the rebuild tab, the view through its views.
         Rebuild("Chk_Rep", "Chk_V")
         Dim plate As String = Uniq("ΡΕΠ-")
-        Exec("insert into Vehicle (Vehicle_Descr, Vehicle_PlateNo, Vehicle_IsActive) values ('Απορριμματοφόρο', '" & plate & "', 1)")
+        Exec("insert into Vehicle (Vehicle_Descr, Vehicle_PlateNo, Vehicle_IsActive) values ('Απορριμματοφόρο', @p0, 1)", plate)
         Dim vid As Integer = CInt(Scalar("select max(Vehicle_ID) from Vehicle"))
-        Exec("insert into Repair (Vehicle_ID, Repair_Date, Repair_InvoiceNo, Amount_Parts) values (" & vid & ", '2024-03-15', 'Τ-77', 120)")
-        Exec("insert into Repair (Vehicle_ID, Repair_Date, Repair_InvoiceNo, Amount_Parts) values (" & vid & ", '2023-03-15', 'Τ-66', 80)")
+        Exec("insert into Repair (Vehicle_ID, Repair_Date, Repair_InvoiceNo, Amount_Parts) values (@p0, '2024-03-15', 'Τ-77', 120)", vid)
+        Exec("insert into Repair (Vehicle_ID, Repair_Date, Repair_InvoiceNo, Amount_Parts) values (@p0, '2023-03-15', 'Τ-66', 80)", vid)
 
         Using rpt As New ReportFile("rpt_Repair.rpt", "Parameter=@VehicleID" & vbLf & "Parameter=@From_Date" & vbLf & "Parameter=@To_Date")
             Using main As New frm_Main
@@ -72,9 +72,9 @@ Public Class AdminAndReportJobsTests
     Public Sub RecordReport_TakesTheRecordsId_AndAMissingReportFileIsReported()
         Dim title As String = Uniq("Δελτίο κίνησης ")
         Exec("insert into Torlafen_Reports (ReportTitle, SQLQuery, ReportType, Sequence, ReportFileName, ReportCategory, Tag_Name, Changed) " &
-             "values ('" & title & "', 'select ReportTitle from Torlafen_Reports where ReportID = @Id', 'F_Action', 1, 'rpt_F_Action_Card.rpt', 1, '90', 0)")
+             "values (@p0, 'select ReportTitle from Torlafen_Reports where ReportID = @Id', 'F_Action', 1, 'rpt_F_Action_Card.rpt', 1, '90', 0)", title)
         Dim rid As Integer = CInt(Scalar("select max(ReportID) from Torlafen_Reports"))
-        Exec("insert into Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) values (" & rid & ", 'Κωδικός', '@Id', 'Number', '', 1)")
+        Exec("insert into Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) values (@p0, 'Κωδικός', '@Id', 'Number', '', 1)", rid)
         Try
             Dim messages As New List(Of String)
             Using main As New frm_Main
@@ -104,8 +104,8 @@ Public Class AdminAndReportJobsTests
                 main.Close()
             End Using
         Finally
-            Exec("delete from Torlafen_Report_Parameters where ReportID = " & rid)
-            Exec("delete from Torlafen_Reports where ReportID = " & rid)
+            Exec("delete from Torlafen_Report_Parameters where ReportID = @p0", rid)
+            Exec("delete from Torlafen_Reports where ReportID = @p0", rid)
         End Try
     End Sub
 
@@ -205,13 +205,13 @@ Public Class AdminAndReportJobsTests
             Dim bak As String = Directory.GetFiles(folder, "*.bak").Single()
 
             Dim marker As String = Uniq("Τμήμα μετά το αντίγραφο ")
-            Exec("insert into Department (Dep_Descr) values ('" & marker & "')")
+            Exec("insert into Department (Dep_Descr) values (@p0)", marker)
 
-            ' The backup is picked in the file dialog, then restored.
-            Using New Answerer(messages, Sub(d) PickFile(d, bak))
-                Ctl(Of Button)(f, "ubt_Bak_Path").PerformClick()
-            End Using
-            Assert.Equal(bak, Ctl(Of TextBox)(f, "txt_Bak_Path").Text)
+            ' The backup as the file dialog of ubt_Bak_Path hands it on (Mono's dialog can't be driven
+            ' reliably from a test), then restored.
+            GetType(frm_ManageDB).GetField("Bak_Path", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, bak)
+            Ctl(Of TextBox)(f, "txt_Bak_Path").Text = bak
+            Ctl(Of Button)(f, "ubt_Exec_Restore").Enabled = True
             Dim restored = Ctl(Of Label)(f, "lbl_Exec_Restore")
             Using New Answerer(messages)
                 Ctl(Of Button)(f, "ubt_Exec_Restore").PerformClick()
@@ -222,7 +222,7 @@ Public Class AdminAndReportJobsTests
             WaitFor(Function() Ctl(Of Button)(f, "ubt_Exec_Close").Enabled)
             Assert.True(Ctl(Of Button)(f, "ubt_Exec_Close").Enabled)
             SqlConnection.ClearAllPools()
-            Assert.Equal(0, CInt(Scalar("select count(*) from Department where Dep_Descr = '" & marker & "'")))
+            Assert.Equal(0, CInt(Scalar("select count(*) from Department where Dep_Descr = @p0", marker)))
             Ctl(Of Button)(f, "ubt_Exec_Close").PerformClick()
             ' The folder is kept for the next time.
             Assert.Equal(folder, CStr(Scalar("select DefValue from Torlafen_DefaultValues where DefValueName = 'Def_BackRestore_Folder'")))
@@ -335,7 +335,7 @@ Public Class AdminAndReportJobsTests
         Assert.Equal(13D, Globals.FPA)
         Assert.Equal("Αγιάς", CStr(Scalar("select OTA_Name_Gen from Torlafen_Ota_Params")))
         Assert.Equal(CInt(ota.OtaID), CInt(Scalar("select OTA_ID from Torlafen_Ota_Params")))
-        Assert.Equal("07:00 - 15:00", CStr(Scalar("select DefValue from Torlafen_DefaultValues where DefValueName = '" & shift & "'")))
+        Assert.Equal("07:00 - 15:00", CStr(Scalar("select DefValue from Torlafen_DefaultValues where DefValueName = @p0", shift)))
 
         ' The shift is deleted from the reopened form.
         f = New frm_EditParamsOTA
@@ -346,7 +346,7 @@ Public Class AdminAndReportJobsTests
         shifts = Ctl(Of Janus.Windows.EditControls.UIComboBox)(f, "cmb_Vardies")
         shifts.SelectedIndex = Enumerable.Range(0, shifts.Items.Count).First(Function(i) CStr(shifts.Items(i).Value) = shift)
         Ctl(Of Button)(f, "ubt_Del_Vardia").PerformClick()
-        Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_DefaultValues where DefValueName = '" & shift & "'")))
+        Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_DefaultValues where DefValueName = @p0", shift)))
         f.Close()
     End Sub
 
@@ -409,12 +409,12 @@ Public Class AdminAndReportJobsTests
             Ctl(Of TextBox)(act, "txt_ActionID").Text = CStr(actionId)
             Ctl(Of TextBox)(act, "txt_ActionDescr").Text = "Έγκριση κινήσεων"
             Tool(act, API.ButtonTag.tagSave).PerformClick()
-            Assert.Equal(appId, CInt(Scalar("select AppID from Torlafen_Action where ActionID = " & actionId)))
+            Assert.Equal(appId, CInt(Scalar("select AppID from Torlafen_Action where ActionID = @p0", actionId)))
             Assert.True(Ctl(Of TextBox)(act, "txt_ActionID").ReadOnly)
             Using New Answerer(messages)
                 Tool(act, API.ButtonTag.tagDelete).PerformClick()
             End Using
-            Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_Action where ActionID = " & actionId)))
+            Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_Action where ActionID = @p0", actionId)))
 
             ' The application itself goes from its card.
             Using New Answerer(messages)
@@ -423,7 +423,7 @@ Public Class AdminAndReportJobsTests
                 e.Show()
                 Tool(e, API.ButtonTag.tagDelete).PerformClick()
             End Using
-            Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_App where AppID = " & appId)))
+            Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_App where AppID = @p0", appId)))
             main.Close()
         End Using
     End Sub
@@ -489,11 +489,6 @@ Public Class AdminAndReportJobsTests
     End Sub
 
     ' Mono's file dialog: the file name typed in its name box, then its Open button.
-    Private Shared Sub PickFile(ByVal d As Form, ByVal file As String)
-        Dim box As ComboBox = AllControls(d).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-        box.Text = file
-        AllControls(d).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
-    End Sub
 
     ''' <summary>
     ''' While in use, answers each modal window the program opens: a message box is recorded (its

@@ -97,7 +97,7 @@ Public Class AdminJobsTests
                                     .ReportType = "GENERAL", .Sequence = 1, .ReportFileName = "rpt_F_Action.rpt", .ReportCategory = "1"}
         Dim tag As String = Globals.MaxReport_TagName()
         rep.ReportID = Provide_Data.AddSqlReport(rep)
-        Assert.Equal(tag, CStr(Scalar("select Tag_Name from Torlafen_Reports where ReportID = " & rep.ReportID)))
+        Assert.Equal(tag, CStr(Scalar("select Tag_Name from Torlafen_Reports where ReportID = @p0", rep.ReportID)))
         Assert.Equal((CInt(tag) + 1).ToString("00"), Globals.MaxReport_TagName())
         rep.Sequence = 2
         Provide_Data.UpdateSqlReport(rep)
@@ -153,7 +153,7 @@ Public Class AdminJobsTests
         Assert.Equal("Β΄ ΛΑΡΙΣΑΣ", p.OikDoyDescr)
         Assert.Equal("ΤΥΡΝΑΒΟΣ", p.OikPoliDescr)
         Assert.Equal(1, Load_Data.LoadAllOikPromFromDb("", "πετρ", "", -1).Count)
-        Assert.Equal(3, CInt(Load_Data.LoadAllOikPromFromDb("", "", "998877665", -1)(0).OikPromID))
+        Assert.Equal(3, CInt(Load_Data.LoadAllOikPromFromDb("", "", "998877666", -1)(0).OikPromID))
     End Sub
 
     <Fact>

@@ -89,14 +89,24 @@ Public Class DbFixture
         Next
     End Sub
 
-    Public Shared Sub Exec(ByVal cs As String, ByVal sql As String)
+    ''' <summary>Runs a statement; the values are bound in order as @p0, @p1, ...</summary>
+    Public Shared Sub Exec(ByVal cs As String, ByVal sql As String, ByVal ParamArray values As Object())
         Using cn As New SqlConnection(cs)
             cn.Open()
-            Using cmd As New SqlCommand(sql, cn)
+            Using cmd As SqlCommand = Command(sql, cn, values)
                 cmd.ExecuteNonQuery()
             End Using
         End Using
     End Sub
+
+    ''' <summary>A command whose values are bound in order as @p0, @p1, ...</summary>
+    Public Shared Function Command(ByVal sql As String, ByVal cn As SqlConnection, ByVal ParamArray values As Object()) As SqlCommand
+        Dim cmd As New SqlCommand(sql, cn)
+        For i As Integer = 0 To values.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, If(values(i), DBNull.Value))
+        Next
+        Return cmd
+    End Function
 
     ' The pre-invoice tables the program itself adds to the financial database (frm_ManageDB,
     ' "activate pre-invoicing"), in plain form.
@@ -142,18 +152,30 @@ Public MustInherit Class DbTest
         Return prefix & Interlocked.Increment(Counter).ToString("000")
     End Function
 
-    ''' <summary>The first value of a query on the main database.</summary>
-    Protected Function Scalar(ByVal sql As String) As Object
+    ''' <summary>The first value of a query on the main database; the values are bound as @p0, @p1, ...</summary>
+    Protected Function Scalar(ByVal sql As String, ByVal ParamArray values As Object()) As Object
         Using cn As New SqlConnection(Globals.ConString)
             cn.Open()
-            Using cmd As New SqlCommand(sql, cn)
+            Using cmd As SqlCommand = DbFixture.Command(sql, cn, values)
                 Return cmd.ExecuteScalar()
             End Using
         End Using
     End Function
 
-    Protected Sub Exec(ByVal sql As String)
-        DbFixture.Exec(Globals.ConString, sql)
+    ''' <summary>The rows of a query on the main database; the values are bound as @p0, @p1, ...</summary>
+    Protected Function GetDataSet(ByVal sql As String, ByVal ParamArray values As Object()) As DataSet
+        Using cn As New SqlConnection(Globals.ConString)
+            Using da As New SqlDataAdapter(DbFixture.Command(sql, cn, values))
+                Dim ds As New DataSet
+                da.Fill(ds)
+                Return ds
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Runs a statement on the main database; the values are bound as @p0, @p1, ...</summary>
+    Protected Sub Exec(ByVal sql As String, ByVal ParamArray values As Object())
+        DbFixture.Exec(Globals.ConString, sql, values)
     End Sub
 
     ''' <summary>The item of a loaded collection whose key property has the given value, or Nothing.</summary>

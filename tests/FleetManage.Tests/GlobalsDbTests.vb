@@ -56,7 +56,7 @@ Public Class GlobalsDbTests
     Public Sub Demo_Count_SeesAtMostTwentyRows()
         Assert.Equal(0.0F, Globals.Demo_Count("elataaddress"))
         For i As Integer = 1 To 21
-            Exec("INSERT INTO elataaddress (street, no, zip) VALUES ('Κύπρου', '" & i & "', 41222)")
+            Exec("INSERT INTO elataaddress (street, no, zip) VALUES ('Κύπρου', @p0, 41222)", CStr(i))
         Next
         Assert.Equal(20.0F, Globals.Demo_Count("elataaddress"))
     End Sub
@@ -69,7 +69,7 @@ Public Class GlobalsDbTests
         before.Dep_ID = after.Dep_ID
         Globals.User_ID = 1
         Globals.Trace("Insert", Nothing, after)
-        Assert.Equal(0, CInt(Scalar("select count(*) from Trace_Activity where Trace_Procedure like '%: Department' and Trace_RecID = " & after.Dep_ID)))
+        Assert.Equal(0, CInt(Scalar("select count(*) from Trace_Activity where Trace_Procedure like '%: Department' and Trace_RecID = @p0", after.Dep_ID)))
 
         Globals.Enable_Trace(1)
         Globals.Check_Trace_State()
@@ -81,7 +81,7 @@ Public Class GlobalsDbTests
         Globals.Enable_Trace(0)
         Globals.Check_Trace_State()
         Assert.False(Globals.Do_Trace)
-        Dim ds As DataSet = Globals.GetDataSet("select Trace_Procedure, Trace_Column_Name, Trace_Old_Value, Trace_New_Value, Trace_UserID from Trace_Activity where Trace_Procedure like '%: Department' and Trace_RecID = " & after.Dep_ID & " order by TraceID")
+        Dim ds As DataSet = GetDataSet("select Trace_Procedure, Trace_Column_Name, Trace_Old_Value, Trace_New_Value, Trace_UserID from Trace_Activity where Trace_Procedure like '%: Department' and Trace_RecID = @p0 order by TraceID", after.Dep_ID)
         Dim rows As DataRowCollection = ds.Tables(0).Rows
         Assert.Equal(3, rows.Count)
         Assert.Equal("ΕΙΣΑΓΩΓΗ ΣΕ ΠΙΝΑΚΑ: Department", rows(0)("Trace_Procedure"))

@@ -134,6 +134,7 @@ Public Class PeopleAndListsJobsTests
             Assert.Equal("Κύπρου|12|Λάρισα|41222", CStr(Scalar("select Empl_Addr_Road + '|' + Empl_Addr_No + '|' + Empl_Addr_City + '|' + Empl_Addr_TK from Employee where Empl_ID = " & id)))
 
             ' Found by surname; opened with a double click, shown with what was typed; the phone changed.
+            CType(Box(search, "TabControl1"), TabControl).SelectedIndex = 0
             Box(search, "txt_LName").Text = lname
             CType(Box(search, "bt_Search"), Button).PerformClick()
             Dim grid As Janus.Windows.GridEX.GridEX = Box(search, "GridEX1")
@@ -159,7 +160,7 @@ Public Class PeopleAndListsJobsTests
         Exec("delete from Empl_Status where Empl_Status_ID = " & statusId)
     End Sub
 
-    <Fact(Skip:="pending: the licence search lists two rows")>
+    <Fact>
     Public Sub Driver_Job_FromTheDriversList_WithItsLicenceRules()
         Dim lname As String = Uniq("Γεωργίου")
         Dim licence As String = Uniq("ΛΑΡ-")
@@ -194,7 +195,8 @@ Public Class PeopleAndListsJobsTests
             Assert.Equal(licence, Scalar("select Dr_LicenceNo from Driver where Driver_ID = " & id))
             Assert.Equal(New Date(2035, 5, 1), CDate(Scalar("select Dr_Lic_ExpDate from Driver where Driver_ID = " & id)).Date)
 
-            ' Found by licence number and edited.
+            ' Found by licence number (typed on the search tab) and edited.
+            CType(Box(search, "TabControl1"), TabControl).SelectedIndex = 0
             Box(search, "txt_LicNo").Text = licence
             CType(Box(search, "bt_Search"), Button).PerformClick()
             Dim grid As Janus.Windows.GridEX.GridEX = Box(search, "GridEX1")
@@ -313,6 +315,70 @@ Public Class PeopleAndListsJobsTests
             Exec("delete from Torlafen_DD where OtaID = " & otaId)
             Exec("delete from Torlafen_Ota where OtaID = " & otaId)
             Exec("delete from Nomos where NomosID = " & nomosId)
+        End Try
+    End Sub
+
+    ' The garage takes its details from a supplier of the financial program, linked as the program does it (the
+    ' link stored in Torlafen_DefaultValues, read at the start).
+    <Fact>
+    Public Sub Garage_Job_FilledFromTheFinancialSupplier_RefusedWhileInUse()
+        Dim doy As String = Uniq("ΔΟΥ ")
+        Dim supplier As String = Uniq("ΣΥΝΕΡΓΕΙΟ ΤΕΣΤ ")
+        Dim oik As String = Fx.ConString(DbFixture.OikDb)
+        Exec("insert into TORLAFEN_DOY (DOY_Descr) values (N'" & doy & "')")
+        DbFixture.Exec(oik, "insert into OikProm (OikPromID, OikPromEponymia, OikPromEponymo, OikPromOnoma, OikPromAddress, OikPromZip, OikPromTel, OikPromAFM, OikDoyID, OikPoliID) " &
+                            "values (900, @p0, '', '', N'Ηρώων Πολυτεχνείου 7', '41222', '2410666333', '123456783', 1, 1)", supplier)
+        LinkFinancialDatabase(oik)
+        Try
+            Using main As New frm_Main
+                main.Show()
+                Dim f As Form = OpenFromMenu(main, "Συνεργεία")
+                Dim s As New UserScript
+                ' With no garage stored the window opens on a blank record, and New asks whether to save it.
+                s.Run(Sub() Press(f, API.ButtonTag.tagNew), DialogResult.No)
+                Dim name As Object = Box(f, "cmb_Descr")
+                name.BoundText = supplier
+                s.On("frm_LookUp_OikProm", Sub(lk)
+                                               Dim g As Janus.Windows.GridEX.GridEX = Box(lk, "GridEX1")
+                                               Assert.Equal(1, g.RowCount)
+                                               CType(Box(lk, "bt_OK"), Button).PerformClick()
+                                           End Sub)
+                s.On("frm_LookUp", Sub(lk) ChooseInLookUp(lk, doy))
+                s.Run(Sub()
+                          ClickPicker(name)
+                          ' Leaving the name fills the supplier's details.
+                          Box(f, "txt_Contact").Focus()
+                          Application.DoEvents()
+                          ClickPicker(Box(f, "cmb_DOY"))
+                      End Sub)
+                Assert.Equal(supplier, name.BoundText)
+                Assert.Equal("123456783", Box(f, "txt_afm").Num_Text)
+                Assert.Equal("Ηρώων Πολυτεχνείου 7", Box(f, "cmb_Addr").AddrRoad)
+                Assert.Equal("ΛΑΡΙΣΑ", Box(f, "cmb_Addr").AddrCity)
+                Assert.Equal("2410666333", Box(f, "txt_tel").Text)
+                s.Run(Sub() Press(f, API.ButtonTag.tagSave))
+                Assert.Empty(s.Messages)
+                Dim id As String = Box(f, "txt_ID").Text
+                Assert.Equal(supplier & "|123456783|41222|" & doy,
+                             Scalar("select Gar_Descr + '|' + Gar_AFM + '|' + Gar_Addr_TK + '|' + DOY_Descr from Garage join TORLAFEN_DOY on Gar_DOY_ID = DOY_ID where Gar_ID = " & id))
+
+                Press(f, API.ButtonTag.tagEdit)
+                Box(f, "txt_Contact").Text = "Καραλής Γιώργος"
+                s.Run(Sub() Press(f, API.ButtonTag.tagSave))
+                Assert.Equal("Καραλής Γιώργος", Scalar("select Gar_ContactName from Garage where Gar_ID = " & id))
+
+                ' A repair names it: refused.
+                Exec("insert into Repair (Gar_ID) values (" & id & ")")
+                s.Run(Sub() Press(f, API.ButtonTag.tagDelete), DialogResult.Yes)
+                Assert.Contains("Repair_FK_Garage", s.Messages.Last())
+                Exec("delete from Repair where Gar_ID = " & id)
+                s.Run(Sub() Press(f, API.ButtonTag.tagDelete), DialogResult.Yes)
+                Assert.Equal(0, CInt(Scalar("select count(*) from Garage where Gar_ID = " & id)))
+            End Using
+        Finally
+            LinkFinancialDatabase("")
+            DbFixture.Exec(oik, "delete from OikProm where OikPromID = 900")
+            Exec("delete from TORLAFEN_DOY where DOY_Descr = N'" & doy & "'")
         End Try
     End Sub
 

@@ -45,8 +45,8 @@ Public Class VehicleJobsTests
                     ClickTool(search, "NEW")
                     ui.Done()
                 End Using
-                Dim id As Long = CLng(Scalar("select Vehicle_ID from Vehicle where Vehicle_PlateNo = '" & plate & "'"))
-                Assert.True(CBool(Scalar("select Vehicle_IsActive from Vehicle where Vehicle_ID = " & id)))
+                Dim id As Long = CLng(Scalar("select Vehicle_ID from Vehicle where Vehicle_PlateNo = @p0", plate))
+                Assert.True(CBool(Scalar("select Vehicle_IsActive from Vehicle where Vehicle_ID = @p0", id)))
 
                 ' Find: by plate, on the criteria tab.
                 Ctl(Of TabControl)(search, "TabControl1").SelectedIndex = 0
@@ -69,7 +69,7 @@ Public Class VehicleJobsTests
                     ClickTool(search, "EDIT")
                     ui.Done()
                 End Using
-                Assert.Equal("Απορριμματοφόρο 16m³", CStr(Scalar("select Vehicle_Descr from Vehicle where Vehicle_ID = " & id)))
+                Assert.Equal("Απορριμματοφόρο 16m³", CStr(Scalar("select Vehicle_Descr from Vehicle where Vehicle_ID = @p0", id)))
 
                 ' Pick: the vehicle box of the registers returns the id and "plate - description".
                 Using host As New Form, box As New TorlafenSelectTextBoxVehicle
@@ -92,7 +92,7 @@ Public Class VehicleJobsTests
                 End Using
 
                 ' Delete: refused while an inspection points at the vehicle, then done.
-                Exec("insert into Kteo (Kteo_Vehicle_ID, Kteo_Comment) values (" & id & ", 'εκκρεμεί')")
+                Exec("insert into Kteo (Kteo_Vehicle_ID, Kteo_Comment) values (@p0, 'εκκρεμεί')", id)
                 Using ui As New Screen
                     ui.On("frm_EditVehicles", Sub(f) Tool(f, API.ButtonTag.tagDelete))
                     ui.Answer(DialogResult.Yes)
@@ -103,7 +103,7 @@ Public Class VehicleJobsTests
                     Assert.Equal("Παρουσιάστηκε πρόβλημα κατά τη διαγραφή...", ui.Captions(1))
                     Assert.StartsWith("Υπάρχει εγγραφή συνδεδεμένη με το Όχημα.", ui.Messages(1))
                 End Using
-                Exec("delete from Kteo where Kteo_Vehicle_ID = " & id)
+                Exec("delete from Kteo where Kteo_Vehicle_ID = @p0", id)
                 Using ui As New Screen
                     ui.On("frm_EditVehicles", Sub(f) Tool(f, API.ButtonTag.tagDelete))
                     ui.Answer(DialogResult.Yes)
@@ -111,7 +111,7 @@ Public Class VehicleJobsTests
                     ui.Done()
                 End Using
                 Assert.Equal(0, grid.RowCount)
-                Assert.Equal(0, CInt(Scalar("select count(*) from Vehicle where Vehicle_ID = " & id)))
+                Assert.Equal(0, CInt(Scalar("select count(*) from Vehicle where Vehicle_ID = @p0", id)))
                 search.Close()
             End Using
         Finally
@@ -122,7 +122,7 @@ Public Class VehicleJobsTests
     <Fact>
     Public Sub Insurance_Job_FromTheVehicleCard()
         Dim insurer As String = Uniq("Ασφαλιστική ")
-        Exec("insert into Insur_Co (Insur_Co_Descr) values ('" & insurer & "')")
+        Exec("insert into Insur_Co (Insur_Co_Descr) values (@p0)", insurer)
         RegisterJob("ubt_Insurance", "frm_SearchInsurance", "frm_EditInsurance", "Insurance_ID",
             Sub(ui, f)
                 Pick(ui, f, "cmb_Insur_Co", insurer)
@@ -133,9 +133,9 @@ Public Class VehicleJobsTests
             End Sub,
             Sub(ui, f) Typed(f, "txt_ContractNo", "ΣΥΜ-4472"),
             Sub(rid)
-                Assert.Equal("ΣΥΜ-4472", CStr(Scalar("select Ins_ContractNo from Insurance where Insurance_ID = " & rid)))
-                Assert.Equal(insurer, CStr(Scalar("select c.Insur_Co_Descr from Insurance i join Insur_Co c on c.Insur_Co_ID = i.Insur_Co_ID where Insurance_ID = " & rid)))
-                Assert.Equal(350.5, CDbl(Scalar("select Ins_Price from Insurance where Insurance_ID = " & rid)))
+                Assert.Equal("ΣΥΜ-4472", CStr(Scalar("select Ins_ContractNo from Insurance where Insurance_ID = @p0", rid)))
+                Assert.Equal(insurer, CStr(Scalar("select c.Insur_Co_Descr from Insurance i join Insur_Co c on c.Insur_Co_ID = i.Insur_Co_ID where Insurance_ID = @p0", rid)))
+                Assert.Equal(350.5, CDbl(Scalar("select Ins_Price from Insurance where Insurance_ID = @p0", rid)))
             End Sub)
     End Sub
 
@@ -153,8 +153,8 @@ Public Class VehicleJobsTests
             End Sub,
             Sub(ui, f) Typed(f, "txt_Comment", "Φθαρμένα ελαστικά"),
             Sub(rid)
-                Assert.Equal("Φθαρμένα ελαστικά", CStr(Scalar("select Kteo_Comment from Kteo where Kteo_ID = " & rid)))
-                Assert.Equal(#3/10/2026#, CDate(Scalar("select Kteo_ExpireDate from Kteo where Kteo_ID = " & rid)))
+                Assert.Equal("Φθαρμένα ελαστικά", CStr(Scalar("select Kteo_Comment from Kteo where Kteo_ID = @p0", rid)))
+                Assert.Equal(#3/10/2026#, CDate(Scalar("select Kteo_ExpireDate from Kteo where Kteo_ID = @p0", rid)))
             End Sub)
     End Sub
 
@@ -168,15 +168,15 @@ Public Class VehicleJobsTests
             End Sub,
             Sub(ui, f) Typed(f, "txt_Comment", "Οριακά εντός"),
             Sub(rid)
-                Assert.Equal("Οριακά εντός", CStr(Scalar("select E_Comment from ExhaustGas_Card where E_ID = " & rid)))
-                Assert.Equal(#5/2/2025#, CDate(Scalar("select E_ExpireDate from ExhaustGas_Card where E_ID = " & rid)))
+                Assert.Equal("Οριακά εντός", CStr(Scalar("select E_Comment from ExhaustGas_Card where E_ID = @p0", rid)))
+                Assert.Equal(#5/2/2025#, CDate(Scalar("select E_ExpireDate from ExhaustGas_Card where E_ID = @p0", rid)))
             End Sub)
     End Sub
 
     <Fact>
     Public Sub Fuel_Purchase_Job_FromTheVehicleCard()
         Dim station As String = Uniq("Πρατήριο ")
-        Exec("insert into Gaz_Station (GazSt_Descr) values ('" & station & "')")
+        Exec("insert into Gaz_Station (GazSt_Descr) values (@p0)", station)
         RegisterJob("ubt_Fuel", "frm_SearchFuel_Purchase", "frm_EditFuel_Purchase", "F_Purchase_ID",
             Sub(ui, f)
                 Assert.NotEqual("", Ctl(Of Torlafen_NumericTextBox)(f, "txt_F_AA").Num_Text)
@@ -188,17 +188,17 @@ Public Class VehicleJobsTests
             End Sub,
             Sub(ui, f) Typed(f, "txt_InvoiceNo", "ΤΔΑ 1183"),
             Sub(rid)
-                Assert.Equal("ΤΔΑ 1183", CStr(Scalar("select F_Purchase_InvoiceNo from Fuel_Purchase where F_Purchase_ID = " & rid)))
-                Assert.Equal(40.0, CDbl(Scalar("select F_Purchase_volume from Fuel_Purchase where F_Purchase_ID = " & rid)))
-                Assert.Equal(1.5, CDbl(Scalar("select F_Purchase_price_lt from Fuel_Purchase where F_Purchase_ID = " & rid)))
-                Assert.Equal(station, CStr(Scalar("select g.GazSt_Descr from Fuel_Purchase p join Gaz_Station g on g.GazSt_ID = p.GazSt_ID where F_Purchase_ID = " & rid)))
+                Assert.Equal("ΤΔΑ 1183", CStr(Scalar("select F_Purchase_InvoiceNo from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
+                Assert.Equal(40.0, CDbl(Scalar("select F_Purchase_volume from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
+                Assert.Equal(1.5, CDbl(Scalar("select F_Purchase_price_lt from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
+                Assert.Equal(station, CStr(Scalar("select g.GazSt_Descr from Fuel_Purchase p join Gaz_Station g on g.GazSt_ID = p.GazSt_ID where F_Purchase_ID = @p0", rid)))
             End Sub)
     End Sub
 
     <Fact>
     Public Sub Repair_Job_FromTheVehicleCard_WithItsWorks()
         Dim work As String = Uniq("Αλλαγή λαδιών ")
-        Exec("insert into Works (Work_Descr) values ('" & work & "')")
+        Exec("insert into Works (Work_Descr) values (@p0)", work)
         RegisterJob("ubt_Repair", "frm_SearchRepair", "frm_EditRepair", "Repair_ID",
             Sub(ui, f)
                 Assert.NotEqual("", Ctl(Of Torlafen_NumericTextBox)(f, "txt_R_AA").Num_Text)
@@ -220,8 +220,8 @@ Public Class VehicleJobsTests
                 Typed(f, "txt_InvoiceNo", "ΤΠΥ 78")
             End Sub,
             Sub(rid)
-                Assert.Equal("ΤΠΥ 78", CStr(Scalar("select Repair_InvoiceNo from Repair where Repair_ID = " & rid)))
-                Assert.Equal(work, CStr(Scalar("select w.Work_Descr from Repair_Works r join Works w on w.Work_ID = r.Work_ID where r.Repair_ID = " & rid)))
+                Assert.Equal("ΤΠΥ 78", CStr(Scalar("select Repair_InvoiceNo from Repair where Repair_ID = @p0", rid)))
+                Assert.Equal(work, CStr(Scalar("select w.Work_Descr from Repair_Works r join Works w on w.Work_ID = r.Work_ID where r.Repair_ID = @p0", rid)))
             End Sub)
     End Sub
 
@@ -232,11 +232,11 @@ Public Class VehicleJobsTests
         Dim plate As String = Uniq("ΚΗΚ-")
         Dim vid As Long = DataJobsTests.NewVehicle(plate)
         ' Insured for the trip's date, so the save asks nothing.
-        Exec("insert into Insurance (Vehicle_ID, Ins_FromDate, Ins_ToDate) values (" & vid & ", '2024-01-01', '2024-12-31')")
+        Exec("insert into Insurance (Vehicle_ID, Ins_FromDate, Ins_ToDate) values (@p0, '2024-01-01', '2024-12-31')", vid)
         Dim passenger As String = Uniq("Σταυρίδης ")
-        Exec("insert into Employee (Empl_FName, Empl_LName) values ('Νίκος', '" & passenger & "')")
+        Exec("insert into Employee (Empl_FName, Empl_LName) values ('Νίκος', @p0)", passenger)
         Dim incident As String = Uniq("Τρακάρισμα ")
-        Exec("insert into Event_Type (Event_Type_Descr) values ('" & incident & "')")
+        Exec("insert into Event_Type (Event_Type_Descr) values (@p0)", incident)
         Try
             Using card As New frm_EditVehicles
                 card.InitData(CInt(vid))
@@ -264,7 +264,7 @@ Public Class VehicleJobsTests
                 End Using
                 Assert.Equal(1, grid.RowCount)
                 Dim id As Long = CLng(grid.GetRow().Cells("Action_ID").Value)
-                Assert.Equal(12580L, CLng(Scalar("select Vehicle_End_Km from Vehicle where Vehicle_ID = " & vid)))
+                Assert.Equal(12580L, CLng(Scalar("select Vehicle_End_Km from Vehicle where Vehicle_ID = @p0", vid)))
 
                 ' Edit: passengers ("Επιλογή") and an incident ("Νέα Εγγραφή" on the events tab).
                 Using ui As New Screen
@@ -292,9 +292,9 @@ Public Class VehicleJobsTests
                     ClickTool(reg, "EDIT")
                     ui.Done()
                 End Using
-                Assert.Equal("ΧΥΤΑ Θεσσαλονίκης", CStr(Scalar("select Action_Destination from F_Action where Action_ID = " & id)))
-                Assert.Equal(1, CInt(Scalar("select count(*) from Employee_Action where Action_ID = " & id)))
-                Assert.Equal("Γρατζουνιά στον προφυλακτήρα", CStr(Scalar("select Event_Text from Event where Action_ID = " & id)))
+                Assert.Equal("ΧΥΤΑ Θεσσαλονίκης", CStr(Scalar("select Action_Destination from F_Action where Action_ID = @p0", id)))
+                Assert.Equal(1, CInt(Scalar("select count(*) from Employee_Action where Action_ID = @p0", id)))
+                Assert.Equal("Γρατζουνιά στον προφυλακτήρα", CStr(Scalar("select Event_Text from Event where Action_ID = @p0", id)))
 
                 ' Delete: refused while the movement has an incident; the incident is deleted from
                 ' its own card (double-click on the events grid), then the movement.
@@ -317,9 +317,9 @@ Public Class VehicleJobsTests
                     Assert.StartsWith("Υπάρχει Συμβάν στην Κίνηση.", ui.Messages(1))
                 End Using
                 Assert.Equal(0, grid.RowCount)
-                Assert.Equal(0, CInt(Scalar("select count(*) from Employee_Action where Action_ID = " & id)))
+                Assert.Equal(0, CInt(Scalar("select count(*) from Employee_Action where Action_ID = @p0", id)))
                 card.Close()
-                Exec("delete from Insurance where Vehicle_ID = " & vid)
+                Exec("delete from Insurance where Vehicle_ID = @p0", vid)
             End Using
         Finally
             Globals.SetConString(Fx.MainConString)
@@ -385,7 +385,7 @@ Public Class VehicleJobsTests
         Assert.Equal({"Το πεδίο 'Ασφαλιστική Εταιρεία' δεν μπορεί να είναι κενό.",
                       "H 'Ημ/νία Ελέγχου' δεν γίνεται να είναι μεγαλύτερη της σημερινής",
                       "H 'Ημ/νία Επόμενου Ελέγχου' δεν γίνεται να είναι μικρότερη της 'Ημ/νίας Ελέγχου'"}, refused.ToArray())
-        Assert.Equal(0, CInt(Scalar("select (select count(*) from Insurance where Vehicle_ID = " & vid & ") + (select count(*) from ExhaustGas_Card where E_Vehicle_ID = " & vid & ") + (select count(*) from Kteo where Kteo_Vehicle_ID = " & vid & ")")))
+        Assert.Equal(0, CInt(Scalar("select (select count(*) from Insurance where Vehicle_ID = @p0) + (select count(*) from ExhaustGas_Card where E_Vehicle_ID = @p0) + (select count(*) from Kteo where Kteo_Vehicle_ID = @p0)", vid)))
     End Sub
 
     ''' <summary>
