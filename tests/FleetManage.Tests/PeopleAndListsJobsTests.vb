@@ -37,7 +37,7 @@ Public Class PeopleAndListsJobsTests
             Box(f, "txt_Descr").Text = name
             Press(f, API.ButtonTag.tagSave)
             Dim id As String = Box(f, "txt_ID").Text
-            Assert.Equal(name, Scalar("select Empl_Status_Descr from Empl_Status where Empl_Status_ID = " & id))
+            Assert.Equal(name, Scalar("select Empl_Status_Descr from Empl_Status where Empl_Status_ID = @p0", id))
             Assert.True(Box(f, "txt_Descr").ReadOnly)
             Press(f, API.ButtonTag.tagFirst)
             Assert.NotEqual(id, Box(f, "txt_ID").Text)
@@ -47,7 +47,7 @@ Public Class PeopleAndListsJobsTests
             Press(f, API.ButtonTag.tagEdit)
             Box(f, "txt_Descr").Text = name & " (Α)"
             Press(f, API.ButtonTag.tagSave)
-            Assert.Equal(name & " (Α)", Scalar("select Empl_Status_Descr from Empl_Status where Empl_Status_ID = " & id))
+            Assert.Equal(name & " (Α)", Scalar("select Empl_Status_Descr from Empl_Status where Empl_Status_ID = @p0", id))
 
             ' Found in the look-up of a staff member's relation, which returns its number and text.
             Dim picked As TorlafenSelectTextBox = PickFromLookUp("Empl_Status", False, name)
@@ -55,20 +55,20 @@ Public Class PeopleAndListsJobsTests
             Assert.Equal(name & " (Α)", picked.BoundText)
 
             ' In use by a staff member: the database refuses, the record stays and so does the window.
-            Exec("insert into Employee (Empl_LName, Empl_Status_ID) values (N'Χρήστης', " & id & ")")
+            Exec("insert into Employee (Empl_LName, Empl_Status_ID) values (N'Χρήστης', @p0)", id)
             s.Run(Sub() Press(f, API.ButtonTag.tagDelete), DialogResult.Yes)
             Assert.Equal(2, s.Messages.Count)
             Assert.Equal("Είστε σίγουρος για τη διαγραφή;", s.Messages(0))
             Assert.StartsWith("Παρουσιάστηκε πρόβλημα κατά τη διαγραφή", s.Messages(1))
             Assert.Contains("Employee_FK_Empl_Status", s.Messages(1))
             Assert.True(f.Visible)
-            Assert.Equal(1, CInt(Scalar("select count(*) from Empl_Status where Empl_Status_ID = " & id)))
+            Assert.Equal(1, CInt(Scalar("select count(*) from Empl_Status where Empl_Status_ID = @p0", id)))
             ' Free again: deleted, and the window closes.
-            Exec("delete from Employee where Empl_Status_ID = " & id)
+            Exec("delete from Employee where Empl_Status_ID = @p0", id)
             s.Run(Sub() Press(f, API.ButtonTag.tagDelete), DialogResult.Yes)
             Assert.Equal({"Είστε σίγουρος για τη διαγραφή;"}, s.Messages.ToArray())
             Assert.False(f.Visible)
-            Assert.Equal(0, CInt(Scalar("select count(*) from Empl_Status where Empl_Status_ID = " & id)))
+            Assert.Equal(0, CInt(Scalar("select count(*) from Empl_Status where Empl_Status_ID = @p0", id)))
         End Using
     End Sub
 
@@ -80,7 +80,7 @@ Public Class PeopleAndListsJobsTests
         Dim doy As String = Uniq("ΔΟΥ ")
         Dim picked As TorlafenSelectTextBox = PickFromLookUp("DOY", False, doy, Sub(f) CType(Box(f, "bttnNew"), Button).PerformClick())
         Assert.Equal(doy, picked.BoundText)
-        Assert.Equal(CStr(Scalar("select DOY_ID from TORLAFEN_DOY where DOY_Descr = N'" & doy & "'")), CStr(picked.BoundID))
+        Assert.Equal(CStr(Scalar("select DOY_ID from TORLAFEN_DOY where DOY_Descr = @p0", doy)), CStr(picked.BoundID))
 
         Dim categ As String = Uniq("Φορτηγό ")
         Dim s As New UserScript
@@ -94,18 +94,18 @@ Public Class PeopleAndListsJobsTests
                                                                    s.Run(Sub() CType(Box(f, "bttnNew"), Button).PerformClick())
                                                                    CType(Box(f, "bt_Search"), Button).PerformClick()
                                                                End Sub)
-        Dim id As Object = Scalar("select Vehicle_Categ_ID from Vehicle_Categ where Vehicle_Categ_Code = N'Φ' and Vehicle_Categ_Descr = N'" & categ & "'")
+        Dim id As Object = Scalar("select Vehicle_Categ_ID from Vehicle_Categ where Vehicle_Categ_Code = N'Φ' and Vehicle_Categ_Descr = @p0", categ)
         Assert.Equal(CStr(id), CStr(picked.BoundID))
         Assert.Equal(categ, picked.BoundText)
-        Exec("delete from Vehicle_Categ where Vehicle_Categ_ID = " & CStr(id))
-        Exec("delete from TORLAFEN_DOY where DOY_Descr = N'" & doy & "'")
+        Exec("delete from Vehicle_Categ where Vehicle_Categ_ID = @p0", CStr(id))
+        Exec("delete from TORLAFEN_DOY where DOY_Descr = @p0", doy)
     End Sub
 
     <Fact>
     Public Sub Employee_Job_FromTheStaffList()
         Dim status As String = Uniq("Μόνιμος ")
-        Exec("insert into Empl_Status (Empl_Status_Descr) values (N'" & status & "')")
-        Dim statusId As String = CStr(Scalar("select Empl_Status_ID from Empl_Status where Empl_Status_Descr = N'" & status & "'"))
+        Exec("insert into Empl_Status (Empl_Status_Descr) values (@p0)", status)
+        Dim statusId As String = CStr(Scalar("select Empl_Status_ID from Empl_Status where Empl_Status_Descr = @p0", status))
         Dim lname As String = Uniq("Οικονόμου")
         Using main As New frm_Main
             main.Show()
@@ -129,9 +129,9 @@ Public Class PeopleAndListsJobsTests
             s.On("frm_LookUp", Sub(f) ChooseInLookUp(f, status))
             s.Run(Sub() ClickToolBar(search, "NEW"))
             Assert.Empty(s.Messages)
-            Dim id As String = CStr(Scalar("select Empl_ID from Employee where Empl_LName = N'" & lname & "'"))
-            Assert.Equal(statusId, CStr(Scalar("select Empl_Status_ID from Employee where Empl_ID = " & id)))
-            Assert.Equal("Κύπρου|12|Λάρισα|41222", CStr(Scalar("select Empl_Addr_Road + '|' + Empl_Addr_No + '|' + Empl_Addr_City + '|' + Empl_Addr_TK from Employee where Empl_ID = " & id)))
+            Dim id As String = CStr(Scalar("select Empl_ID from Employee where Empl_LName = @p0", lname))
+            Assert.Equal(statusId, CStr(Scalar("select Empl_Status_ID from Employee where Empl_ID = @p0", id)))
+            Assert.Equal("Κύπρου|12|Λάρισα|41222", CStr(Scalar("select Empl_Addr_Road + '|' + Empl_Addr_No + '|' + Empl_Addr_City + '|' + Empl_Addr_TK from Employee where Empl_ID = @p0", id)))
 
             ' Found by surname; opened with a double click, shown with what was typed; the phone changed.
             CType(Box(search, "TabControl1"), TabControl).SelectedIndex = 0
@@ -148,16 +148,16 @@ Public Class PeopleAndListsJobsTests
                                          Press(f, API.ButtonTag.tagClose)
                                      End Sub)
             s.Run(Sub() DoubleClick(grid))
-            Assert.Equal("2410999999", Scalar("select Empl_Tel from Employee where Empl_ID = " & id))
+            Assert.Equal("2410999999", Scalar("select Empl_Tel from Employee where Empl_ID = @p0", id))
 
             ' Deleted from its window; the list no longer shows it.
             s.On("frm_EditEmployee", Sub(f) Press(f, API.ButtonTag.tagDelete))
             s.Run(Sub() DoubleClick(grid), DialogResult.Yes)
             Assert.Equal({"Είστε σίγουρος για τη διαγραφή;"}, s.Messages.ToArray())
-            Assert.Equal(0, CInt(Scalar("select count(*) from Employee where Empl_ID = " & id)))
+            Assert.Equal(0, CInt(Scalar("select count(*) from Employee where Empl_ID = @p0", id)))
             Assert.Equal(0, grid.RowCount)
         End Using
-        Exec("delete from Empl_Status where Empl_Status_ID = " & statusId)
+        Exec("delete from Empl_Status where Empl_Status_ID = @p0", statusId)
     End Sub
 
     <Fact>
@@ -165,7 +165,7 @@ Public Class PeopleAndListsJobsTests
         Dim lname As String = Uniq("Γεωργίου")
         Dim licence As String = Uniq("ΛΑΡ-")
         Dim other As String = Uniq("ΚΟΖ-")
-        Exec("insert into Driver (Dr_LName, Dr_LicenceNo) values (N'Άλλος', N'" & other & "')")
+        Exec("insert into Driver (Dr_LName, Dr_LicenceNo) values (N'Άλλος', @p0)", other)
         Using main As New frm_Main
             main.Show()
             Dim search As Form = OpenFromMenu(main, "Οδηγοί Οχημάτων")
@@ -191,9 +191,9 @@ Public Class PeopleAndListsJobsTests
             s.Run(Sub() ClickToolBar(search, "NEW"))
             Assert.Equal({"Η 'Ημ/νία Λήξης' δεν γίνεται να είναι μικρότερη της 'Ημ/νίας Έκδοσης'.",
                           "Ο 'Αρ. Διπλώματος' υπάρχει ήδη σε άλλον οδηγό."}, s.Messages.ToArray())
-            Dim id As String = CStr(Scalar("select Driver_ID from Driver where Dr_LName = N'" & lname & "'"))
-            Assert.Equal(licence, Scalar("select Dr_LicenceNo from Driver where Driver_ID = " & id))
-            Assert.Equal(New Date(2035, 5, 1), CDate(Scalar("select Dr_Lic_ExpDate from Driver where Driver_ID = " & id)).Date)
+            Dim id As String = CStr(Scalar("select Driver_ID from Driver where Dr_LName = @p0", lname))
+            Assert.Equal(licence, Scalar("select Dr_LicenceNo from Driver where Driver_ID = @p0", id))
+            Assert.Equal(New Date(2035, 5, 1), CDate(Scalar("select Dr_Lic_ExpDate from Driver where Driver_ID = @p0", id)).Date)
 
             ' Found by licence number (typed on the search tab) and edited.
             CType(Box(search, "TabControl1"), TabControl).SelectedIndex = 0
@@ -209,16 +209,16 @@ Public Class PeopleAndListsJobsTests
                                        Press(f, API.ButtonTag.tagClose)
                                    End Sub)
             s.Run(Sub() ClickToolBar(search, "EDIT"))
-            Assert.Equal("6970000000", Scalar("select Dr_TelMobile from Driver where Driver_ID = " & id))
+            Assert.Equal("6970000000", Scalar("select Dr_TelMobile from Driver where Driver_ID = @p0", id))
 
             ' Deleted with the list's "delete records" on the chosen row.
             Dim menu As ContextMenu = grid.ContextMenu
             s.Run(Sub() menu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Διαγραφή εγγραφών").PerformClick(), DialogResult.Yes)
             Assert.Equal({"Να διαγραφούν οι επιλεγμένες εγγραφές;"}, s.Messages.ToArray())
-            Assert.Equal(0, CInt(Scalar("select count(*) from Driver where Driver_ID = " & id)))
+            Assert.Equal(0, CInt(Scalar("select count(*) from Driver where Driver_ID = @p0", id)))
             Assert.Equal(0, grid.RowCount)
         End Using
-        Exec("delete from Driver where Dr_LicenceNo = N'" & other & "'")
+        Exec("delete from Driver where Dr_LicenceNo = @p0", other)
     End Sub
 
     <Fact>
@@ -249,10 +249,10 @@ Public Class PeopleAndListsJobsTests
         Exec("insert into F_Action (Action_Text) values (N'Μεταφορά')")
         Dim action As Integer = CInt(Scalar("select max(Action_ID) from F_Action"))
         Dim a As String = Uniq("Επιβάτης Α"), b As String = Uniq("Επιβάτης Β")
-        Exec("insert into Employee (Empl_LName) values (N'" & a & "')")
-        Exec("insert into Employee (Empl_LName) values (N'" & b & "')")
-        Dim ids As String() = {CStr(Scalar("select Empl_ID from Employee where Empl_LName = N'" & a & "'")),
-                               CStr(Scalar("select Empl_ID from Employee where Empl_LName = N'" & b & "'"))}
+        Exec("insert into Employee (Empl_LName) values (@p0)", a)
+        Exec("insert into Employee (Empl_LName) values (@p0)", b)
+        Dim ids As String() = {CStr(Scalar("select Empl_ID from Employee where Empl_LName = @p0", a)),
+                               CStr(Scalar("select Empl_ID from Employee where Empl_LName = @p0", b))}
         Try
             Using f As New frm_SelectEmployees
                 f.Init(action)
@@ -268,7 +268,7 @@ Public Class PeopleAndListsJobsTests
                 Assert.Equal(DialogResult.OK, f.DialogResult)
                 Assert.Equal(ids.OrderBy(Function(x) x), f.IDs.Split(","c).OrderBy(Function(x) x))
             End Using
-            Assert.Equal(2, CInt(Scalar("select count(*) from Employee_Action where Action_ID = " & action)))
+            Assert.Equal(2, CInt(Scalar("select count(*) from Employee_Action where Action_ID = @p0", action)))
             ' Opened again, it shows them ticked.
             Using f As New frm_SelectEmployees
                 f.Init(action)
@@ -278,9 +278,9 @@ Public Class PeopleAndListsJobsTests
                 f.Close()
             End Using
         Finally
-            Exec("delete from Employee_Action where Action_ID = " & action)
-            Exec("delete from F_Action where Action_ID = " & action)
-            Exec("delete from Employee where Empl_ID in (" & String.Join(",", ids) & ")")
+            Exec("delete from Employee_Action where Action_ID = @p0", action)
+            Exec("delete from F_Action where Action_ID = @p0", action)
+            Exec("delete from Employee where Empl_ID in (@p0, @p1)", ids(0), ids(1))
         End Try
     End Sub
 
@@ -288,11 +288,11 @@ Public Class PeopleAndListsJobsTests
     <Fact>
     Public Sub LookUpOta_ReturnsTheChosenMunicipalityAndItsDistricts()
         Dim nomos As String = Uniq("Νομός ")
-        Exec("insert into Nomos (NomosDescr) values (N'" & nomos & "')")
-        Dim nomosId As String = CStr(Scalar("select NomosID from Nomos where NomosDescr = N'" & nomos & "'"))
-        Exec("insert into Torlafen_Ota (OtaDescr, NomosID) values (N'Δήμος Τεστ', " & nomosId & ")")
-        Dim otaId As String = CStr(Scalar("select OtaID from Torlafen_Ota where NomosID = " & nomosId))
-        Exec("insert into Torlafen_DD (OtaID, DDDescr) values (" & otaId & ", N'Δ.Δ. Τεστ')")
+        Exec("insert into Nomos (NomosDescr) values (@p0)", nomos)
+        Dim nomosId As String = CStr(Scalar("select NomosID from Nomos where NomosDescr = @p0", nomos))
+        Exec("insert into Torlafen_Ota (OtaDescr, NomosID) values (N'Δήμος Τεστ', @p0)", nomosId)
+        Dim otaId As String = CStr(Scalar("select OtaID from Torlafen_Ota where NomosID = @p0", nomosId))
+        Exec("insert into Torlafen_DD (OtaID, DDDescr) values (@p0, N'Δ.Δ. Τεστ')", otaId)
         Try
             Using host As New Form
                 Dim pick As New TorlafenSelectOtaDD
@@ -312,9 +312,9 @@ Public Class PeopleAndListsJobsTests
                 Assert.Equal("Δ.Δ. Τεστ", pick.DDName)
             End Using
         Finally
-            Exec("delete from Torlafen_DD where OtaID = " & otaId)
-            Exec("delete from Torlafen_Ota where OtaID = " & otaId)
-            Exec("delete from Nomos where NomosID = " & nomosId)
+            Exec("delete from Torlafen_DD where OtaID = @p0", otaId)
+            Exec("delete from Torlafen_Ota where OtaID = @p0", otaId)
+            Exec("delete from Nomos where NomosID = @p0", nomosId)
         End Try
     End Sub
 
@@ -325,7 +325,7 @@ Public Class PeopleAndListsJobsTests
         Dim doy As String = Uniq("ΔΟΥ ")
         Dim supplier As String = Uniq("ΣΥΝΕΡΓΕΙΟ ΤΕΣΤ ")
         Dim oik As String = Fx.ConString(DbFixture.OikDb)
-        Exec("insert into TORLAFEN_DOY (DOY_Descr) values (N'" & doy & "')")
+        Exec("insert into TORLAFEN_DOY (DOY_Descr) values (@p0)", doy)
         DbFixture.Exec(oik, "insert into OikProm (OikPromID, OikPromEponymia, OikPromEponymo, OikPromOnoma, OikPromAddress, OikPromZip, OikPromTel, OikPromAFM, OikDoyID, OikPoliID) " &
                             "values (900, @p0, '', '', N'Ηρώων Πολυτεχνείου 7', '41222', '2410666333', '123456783', 1, 1)", supplier)
         LinkFinancialDatabase(oik)
@@ -360,25 +360,25 @@ Public Class PeopleAndListsJobsTests
                 Assert.Empty(s.Messages)
                 Dim id As String = Box(f, "txt_ID").Text
                 Assert.Equal(supplier & "|123456783|41222|" & doy,
-                             Scalar("select Gar_Descr + '|' + Gar_AFM + '|' + Gar_Addr_TK + '|' + DOY_Descr from Garage join TORLAFEN_DOY on Gar_DOY_ID = DOY_ID where Gar_ID = " & id))
+                             Scalar("select Gar_Descr + '|' + Gar_AFM + '|' + Gar_Addr_TK + '|' + DOY_Descr from Garage join TORLAFEN_DOY on Gar_DOY_ID = DOY_ID where Gar_ID = @p0", id))
 
                 Press(f, API.ButtonTag.tagEdit)
                 Box(f, "txt_Contact").Text = "Καραλής Γιώργος"
                 s.Run(Sub() Press(f, API.ButtonTag.tagSave))
-                Assert.Equal("Καραλής Γιώργος", Scalar("select Gar_ContactName from Garage where Gar_ID = " & id))
+                Assert.Equal("Καραλής Γιώργος", Scalar("select Gar_ContactName from Garage where Gar_ID = @p0", id))
 
                 ' A repair names it: refused.
-                Exec("insert into Repair (Gar_ID) values (" & id & ")")
+                Exec("insert into Repair (Gar_ID) values (@p0)", id)
                 s.Run(Sub() Press(f, API.ButtonTag.tagDelete), DialogResult.Yes)
                 Assert.Contains("Repair_FK_Garage", s.Messages.Last())
-                Exec("delete from Repair where Gar_ID = " & id)
+                Exec("delete from Repair where Gar_ID = @p0", id)
                 s.Run(Sub() Press(f, API.ButtonTag.tagDelete), DialogResult.Yes)
-                Assert.Equal(0, CInt(Scalar("select count(*) from Garage where Gar_ID = " & id)))
+                Assert.Equal(0, CInt(Scalar("select count(*) from Garage where Gar_ID = @p0", id)))
             End Using
         Finally
             LinkFinancialDatabase("")
             DbFixture.Exec(oik, "delete from OikProm where OikPromID = 900")
-            Exec("delete from TORLAFEN_DOY where DOY_Descr = N'" & doy & "'")
+            Exec("delete from TORLAFEN_DOY where DOY_Descr = @p0", doy)
         End Try
     End Sub
 
