@@ -186,7 +186,6 @@ Partial Friend Class SqlEngine
     Private Function Cmd(sql As String) As SqliteCommand
         If needSys Then RefreshSysObjects()
         If needMaster Then RefreshMaster()
-        If Environment.GetEnvironmentVariable("TDS_TRACE") IsNot Nothing Then Console.Error.WriteLine("SQL> " & sql)
         Dim c = Conn.CreateCommand()
         c.CommandText = sql
         For Each kv In curParams
