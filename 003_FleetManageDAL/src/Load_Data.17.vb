@@ -139,9 +139,8 @@ Partial Public Class Load_Data
             tmpWhereStr += " AND " & Pro_Timol_Properties.Detail.TimolID.Replace(",", "") & "=@TimolID"
         End If
         If Not pOikPromAFM = "" Then
-            ' OikPromAFM is written without a table prefix, so it must resolve to a single column
-            ' across the tables in sSQL.
-            tmpWhereStr += " AND OikPromAFM = @OikPromAFM"
+            ' The lines of the pre-invoices whose supplier has that tax number.
+            tmpWhereStr += " AND T1.TimolID IN (SELECT H.TimolID FROM Pro_OikTimol AS H INNER JOIN OikProm AS P ON H.TimolPromithID = P.OikPromID WHERE P.OikPromAFM = @OikPromAFM)"
         End If
 
         ' Rows are ordered by TimolDetailID, so TOP n here returns the n lowest detail IDs.

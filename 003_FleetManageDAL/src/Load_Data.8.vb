@@ -153,8 +153,7 @@ Partial Public Class Load_Data
         End If
         If (pEmpl_Status_Descr <> "") Then
 
-            ' The clauses use the aliases e, es and ea, so Employee.SQL_Script must define all
-            ' three or the query fails.
+            ' The clauses use the aliases e and es of Employee.SQL_Script.
             SQL += " AND es.Empl_Status_Descr LIKE @Empl_Status_Descr"
         End If
         If (pEmpl_Expertise <> "") Then
@@ -163,7 +162,7 @@ Partial Public Class Load_Data
         End If
         If (pAction_ID <> "") Then
 
-            SQL += " AND ea.Action_ID=@Action_ID"
+            SQL += " AND e.Empl_ID IN (SELECT ea.Empl_ID FROM Employee_Action AS ea WHERE ea.Action_ID=@Action_ID)"
         End If
         ' Parameters are added under the same conditions as the clauses above. A new filter needs
         ' both a clause and a parameter, or SQL Server reports an undeclared or unsupplied

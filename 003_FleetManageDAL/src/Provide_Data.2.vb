@@ -20,9 +20,8 @@ Partial Public Class Provide_Data
 
         ' @UserPass/UserPass
         Dim prmUserPass As SqlParameter
-        prmUserPass = New SqlParameter("@UserPass", SqlDbType.NVarChar, 20)
-        ' The password is stored encrypted. The parameter is capped at 20 characters, and
-        ' SqlClient cuts longer input strings to that Size, so the encrypted text must fit in 20.
+        prmUserPass = New SqlParameter("@UserPass", SqlDbType.NVarChar, 60)
+        ' The password is stored encrypted, 3 characters per character, in the 60 of the column.
         prmUserPass.Value = "" & Fleet_Manage.DAL.Globals.EncryptText(CStr(e.UserPass))
         cmd.Parameters.Add(prmUserPass)
 

@@ -696,7 +696,7 @@ Partial Public Class Provide_Data
         Dim p As SqlParameter
 
 
-        p = New SqlParameter("@UserPass", SqlDbType.NVarChar, 20)
+        p = New SqlParameter("@UserPass", SqlDbType.NVarChar, 60)
         p.Value = "" & EncryptText(CStr(e.UserPass))
         cm.Parameters.Add(p)
 

@@ -28,11 +28,13 @@ Public Class AdminJobsTests
 
     <Fact>
     Public Sub User_Role_Right_Jobs()
-        Dim u As New AppUser With {.UserName = Uniq("user"), .UserPass = "κλειδί", .UserFullName = "Ελένη Κ."}
+        Dim u As New AppUser With {.UserName = Uniq("user"), .UserPass = "nikos2024", .UserFullName = "Ελένη Κ."}
         u.UserID = Provide_Data.AddSqlAppUser(u)
-        Assert.Equal(u.UserID, Load_Data.LoadAppUserFromDbWithUserName("κλειδί", u.UserName).UserID)
+        Assert.Equal(u.UserID, Load_Data.LoadAppUserFromDbWithUserName("nikos2024", u.UserName).UserID)
         u.UserFullName = "Ελένη Καρρά"
+        u.UserPass = "κλειδί-Ελένης"
         Provide_Data.UpdateSqlAppUser(u)
+        Assert.Equal(u.UserID, Load_Data.LoadAppUserFromDbWithUserName("κλειδί-Ελένης", u.UserName).UserID)
         Assert.Equal("Ελένη Καρρά", Load_Data.LoadAppUserFromDb(u.UserID).UserFullName)
 
         Dim r As New Role With {.RoleDescr = Uniq("Γραμματεία "), .AppID = 71}
@@ -55,7 +57,7 @@ Public Class AdminJobsTests
         Provide_Data.AddSqlUserRole(New UserRole With {.UserID = u.UserID, .RoleID = 1})
         Assert.Throws(Of SqlException)(Sub() Provide_Data.DeleteSqlAppUser(u.UserID))
         Provide_Data.DeleteSqlAppUserTrans(u.UserID)
-        Assert.Null(Load_Data.LoadAppUserFromDbWithUserName("κλειδί", u.UserName))
+        Assert.Null(Load_Data.LoadAppUserFromDbWithUserName("κλειδί-Ελένης", u.UserName))
     End Sub
 
     <Fact>
@@ -137,6 +139,9 @@ Public Class AdminJobsTests
         Dim fd As Pro_Timol_Detail = Find(Load_Data.LoadAllPro_Timol_DetailFromDb("", CStr(t.TimolID), "", -1), "TimolDetailID", d.TimolDetailID)
         Assert.Equal(120D, CDec(fd.Posotita))
         Assert.Equal("Πετρέλαιο κίνησης", fd.OikEidosDescr)
+        ' The lines of a supplier's pre-invoices, by the supplier's tax number (OikProm 1, 094012345).
+        Assert.NotNull(Find(Load_Data.LoadAllPro_Timol_DetailFromDb("", "", "094012345", -1), "TimolDetailID", d.TimolDetailID))
+        Assert.Null(Find(Load_Data.LoadAllPro_Timol_DetailFromDb("", "", "045678901", -1), "TimolDetailID", d.TimolDetailID))
 
         ' A header with lines is refused until its lines are gone.
         Assert.Throws(Of SqlException)(Sub() Provide_Data.DeleteSqlPro_Timol(t.TimolID))

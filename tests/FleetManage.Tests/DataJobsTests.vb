@@ -234,6 +234,10 @@ Public Class DataJobsTests
         Dim emp As Long = Provide_Data.AddSqlEmployee(New Employee With {.Empl_FName = "Μαρία", .Empl_LName = Uniq("Εργάτρια")})
         Provide_Data.AddSqlEmployee_Action(New Employee_Action With {.Action_ID = a.Action_ID, .Empl_ID = emp})
         Assert.NotNull(Find(Load_Data.LoadAction_EmployeesFromDb("", CStr(a.Action_ID), "", "", "", "", -1), "Empl_ID", emp))
+        Dim others As Long = Provide_Data.AddSqlEmployee(New Employee With {.Empl_FName = "Νίκος", .Empl_LName = Uniq("Εργάτης")})
+        Dim onBoard As EmployeeCollection = Load_Data.LoadAllEmployeeFromDb("", CStr(a.Action_ID), "", "", "", "", -1)
+        Assert.Equal(1, onBoard.Count)
+        Assert.Equal(emp, CLng(onBoard(0).Empl_ID))
         Dim ev As New F_Event With {.Action_ID = a.Action_ID, .Event_Date = New Date(2024, 3, 4), .Event_Text = "Λάστιχο"}
         ev.Event_ID = Provide_Data.AddSqlEvent(ev)
         ev.Event_Text = "Σκασμένο λάστιχο"
