@@ -124,6 +124,7 @@ Public Class frm_EditAction
             Case API.ButtonTag.tagDelete
                 Call DeleteAction()
             Case API.ButtonTag.tagEdit
+                If Not Toolbar1.EditEnabled Then Exit Sub
                 Call EnableFields(True)
                 txt_ActionID.ReadOnly = True
             Case API.ButtonTag.tagNew

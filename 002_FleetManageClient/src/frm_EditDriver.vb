@@ -153,6 +153,11 @@ Public Class frm_EditDriver
 
             FillObject(o)
             If txt_ID.Text = "" Then
+                ' Demo mode holds at most 10 drivers, whichever way the new record was opened.
+                If Globals.Mode_Demo And Globals.Demo_Count("Driver") > 9 Then
+                    MessageBox.Show("Δεν επιτρέπεται η εισαγωγή περισσότερων από 10 εγγραφών.", "Περιορισμένη Λειτουργικότητα...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Return False
+                End If
                 lID = Provide_Data.AddSqlDriver(o)
                 txt_ID.Text = CStr(lID)
                 o.Driver_ID = lID

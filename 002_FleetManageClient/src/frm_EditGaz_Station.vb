@@ -123,8 +123,8 @@ Public Class frm_EditGaz_Station
                 Return False
             End If
             If Me.txt_ID.Text = "" Then
-                ' The duplicate tax number check runs only for new records, not on update.
-                If Globals.Uniq_AFM("Gaz_Station", txt_afm.Num_Text) Then
+                ' The duplicate tax number check runs only for new records with one typed, not on update.
+                If Me.txt_afm.Num_Text <> "" AndAlso Globals.Uniq_AFM("Gaz_Station", txt_afm.Num_Text) Then
                     MessageBox.Show("Υπάρχει καταχώρηση με το ίδιο ΑΦΜ.", "Σφάλμα Καταχώρησης...", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Me.txt_afm.Focus()
                     Return False

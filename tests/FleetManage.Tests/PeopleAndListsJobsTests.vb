@@ -238,8 +238,41 @@ Public Class PeopleAndListsJobsTests
                   End Sub)
             Assert.Equal({"Μη έγκυρος Αριθμός Α.Φ.Μ.", "Υπάρχει καταχώρηση με το ίδιο ΑΦΜ."}, s.Messages.ToArray())
             Assert.Equal(0, CInt(Scalar("select count(*) from Gaz_Station where GazSt_Descr = N'Πρατήριο Β'")))
+
+            ' No ΑΦΜ is no repeated ΑΦΜ: two stations without one are both stored.
+            Dim names() As String = {Uniq("Πρατήριο "), Uniq("Πρατήριο ")}
+            s.Run(Sub()
+                      For Each name As String In names
+                          Press(f, API.ButtonTag.tagNew)
+                          Box(f, "cmb_Descr").BoundText = name
+                          Press(f, API.ButtonTag.tagSave)
+                      Next
+                  End Sub, DialogResult.No)
+            ' Only the refused Πρατήριο Β is left unsaved.
+            Assert.Equal({"Να αποθηκευτούν οι αλλαγές της εγγραφής;"}, s.Messages.ToArray())
+            Assert.Equal(2, CInt(Scalar("select count(*) from Gaz_Station where GazSt_Descr in (@p0, @p1) and GazSt_AFM = ''", names(0), names(1))))
         End Using
         Exec("delete from Gaz_Station where GazSt_AFM = '094012348'")
+    End Sub
+
+    <Fact>
+    Public Sub Driver_Editor_KeepsTheDemoLimitOfTenDrivers()
+        Globals.SetConString(Fx.FreshConString())
+        For i As Integer = 1 To 10
+            Exec("insert into Driver (Dr_LName) values (@p0)", Uniq("Οδηγός "))
+        Next
+        Using f As New frm_EditDriver
+            f.InitData(CInt(Scalar("select max(Driver_ID) from Driver")))
+            f.Show()
+            Dim s As New UserScript
+            s.Run(Sub()
+                      Press(f, API.ButtonTag.tagNew)
+                      Box(f, "txt_LName").Text = "Ενδέκατος"
+                      Press(f, API.ButtonTag.tagSave)
+                  End Sub)
+            Assert.Equal({"Δεν επιτρέπεται η εισαγωγή περισσότερων από 10 εγγραφών."}, s.Messages.ToArray())
+        End Using
+        Assert.Equal(10, CInt(Scalar("select count(*) from Driver")))
     End Sub
 
     ' The passengers of a movement: chosen by ticking staff members (the list reads their number from its first
