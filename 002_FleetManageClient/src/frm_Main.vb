@@ -68,9 +68,24 @@ Public Class frm_Main
 
         If Globals.Database_Ver < Globals.Update_MaxVer Then
             Dim f As New frm_ManageDB
+            Gate_Open = True
             f.ShowDialog(Me)
+            Gate_Open = False
             f.Dispose()
+            ' Closed before the upgrade, its question answered OK: the program ends.
+            If Globals.Database_Ver < Globals.Update_MaxVer Then System.Windows.Forms.Application.Exit()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The gate ends the program with Application.Exit from its own Closing handler, and Mono then
+    ''' raises Closing on every open form, the gate included, which would ask its question again.
+    ''' That exit stops here, before the gate; Check_Version ends the program once the gate is closed.
+    ''' </summary>
+    Private Gate_Open As Boolean
+
+    Private Sub frm_Main_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If Gate_Open AndAlso e.CloseReason = CloseReason.ApplicationExitCall Then e.Cancel = True
     End Sub
 
     Private Sub Show_Child(ByVal f As Form)

@@ -77,30 +77,60 @@ Public Class StartTests
     Public Sub DatabaseBehindUpdateLfw_OpensTheUpgradeGate()
         Exec("update Torlafen_db_Version set Version_No = 0")
         Try
+            ' Closed before the upgrade: Cancel on the question keeps the gate open; once upgraded it closes
+            ' and the main window stays.
             Dim owner As Form = Nothing
             Dim tabs As New List(Of String)
+            Dim asked As New List(Of String)
             Using main As New frm_Main
+                Dim closes As Integer = 0
                 Using t As New System.Windows.Forms.Timer With {.Interval = 200}
                     AddHandler t.Tick, Sub()
+                                           If AnswerMessage(asked, DialogResult.Cancel) Then Return
                                            Dim f As Form = OpenForm("frm_ManageDB")
                                            If f Is Nothing Then Return
-                                           t.Stop()
-                                           owner = f.Owner
-                                           For Each p As TabPage In TabsOf(f).TabPages
-                                               tabs.Add(p.Text)
-                                           Next
-                                           ' As if the upgrade had run: closing then does not end the program.
-                                           Globals.Database_Ver = Globals.Update_MaxVer
-                                           f.Close()
+                                           closes += 1
+                                           If closes = 1 Then
+                                               owner = f.Owner
+                                               For Each p As TabPage In TabsOf(f).TabPages
+                                                   tabs.Add(p.Text)
+                                               Next
+                                           Else
+                                               t.Stop()
+                                               ' As if the upgrade had run: closing then does not end the program.
+                                               Globals.Database_Ver = Globals.Update_MaxVer
+                                           End If
+                                           ' Closed from the window's own messages, so that this timer answers the question.
+                                           f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
                                        End Sub
                     t.Start()
-                    main.Check_Version()
+                    ' Shown runs the gate.
+                    main.Show()
                 End Using
                 Assert.Same(main, owner)
+                Assert.False(main.IsDisposed)
             End Using
             ' Update.lfw holds upgrade script 1; the database says 0.
             Assert.Equal(1, Globals.Update_MaxVer)
             Assert.Equal({"Αναβάθμιση"}, tabs.ToArray())
+            Assert.Equal({"Η ενημέρωση της Βάσης Δεδομένων δεν ολοκληρώθηκε." & vbCrLf & "Η εφαρμογή θα τερματιστεί."}, asked.ToArray())
+
+            ' OK on the question ends the program: the question once, then every window closed.
+            asked.Clear()
+            Using main As New frm_Main
+                Using t As New System.Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler t.Tick, Sub()
+                                           If AnswerMessage(asked, If(asked.Count = 0, DialogResult.OK, DialogResult.Cancel)) Then Return
+                                           Dim f As Form = OpenForm("frm_ManageDB")
+                                           If f IsNot Nothing Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                                       End Sub
+                    t.Start()
+                    main.Show()
+                End Using
+                Assert.Equal(1, asked.Count)
+                Assert.True(main.IsDisposed)
+            End Using
+            System.Windows.Forms.Application.DoEvents()
         Finally
             Exec("update Torlafen_db_Version set Version_No = 1")
         End Try
@@ -112,6 +142,19 @@ Public Class StartTests
         Assert.Equal(1, Globals.Database_Ver)
         Assert.Null(OpenForm("frm_ManageDB"))
     End Sub
+
+    ' Answers the message box on top, if any, recording its text.
+    Private Shared Function AnswerMessage(ByVal asked As List(Of String), ByVal answer As DialogResult) As Boolean
+        For Each box As Form In System.Windows.Forms.Application.OpenForms
+            If box.Visible AndAlso box.GetType().Name = "MessageBoxForm" Then
+                Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                asked.Add(CStr(box.GetType().GetField("msgbox_text", flags).GetValue(box)))
+                box.GetType().GetMethod(If(answer = DialogResult.OK, "Ok", answer.ToString()) & "Click", flags).Invoke(box, New Object() {Nothing, EventArgs.Empty})
+                Return True
+            End If
+        Next
+        Return False
+    End Function
 
     <Fact>
     Public Sub EveryMenuEntry_OpensItsForm()
