@@ -25,29 +25,33 @@ Public Class NavigationToolbar
 
     Private m_TotalRec As Integer = 0
     Private m_CurrentRecord As Integer = -1
+    Private m_ShowPrint As Boolean = False
 
     Public Sub New()
         MyBase.New()
         Me.Dock = DockStyle.Top
         Me.Height = 28
         Me.TabStop = False
+        ' Without Print the buttons end at 389, inside the narrowest editors (396: garage, filling station);
+        ' Print takes room only when shown.
         Dim x As Integer = 2
         AddButton(bt_First, "|<", "Πρώτη εγγραφή", API.ButtonTag.tagFirst, 24, x)
         AddButton(bt_Previous, "<", "Προηγούμενη εγγραφή", API.ButtonTag.tagPrevious, 24, x)
         lbl_Record.Location = New Point(x, 6)
-        lbl_Record.Size = New Size(56, 16)
+        lbl_Record.Size = New Size(50, 16)
         lbl_Record.TextAlign = ContentAlignment.MiddleCenter
         Me.Controls.Add(lbl_Record)
-        x += 58
+        x += 52
         AddButton(bt_Next, ">", "Επόμενη εγγραφή", API.ButtonTag.tagNext, 24, x)
         AddButton(bt_Last, ">|", "Τελευταία εγγραφή", API.ButtonTag.tagLast, 24, x)
-        x += 6
+        x += 4
         AddButton(bt_New, "Νέα", "Νέα εγγραφή (F3)", API.ButtonTag.tagNew, 34, x)
-        AddButton(bt_Edit, "Διόρθ.", "Διόρθωση (F2)", API.ButtonTag.tagEdit, 40, x)
-        AddButton(bt_Save, "Αποθ.", "Αποθήκευση (F10)", API.ButtonTag.tagSave, 40, x)
-        AddButton(bt_Delete, "Διαγρ.", "Διαγραφή", API.ButtonTag.tagDelete, 40, x)
+        AddButton(bt_Edit, "Διόρθ.", "Διόρθωση (F2)", API.ButtonTag.tagEdit, 36, x)
+        AddButton(bt_Save, "Αποθ.", "Αποθήκευση (F10)", API.ButtonTag.tagSave, 36, x)
+        AddButton(bt_Delete, "Διαγρ.", "Διαγραφή", API.ButtonTag.tagDelete, 36, x)
         AddButton(bt_Print, "Εκτ.", "Εκτύπωση", API.ButtonTag.tagPrint, 32, x)
-        AddButton(bt_Search, "Αναζ.", "Αναζήτηση (F8)", API.ButtonTag.tagSearch, 38, x)
+        x -= bt_Print.Width + 1
+        AddButton(bt_Search, "Αναζ.", "Αναζήτηση (F8)", API.ButtonTag.tagSearch, 34, x)
         AddButton(bt_Help, "?", "Βοήθεια (F1)", API.ButtonTag.tagHelp, 24, x)
         AddButton(bt_Close, "X", "Κλείσιμο (Esc)", API.ButtonTag.tagClose, 24, x)
         bt_Print.Visible = False
@@ -157,9 +161,16 @@ Public Class NavigationToolbar
     ''' <summary>Shows or hides the Print button (hidden unless set).</summary>
     Public Property ShowPrint() As Boolean
         Get
-            Return bt_Print.Visible
+            Return m_ShowPrint
         End Get
         Set(ByVal value As Boolean)
+            ' Search, Help and Close make room for Print, or close its gap.
+            If value <> m_ShowPrint Then
+                For Each b As Button In New Button() {bt_Search, bt_Help, bt_Close}
+                    b.Left += If(value, 1, -1) * (bt_Print.Width + 1)
+                Next
+            End If
+            m_ShowPrint = value
             bt_Print.Visible = value
         End Set
     End Property

@@ -46,6 +46,16 @@ Public Class TorlafenParamTextBox
         End Set
     End Property
 
+    ''' <summary>The box's text, as a form hands a typed name over (frm_LookUp's New).</summary>
+    Public Overrides Property Text() As String
+        Get
+            Return txt_Text.Text
+        End Get
+        Set(ByVal value As String)
+            txt_Text.Text = value
+        End Set
+    End Property
+
     Public Property [ReadOnly]() As Boolean
         Get
             Return m_ReadOnly

@@ -1,5 +1,6 @@
 ''' <summary>
-''' An address in six boxes: road, number, city, post code, prefecture (Nomos) and country.
+''' An address in six boxes, one under the other: road, number, city, prefecture (Nomos), country and
+''' post code. The forms put their own labels beside the rows; the control has none.
 ''' </summary>
 Public Class TorlafenSelectAddress_Zip
     Inherits System.Windows.Forms.UserControl
@@ -14,25 +15,19 @@ Public Class TorlafenSelectAddress_Zip
     Public Sub New()
         MyBase.New()
         Me.Size = New Size(188, 144)
-        AddRow("Οδός", txt_Road, 0)
-        AddRow("Αριθμός", txt_No, 1)
-        AddRow("Πόλη", txt_City, 2)
-        AddRow("Τ.Κ.", txt_Zip, 3)
-        AddRow("Νομός", txt_Nomos, 4)
-        AddRow("Χώρα", txt_Country, 5)
+        AddRow(txt_Road, 0)
+        AddRow(txt_No, 1)
+        AddRow(txt_City, 2)
+        AddRow(txt_Nomos, 3)
+        AddRow(txt_Country, 4)
+        AddRow(txt_Zip, 5)
     End Sub
 
-    Private Sub AddRow(ByVal sLabel As String, ByVal t As TextBox, ByVal iRow As Integer)
-        Dim l As New Label
-        l.Text = sLabel
-        l.TextAlign = ContentAlignment.MiddleRight
-        l.Location = New Point(0, iRow * 24)
-        l.Size = New Size(58, 21)
-        t.Location = New Point(62, iRow * 24)
-        t.Size = New Size(126, 21)
+    Private Sub AddRow(ByVal t As TextBox, ByVal iRow As Integer)
+        t.Location = New Point(0, iRow * 24 + 2)
+        t.Size = New Size(188, 21)
         t.Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right
         t.TabIndex = iRow
-        Me.Controls.Add(l)
         Me.Controls.Add(t)
     End Sub
 

@@ -78,7 +78,8 @@ Public Class TorlafenSelectOtaDD
             If value Is Nothing OrElse value Is DBNull.Value Then
                 cmb_DD.SelectedIndex = -1
             Else
-                cmb_DD.SelectedValue = value
+                ' The list holds DDID as Long; a value of another type matches no item.
+                cmb_DD.SelectedValue = CLng(value)
             End If
         End Set
     End Property

@@ -39,6 +39,11 @@ Partial Class frm_EditDriver
     Friend WithEvents txt_Tel As System.Windows.Forms.TextBox
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents txt_TelMobile As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.txt_ID = New System.Windows.Forms.TextBox
@@ -64,6 +69,11 @@ Partial Class frm_EditDriver
         Me.txt_Tel = New System.Windows.Forms.TextBox
         Me.Label11 = New System.Windows.Forms.Label
         Me.txt_TelMobile = New System.Windows.Forms.TextBox
+        Me.Label12 = New System.Windows.Forms.Label
+        Me.Label13 = New System.Windows.Forms.Label
+        Me.Label14 = New System.Windows.Forms.Label
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.Label16 = New System.Windows.Forms.Label
         Me.SuspendLayout()
         '
         'Toolbar1
@@ -213,11 +223,51 @@ Partial Class frm_EditDriver
         '
         'Label9
         '
-        Me.Label9.Location = New System.Drawing.Point(4, 148)
+        Me.Label9.Location = New System.Drawing.Point(4, 150)
         Me.Label9.Name = "Label9"
-        Me.Label9.Size = New System.Drawing.Size(40, 21)
-        Me.Label9.Text = "Δ/νση"
+        Me.Label9.Size = New System.Drawing.Size(100, 21)
+        Me.Label9.Text = "Οδός"
         Me.Label9.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label12
+        '
+        Me.Label12.Location = New System.Drawing.Point(4, 174)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(100, 21)
+        Me.Label12.Text = "Αριθμός"
+        Me.Label12.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label13
+        '
+        Me.Label13.Location = New System.Drawing.Point(4, 198)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(100, 21)
+        Me.Label13.Text = "Πόλη"
+        Me.Label13.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label14
+        '
+        Me.Label14.Location = New System.Drawing.Point(4, 222)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(100, 21)
+        Me.Label14.Text = "Νομός"
+        Me.Label14.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label15
+        '
+        Me.Label15.Location = New System.Drawing.Point(4, 246)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(100, 21)
+        Me.Label15.Text = "Χώρα"
+        Me.Label15.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label16
+        '
+        Me.Label16.Location = New System.Drawing.Point(4, 270)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(100, 21)
+        Me.Label16.Text = "ΤΚ"
+        Me.Label16.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cmb_Addr
         '
@@ -227,10 +277,10 @@ Partial Class frm_EditDriver
         Me.cmb_Addr.AddrNomos = ""
         Me.cmb_Addr.AddrRoad = ""
         Me.cmb_Addr.AddrZip = ""
-        Me.cmb_Addr.Location = New System.Drawing.Point(46, 148)
+        Me.cmb_Addr.Location = New System.Drawing.Point(108, 148)
         Me.cmb_Addr.Name = "cmb_Addr"
         Me.cmb_Addr.ReadOnly = False
-        Me.cmb_Addr.Size = New System.Drawing.Size(232, 144)
+        Me.cmb_Addr.Size = New System.Drawing.Size(170, 144)
         Me.cmb_Addr.TabIndex = 9
         '
         'Label10
@@ -290,6 +340,11 @@ Partial Class frm_EditDriver
         Me.Controls.Add(Me.txt_Tel)
         Me.Controls.Add(Me.Label11)
         Me.Controls.Add(Me.txt_TelMobile)
+        Me.Controls.Add(Me.Label12)
+        Me.Controls.Add(Me.Label13)
+        Me.Controls.Add(Me.Label14)
+        Me.Controls.Add(Me.Label15)
+        Me.Controls.Add(Me.Label16)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False

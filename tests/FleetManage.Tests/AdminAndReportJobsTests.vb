@@ -304,6 +304,8 @@ Public Class AdminAndReportJobsTests
     Public Sub MunicipalityAndAppParameters_SavedWithShiftsAndVat()
         Dim ota As New Ota With {.OtaDescr = Uniq("Δήμος Αγιάς "), .IsDimos = True}
         ota.OtaID = Provide_Data.AddSqlOta(ota)
+        Dim dd As New DD With {.OtaID = ota.OtaID, .DDDescr = Uniq("Δ.Δ. Αγιάς ")}
+        dd.DDID = Provide_Data.AddSqlDD(dd)
         Dim messages As New List(Of String)
         Dim f As New frm_EditParamsOTA
         f.Show()
@@ -317,6 +319,7 @@ Public Class AdminAndReportJobsTests
         Dim picker = Ctl(Of TorlafenSelectOtaDD)(f, "TorlafenSelectOtaDD1")
         picker.OtaID = ota.OtaID
         picker.OtaName = ota.OtaDescr
+        picker.Controls.OfType(Of ComboBox)().First().SelectedIndex = 0
         Ctl(Of TextBox)(f, "txt_Onomastiki").Text = "Αγιά"
         Ctl(Of TextBox)(f, "txt_Geniki").Text = "Αγιάς"
         Ctl(Of Torlafen_NumericTextBox)(f, "txt_Num_FPA").Num_Text = "13"
@@ -337,17 +340,21 @@ Public Class AdminAndReportJobsTests
         Assert.Equal(CInt(ota.OtaID), CInt(Scalar("select OTA_ID from Torlafen_Ota_Params")))
         Assert.Equal("07:00 - 15:00", CStr(Scalar("select DefValue from Torlafen_DefaultValues where DefValueName = @p0", shift)))
 
-        ' The shift is deleted from the reopened form.
+        ' The shift is deleted from the reopened form, which shows the district and saves it again.
         f = New frm_EditParamsOTA
         f.Show()
         System.Windows.Forms.Application.DoEvents()
+        Assert.Equal(dd.DDDescr, Ctl(Of TorlafenSelectOtaDD)(f, "TorlafenSelectOtaDD1").DDName)
         tabs = Ctl(Of TabControl)(f, "TabControl1")
         tabs.SelectedTab = tabs.TabPages("TabPage2")
         shifts = Ctl(Of Janus.Windows.EditControls.UIComboBox)(f, "cmb_Vardies")
         shifts.SelectedIndex = Enumerable.Range(0, shifts.Items.Count).First(Function(i) CStr(shifts.Items(i).Value) = shift)
         Ctl(Of Button)(f, "ubt_Del_Vardia").PerformClick()
         Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_DefaultValues where DefValueName = @p0", shift)))
-        f.Close()
+        Using New Answerer(messages)
+            Ctl(Of Button)(f, "Button1").PerformClick()
+        End Using
+        Assert.Equal(CLng(dd.DDID), CLng(Scalar("select OTA_DD_ID from Torlafen_Ota_Params")))
     End Sub
 
     <Fact>

@@ -73,8 +73,8 @@ Public Class PeopleAndListsJobsTests
     End Sub
 
     ' The look-up's New button: a plain list takes the typed text as a new entry and returns it; a list with its own
-    ' editor (Vehicle_Categ: code and description, returned as its description) opens it on a new record holding
-    ' the typed text.
+    ' editor (Vehicle_Categ: code and description, returned as its description; Garage: its name) opens it on a new
+    ' record holding the typed text.
     <Fact>
     Public Sub LookUp_New_AddsTheTypedEntry_OrOpensItsEditor()
         Dim doy As String = Uniq("ΔΟΥ ")
@@ -99,6 +99,22 @@ Public Class PeopleAndListsJobsTests
         Assert.Equal(categ, picked.BoundText)
         Exec("delete from Vehicle_Categ where Vehicle_Categ_ID = @p0", CStr(id))
         Exec("delete from TORLAFEN_DOY where DOY_Descr = @p0", doy)
+
+        Dim garage As String = Uniq("Συνεργείο ")
+        Dim shown As String = Nothing
+        s.On("frm_EditGarage", Sub(f)
+                                   shown = Box(f, "cmb_Descr").BoundText
+                                   Box(f, "txt_afm").Num_Text = "112233441"
+                                   Press(f, API.ButtonTag.tagSave)
+                                   Press(f, API.ButtonTag.tagClose)
+                               End Sub)
+        picked = PickFromLookUp("Garage", False, garage, Sub(f)
+                                                            s.Run(Sub() CType(Box(f, "bttnNew"), Button).PerformClick())
+                                                            CType(Box(f, "bt_Search"), Button).PerformClick()
+                                                        End Sub)
+        Assert.Equal(garage, shown)
+        Assert.Equal(garage, picked.BoundText)
+        Exec("delete from Garage where Gar_Descr = @p0", garage)
     End Sub
 
     <Fact>
@@ -333,6 +349,8 @@ Public Class PeopleAndListsJobsTests
             Using main As New frm_Main
                 main.Show()
                 Dim f As Form = OpenFromMenu(main, "Συνεργεία")
+                ' The narrow editor holds its whole toolbar.
+                Assert.True(CType(Box(f, "Toolbar1"), Control).Controls.OfType(Of Button)().Max(Function(b As Button) b.Right) <= f.ClientSize.Width)
                 Dim s As New UserScript
                 ' With no garage stored the window opens on a blank record, and New asks whether to save it.
                 s.Run(Sub() Press(f, API.ButtonTag.tagNew), DialogResult.No)

@@ -217,6 +217,9 @@ Public Class VehicleJobsTests
                 Click(f, "ubt_Select")
                 Dim works As Janus.Windows.GridEX.GridEX = Ctl(f, "GridEX1")
                 Assert.Equal(work, CStr(works.GetRow(0).Cells("Work_Descr").Value))
+                ' "Εκτ." offers the repair's reports and leaves the editor open.
+                ui.Next("frm_SelectReportSmall", Sub(r) r.Close())
+                Tool(f, API.ButtonTag.tagPrint)
                 Typed(f, "txt_InvoiceNo", "ΤΠΥ 78")
             End Sub,
             Sub(rid)
