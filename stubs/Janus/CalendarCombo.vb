@@ -1,6 +1,7 @@
 ' Stand-in for Janus.Windows.CalendarCombo.CalendarCombo: a date box on DateTimePicker that can be empty.
-' BindableValue is DBNull.Value when empty, else the Date; setting Nothing/DBNull or Text = "" empties it,
-' Delete or Backspace empties it from the keyboard, picking a date fills it.
+' BindableValue is DBNull.Value when empty, else the Date (a date box, whose format shows no time, gives the
+' date alone); setting Nothing/DBNull or Text = "" empties it, Delete or Backspace empties it from the keyboard,
+' picking a date in the drop-down calendar fills it (also the day it already holds).
 Namespace Janus.Windows.CalendarCombo
 
     Public Enum DateFormat
@@ -35,6 +36,9 @@ Namespace Janus.Windows.CalendarCombo
         Public Sub New()
             MyBase.Format = DateTimePickerFormat.Custom
             ApplyFormat()
+            ' Mono's picker keeps its calendar in this field and sets no value when the day it holds is picked.
+            Dim calendar = TryCast(GetType(DateTimePicker).GetField("month_calendar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me), MonthCalendar)
+            If calendar IsNot Nothing Then AddHandler calendar.DateSelected, Sub() If _isNull Then SetState(False, Nothing)
         End Sub
 
         Public ReadOnly Property DropDownCalendar As New CalendarDropDown
@@ -66,7 +70,7 @@ Namespace Janus.Windows.CalendarCombo
 
         Public Property BindableValue As Object
             Get
-                Return If(_isNull, CObj(DBNull.Value), MyBase.Value)
+                Return If(_isNull, CObj(DBNull.Value), Value)
             End Get
             Set(value As Object)
                 If value Is Nothing OrElse TypeOf value Is DBNull Then
@@ -79,7 +83,7 @@ Namespace Janus.Windows.CalendarCombo
 
         Public Shadows Property Value As Date
             Get
-                Return MyBase.Value
+                Return If(ShownFormat.IndexOfAny("Hhms".ToCharArray()) >= 0, MyBase.Value, MyBase.Value.Date)
             End Get
             Set(value As Date)
                 SetState(False, value)
@@ -112,9 +116,16 @@ Namespace Janus.Windows.CalendarCombo
             If Not Object.Equals(before, BindableValue) Then RaiseEvent BindableValueChanged(Me, EventArgs.Empty)
         End Sub
 
-        ' An empty box shows a blank format.
+        Private ReadOnly Property ShownFormat As String
+            Get
+                Return If(_dateFormat = DateFormat.DDMMYYYY, "dd/MM/yyyy", _customFormat)
+            End Get
+        End Property
+
+        ' An empty box shows a blank format (Mono's picker repaints only when asked).
         Private Sub ApplyFormat()
-            MyBase.CustomFormat = If(_isNull, " ", If(_dateFormat = DateFormat.DDMMYYYY, "dd/MM/yyyy", _customFormat))
+            MyBase.CustomFormat = If(_isNull, " ", ShownFormat)
+            Invalidate()
         End Sub
 
         Protected Overrides Sub OnValueChanged(eventargs As EventArgs)

@@ -119,11 +119,7 @@ Namespace Janus.Windows.EditControls
         Public Shadows Property SelectedValue As Object
             Get
                 If SelectedItem IsNot Nothing Then Return SelectedItem.Value
-                If Text = "" Then Return Nothing
-                For i = 0 To Items.Count - 1
-                    If Items(i).Text = Text Then Return Items(i).Value
-                Next
-                Return Text
+                Return If(Text = "", Nothing, Text)
             End Get
             Set(value As Object)
                 For i = 0 To Items.Count - 1

@@ -46,6 +46,13 @@ Namespace Janus.Windows.GridEX
                 Return MyBase.ProcessDataGridViewKey(e)
             End Function
 
+            ' A right-click on a selected row keeps the selection for the context menu (Mono's grid would
+            ' select the clicked row alone).
+            Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+                If e.Button = MouseButtons.Right AndAlso HitTest(e.X, e.Y).RowIndex >= 0 AndAlso Rows(HitTest(e.X, e.Y).RowIndex).Selected Then Return
+                MyBase.OnMouseDown(e)
+            End Sub
+
             ' The rows are added by hand (the grid is never data-bound). Mono's DataGridView re-binds when the
             ' form's BindingContext is first made and moves the current cell to the first row; skip that.
             Protected Overrides Sub OnBindingContextChanged(e As EventArgs)
@@ -59,6 +66,7 @@ Namespace Janus.Windows.GridEX
         Private ReadOnly _nav As New Panel
         Private ReadOnly _navLabel As New Label
         Private _root As GridEXTable
+        Private _designRoot As GridEXTable
         Private _source As Object
         Private _layout As GridEXLayout
         Private _view As View = View.TableView
@@ -160,11 +168,14 @@ Namespace Janus.Windows.GridEX
             End Get
             Set(value As Object)
                 _source = value
-                If _root.Columns.Count = 0 Then
+                ' A table with no columns takes the source's: the grid's, and the designer's that a layout file
+                ' replaced (the search forms keep its columns to compare with the grid's when they close).
+                For Each t In {_root, _designRoot}
+                    If t Is Nothing OrElse t.Columns.Count > 0 Then Continue For
                     For Each p As PropertyDescriptor In ItemProperties(value)
-                        _root.Columns.AddQuiet(New GridEXColumn With {.Key = p.Name, .Caption = p.Name, .DataMember = p.Name})
+                        t.Columns.AddQuiet(New GridEXColumn With {.Key = p.Name, .Caption = p.Name, .DataMember = p.Name})
                     Next
-                End If
+                Next
                 Rebuild()
             End Set
         End Property
@@ -387,6 +398,7 @@ Namespace Janus.Windows.GridEX
 #Region "Layout files and field chooser"
         Public Sub LoadLayoutFile(stream As Stream)
             Dim xml = New StreamReader(stream, Encoding.UTF8).ReadToEnd()
+            If _designRoot Is Nothing Then _designRoot = _root
             RootTable = GridEXTable.FromLayout(xml)
         End Sub
 
