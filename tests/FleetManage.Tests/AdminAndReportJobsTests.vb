@@ -326,6 +326,14 @@ Public Class AdminAndReportJobsTests
         shifts.Text = "07:00 - 15:00"
         Ctl(Of Button)(f, "ubt_Add_Vardia").PerformClick()
         Dim shift As String = CStr(shifts.Items(shifts.Items.Count - 1).Value)
+        ' A second shift, typed over the one the list now shows (the first key press in Mono's box leaves
+        ' the list's item), is stored at once with its text.
+        Dim typing As Control = CType(GetType(ComboBox).GetField("textbox_ctrl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(shifts), Control)
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(typing, {New KeyPressEventArgs("1"c)})
+        shifts.Text = "15:00 - 23:00"
+        Ctl(Of Button)(f, "ubt_Add_Vardia").PerformClick()
+        Dim second As String = CStr(shifts.Items(shifts.Items.Count - 1).Value)
+        Assert.Equal("15:00 - 23:00", CStr(Scalar("select DefValue from Torlafen_DefaultValues where DefValueName = @p0", second)))
         messages.Clear()
         Using New Answerer(messages)
             Ctl(Of Button)(f, "Button1").PerformClick()
@@ -344,9 +352,11 @@ Public Class AdminAndReportJobsTests
         tabs = Ctl(Of TabControl)(f, "TabControl1")
         tabs.SelectedTab = tabs.TabPages("TabPage2")
         shifts = Ctl(Of Janus.Windows.EditControls.UIComboBox)(f, "cmb_Vardies")
-        shifts.SelectedIndex = Enumerable.Range(0, shifts.Items.Count).First(Function(i) CStr(shifts.Items(i).Value) = shift)
-        Ctl(Of Button)(f, "ubt_Del_Vardia").PerformClick()
-        Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_DefaultValues where DefValueName = @p0", shift)))
+        For Each name As String In {shift, second}
+            shifts.SelectedIndex = Enumerable.Range(0, shifts.Items.Count).First(Function(i) CStr(shifts.Items(i).Value) = name)
+            Ctl(Of Button)(f, "ubt_Del_Vardia").PerformClick()
+            Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_DefaultValues where DefValueName = @p0", name)))
+        Next
         f.Close()
     End Sub
 

@@ -127,8 +127,8 @@ Public Class VehicleJobsTests
             Sub(ui, f)
                 Pick(ui, f, "cmb_Insur_Co", insurer)
                 Typed(f, "txt_ContractNo", "ΣΥΜ-4471")
-                Ctl(Of Janus.Windows.CalendarCombo.CalendarCombo)(f, "dt_FromDate").Value = #1/1/2024#
-                Ctl(Of Janus.Windows.CalendarCombo.CalendarCombo)(f, "dt_ToDate").Value = #12/31/2024#
+                PickDate(f, "dt_FromDate", #1/1/2024#)
+                PickDate(f, "dt_ToDate", #12/31/2024#)
                 Typed(f, "txt_Price", "350,50")
             End Sub,
             Sub(ui, f) Typed(f, "txt_ContractNo", "ΣΥΜ-4472"),
@@ -162,8 +162,8 @@ Public Class VehicleJobsTests
     Public Sub ExhaustGas_Card_Job_FromTheVehicleCard()
         RegisterJob("ubt_ExhaustGas_Card", "frm_SearchExhaustGas_Card", "frm_EditExhaustGas_Card", "E_ID",
             Sub(ui, f)
-                Ctl(Of Janus.Windows.CalendarCombo.CalendarCombo)(f, "dt_CDate").Value = #5/2/2024#
-                Ctl(Of Janus.Windows.CalendarCombo.CalendarCombo)(f, "dt_EDate").Value = #5/2/2025#
+                PickDate(f, "dt_CDate", #5/2/2024#)
+                PickDate(f, "dt_EDate", #5/2/2025#)
                 Typed(f, "txt_Comment", "Εντός ορίων")
             End Sub,
             Sub(ui, f) Typed(f, "txt_Comment", "Οριακά εντός"),
@@ -177,18 +177,26 @@ Public Class VehicleJobsTests
     Public Sub Fuel_Purchase_Job_FromTheVehicleCard()
         Dim station As String = Uniq("Πρατήριο ")
         Exec("insert into Gaz_Station (GazSt_Descr) values (@p0)", station)
+        ' The VAT of the setting, as the program reads it at start.
+        Globals.FPA = 24D
         RegisterJob("ubt_Fuel", "frm_SearchFuel_Purchase", "frm_EditFuel_Purchase", "F_Purchase_ID",
             Sub(ui, f)
                 Assert.NotEqual("", Ctl(Of Torlafen_NumericTextBox)(f, "txt_F_AA").Num_Text)
                 Pick(ui, f, "cmb_Gaz_Station", station)
-                Ctl(Of Janus.Windows.CalendarCombo.CalendarCombo)(f, "dt_Date").Value = #6/3/2024#
+                ' Today: the day a new box already holds.
+                PickDate(f, "dt_Date", Date.Today)
                 Typed(f, "txt_InvoiceNo", "ΤΔΑ 1182")
                 Typed(f, "txt_lt", "1,5")
                 Typed(f, "txt_volume", "40")
             End Sub,
-            Sub(ui, f) Typed(f, "txt_InvoiceNo", "ΤΔΑ 1183"),
+            Sub(ui, f)
+                ' The stored date's rule suggests the VAT of the setting.
+                Assert.Equal("Προτ. Φ.Π.Α. (24%)", Ctl(f, "Label7").Text)
+                Typed(f, "txt_InvoiceNo", "ΤΔΑ 1183")
+            End Sub,
             Sub(rid)
                 Assert.Equal("ΤΔΑ 1183", CStr(Scalar("select F_Purchase_InvoiceNo from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
+                Assert.Equal(Date.Today, CDate(Scalar("select F_Purchase_Date from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
                 Assert.Equal(40.0, CDbl(Scalar("select F_Purchase_volume from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
                 Assert.Equal(1.5, CDbl(Scalar("select F_Purchase_price_lt from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
                 Assert.Equal(station, CStr(Scalar("select g.GazSt_Descr from Fuel_Purchase p join Gaz_Station g on g.GazSt_ID = p.GazSt_ID where F_Purchase_ID = @p0", rid)))
@@ -202,7 +210,7 @@ Public Class VehicleJobsTests
         RegisterJob("ubt_Repair", "frm_SearchRepair", "frm_EditRepair", "Repair_ID",
             Sub(ui, f)
                 Assert.NotEqual("", Ctl(Of Torlafen_NumericTextBox)(f, "txt_R_AA").Num_Text)
-                Ctl(Of Janus.Windows.CalendarCombo.CalendarCombo)(f, "dt_Date").Value = #4/15/2024#
+                PickDate(f, "dt_Date", #4/15/2024#)
                 Typed(f, "txt_InvoiceNo", "ΤΠΥ 77")
                 Typed(f, "txt_Amount_Parts", "120")
                 Typed(f, "txt_Amount_Work", "80")
@@ -237,6 +245,8 @@ Public Class VehicleJobsTests
         Exec("insert into Employee (Empl_FName, Empl_LName) values ('Νίκος', @p0)", passenger)
         Dim incident As String = Uniq("Τρακάρισμα ")
         Exec("insert into Event_Type (Event_Type_Descr) values (@p0)", incident)
+        ' A shift of the settings: the movement stores its text.
+        Exec("insert into Torlafen_DefaultValues (AppID, DefValueName, DefValue) values (71, 'Vardia_1', @p0)", "Πρωινή")
         Try
             Using card As New frm_EditVehicles
                 card.InitData(CInt(vid))
@@ -250,9 +260,10 @@ Public Class VehicleJobsTests
                                                   Assert.Equal(vid, CLng(Ctl(Of TorlafenSelectTextBoxVehicle)(f, "cmb_Vehicle").BoundID))
                                                   Assert.NotEqual("", Ctl(Of Torlafen_NumericTextBox)(f, "txt_Action_Order_No").Num_Text)
                                                   For Each d As String In {"dt_Date_Order_Start", "dt_Date_Action_Start", "dt_Date_Action_End"}
-                                                      Ctl(Of Janus.Windows.CalendarCombo.CalendarCombo)(f, d).Value = #9/2/2024#
+                                                      PickDate(f, d, #9/2/2024#)
                                                   Next
                                                   Typed(f, "txt_Destination", "ΧΥΤΑ Ταγαράδων")
+                                                  Ctl(Of Janus.Windows.EditControls.UIComboBox)(f, "cmb_Vardies").SelectedIndex = 0
                                                   Ctl(Of Torlafen_NumericTextBox)(f, "txt_Num_Start_Km").Num_Text = "12500"
                                                   Ctl(Of Torlafen_NumericTextBox)(f, "txt_Num_End_Km").Num_Text = "12580"
                                                   Tool(f, API.ButtonTag.tagSave)
@@ -293,6 +304,7 @@ Public Class VehicleJobsTests
                     ui.Done()
                 End Using
                 Assert.Equal("ΧΥΤΑ Θεσσαλονίκης", CStr(Scalar("select Action_Destination from F_Action where Action_ID = @p0", id)))
+                Assert.Equal("Πρωινή", CStr(Scalar("select Vardia from F_Action where Action_ID = @p0", id)))
                 Assert.Equal(1, CInt(Scalar("select count(*) from Employee_Action where Action_ID = @p0", id)))
                 Assert.Equal("Γρατζουνιά στον προφυλακτήρα", CStr(Scalar("select Event_Text from Event where Action_ID = @p0", id)))
 
@@ -344,6 +356,57 @@ Public Class VehicleJobsTests
     End Sub
 
     <Fact>
+    Public Sub Vehicles_GridLayout_KeptForTheUserOverReopens()
+        ' The user's layout file, in the folder the main window makes at start.
+        Dim file As String = IO.Path.Combine(WinApp.StartupPath, "1032", Globals.UserName & "_Vehicles.gxl")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
+        IO.File.Delete(file)
+        Try
+            For i As Integer = 1 To 3
+                Using search As New frm_SearchVehicles
+                    search.Show()
+                    WinApp.DoEvents()
+                    Dim color As Janus.Windows.GridEX.GridEXColumn = Ctl(Of Janus.Windows.GridEX.GridEX)(search, "GridEX1").RootTable.Columns("Vehicle_Color")
+                    Assert.Equal(i = 1, color.Visible)
+                    color.Visible = False
+                    search.Close()
+                End Using
+                Assert.True(IO.File.Exists(file), "no layout file after close " & i)
+            Next
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Vehicles_DeleteRecords_OnARightClickedSelection_DeletesAllItsRows()
+        Dim prefix As String = Uniq("ΜΔΡ-")
+        DataJobsTests.NewVehicle(prefix & "1")
+        DataJobsTests.NewVehicle(prefix & "2")
+        Using search As New frm_SearchVehicles
+            search.Show()
+            WinApp.DoEvents()
+            Ctl(Of TabControl)(search, "TabControl1").SelectedIndex = 0
+            Typed(search, "txt_PlateNo", prefix)
+            Click(search, "bt_Search")
+            Dim grid As Janus.Windows.GridEX.GridEX = Ctl(search, "GridEX1")
+            Assert.Equal(2, grid.RowCount)
+            ' Both rows chosen (the first is, Ctrl+click adds the second), then a right-click on the second.
+            Dim rows As DataGridView = grid.Controls.OfType(Of DataGridView)().First()
+            rows.Rows(1).Selected = True
+            Dim cell As Drawing.Rectangle = rows.GetCellDisplayRectangle(rows.CurrentCell.ColumnIndex, 1, False)
+            GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rows, {New MouseEventArgs(MouseButtons.Right, 1, cell.X + 2, cell.Y + 2, 0)})
+            Using ui As New Screen
+                ui.Answer(DialogResult.Yes)
+                grid.ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Διαγραφή εγγραφών").PerformClick()
+                ui.Done()
+            End Using
+            Assert.Equal(0, CInt(Scalar("select count(*) from Vehicle where Vehicle_PlateNo like @p0", prefix & "%")))
+            search.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Registers_RefuseToSaveWhatTheirRulesForbid()
         Dim vid As Long = DataJobsTests.NewVehicle()
         Dim refused As New List(Of String)
@@ -371,7 +434,7 @@ Public Class VehicleJobsTests
         Dim card As New frm_EditExhaustGas_Card
         card.PreloadData(CInt(vid), "όχημα")
         card.InitData(-1)
-        tryToSave(card, Sub(f) Ctl(Of Janus.Windows.CalendarCombo.CalendarCombo)(f, "dt_CDate").Value = Date.Today.AddDays(1))
+        tryToSave(card, Sub(f) PickDate(f, "dt_CDate", Date.Today.AddDays(1)))
         Dim kteo As New frm_EditKteo
         kteo.PreloadData(CInt(vid), "όχημα")
         kteo.InitData(-1)
@@ -452,6 +515,19 @@ Public Class VehicleJobsTests
         Ctl(f, box).Controls.OfType(Of Button)().First().PerformClick()
         WinApp.DoEvents()
         Assert.Equal(filter, CType(Ctl(f, box), TorlafenSelectTextBox).BoundText)
+    End Sub
+
+    ''' <summary>
+    ''' Picks a day in a date box's drop-down calendar, as the person does: Mono's calendar sets the day
+    ''' and keeps the time of day the box held, and picking the day the box already holds changes no value.
+    ''' </summary>
+    Private Shared Sub PickDate(ByVal f As Control, ByVal name As String, ByVal day As Date)
+        Dim box As DateTimePicker = Shown(Ctl(f, name))
+        Dim calendar As MonthCalendar = GetType(DateTimePicker).GetField("month_calendar", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
+        GetType(DateTimePicker).GetMethod("DropDownMonthCalendar", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, Nothing)
+        calendar.SetDate(day)
+        GetType(MonthCalendar).GetMethod("OnDateSelected", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(calendar, {New DateRangeEventArgs(day, day)})
+        WinApp.DoEvents()
     End Sub
 
 #Region "Driving the forms"
