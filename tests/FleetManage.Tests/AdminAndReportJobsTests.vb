@@ -329,6 +329,14 @@ Public Class AdminAndReportJobsTests
         shifts.Text = "07:00 - 15:00"
         Ctl(Of Button)(f, "ubt_Add_Vardia").PerformClick()
         Dim shift As String = CStr(shifts.Items(shifts.Items.Count - 1).Value)
+        ' A second shift, typed over the one the list now shows (the first key press in Mono's box leaves
+        ' the list's item), is stored at once with its text.
+        Dim typing As Control = CType(GetType(ComboBox).GetField("textbox_ctrl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(shifts), Control)
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(typing, {New KeyPressEventArgs("1"c)})
+        shifts.Text = "15:00 - 23:00"
+        Ctl(Of Button)(f, "ubt_Add_Vardia").PerformClick()
+        Dim second As String = CStr(shifts.Items(shifts.Items.Count - 1).Value)
+        Assert.Equal("15:00 - 23:00", CStr(Scalar("select DefValue from Torlafen_DefaultValues where DefValueName = @p0", second)))
         messages.Clear()
         Using New Answerer(messages)
             Ctl(Of Button)(f, "Button1").PerformClick()
@@ -340,7 +348,7 @@ Public Class AdminAndReportJobsTests
         Assert.Equal(CInt(ota.OtaID), CInt(Scalar("select OTA_ID from Torlafen_Ota_Params")))
         Assert.Equal("07:00 - 15:00", CStr(Scalar("select DefValue from Torlafen_DefaultValues where DefValueName = @p0", shift)))
 
-        ' The shift is deleted from the reopened form, which shows the district and saves it again.
+        ' The shifts are deleted from the reopened form, which shows the district and saves it again.
         f = New frm_EditParamsOTA
         f.Show()
         System.Windows.Forms.Application.DoEvents()
@@ -348,9 +356,11 @@ Public Class AdminAndReportJobsTests
         tabs = Ctl(Of TabControl)(f, "TabControl1")
         tabs.SelectedTab = tabs.TabPages("TabPage2")
         shifts = Ctl(Of Janus.Windows.EditControls.UIComboBox)(f, "cmb_Vardies")
-        shifts.SelectedIndex = Enumerable.Range(0, shifts.Items.Count).First(Function(i) CStr(shifts.Items(i).Value) = shift)
-        Ctl(Of Button)(f, "ubt_Del_Vardia").PerformClick()
-        Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_DefaultValues where DefValueName = @p0", shift)))
+        For Each name As String In {shift, second}
+            shifts.SelectedIndex = Enumerable.Range(0, shifts.Items.Count).First(Function(i) CStr(shifts.Items(i).Value) = name)
+            Ctl(Of Button)(f, "ubt_Del_Vardia").PerformClick()
+            Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_DefaultValues where DefValueName = @p0", name)))
+        Next
         Using New Answerer(messages)
             Ctl(Of Button)(f, "Button1").PerformClick()
         End Using
