@@ -221,7 +221,7 @@ Public Class frm_EditInsurance
 
             Case API.ButtonTag.tagClose
                 Me.Close()
-            Case API.ButtonTag.tagPrint
+            Case API.ButtonTag.tagSearch
                 ' The form closes first, so the F8 keystroke goes to whichever window takes focus
                 ' next.
                 Me.Close()
