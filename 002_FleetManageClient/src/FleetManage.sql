@@ -1,5 +1,6 @@
 -- Schema and first rows of the main database of Fleet_Manage ("Διαχείριση Στόλου Οχημάτων", App_ID 71).
--- One batch, run on an empty database; with the SQL Server stand-in:
+-- Run on an empty database, in batches split at the lines GO (each view is a batch of its own); with the SQL Server
+-- stand-in:
 --   mono SqlServerStandIn.exe --data <folder> --create <database> --script FleetManage.sql
 -- Its first user is admin, password admin.
 
@@ -489,6 +490,23 @@ ALTER TABLE Repair ADD CONSTRAINT Repair_FK_Garage FOREIGN KEY (Gar_ID) REFERENC
 ALTER TABLE Repair_Works ADD CONSTRAINT Repair_Works_FK_Repair FOREIGN KEY (Repair_ID) REFERENCES Repair (Repair_ID) ON DELETE CASCADE
 ALTER TABLE Repair_Works ADD CONSTRAINT Repair_Works_FK_Works FOREIGN KEY (Work_ID) REFERENCES Works (Work_ID)
 
+-- The views the reports read, as Update.lfw's views row makes them
+
+GO
+CREATE VIEW dbo.uvw_Fuel_Purchase AS
+SELECT fp.F_Purchase_ID, fp.F_AA, fp.F_Purchase_Date, fp.F_Purchase_InvoiceNo, fp.Vehicle_ID, v.Vehicle_PlateNo, v.Vehicle_Descr,
+  ft.Fuel_Type_Descr, gs.GazSt_Descr, fp.F_Purchase_volume, fp.F_Purchase_price_lt, fp.F_Purchase_Price_misc, fp.F_Approv_Price, fp.F_Purchase_Km
+FROM Fuel_Purchase fp LEFT JOIN Vehicle v ON fp.Vehicle_ID = v.Vehicle_ID
+  LEFT JOIN Fuel_Type ft ON fp.Fuel_Type_ID = ft.Fuel_Type_ID
+  LEFT JOIN Gaz_Station gs ON fp.GazSt_ID = gs.GazSt_ID
+GO
+CREATE VIEW dbo.uvw_Repair AS
+SELECT r.Repair_ID, r.R_AA, r.Repair_Date, r.Repair_InvoiceNo, r.Vehicle_ID, v.Vehicle_PlateNo, v.Vehicle_Descr,
+  g.Gar_Descr, r.Amount_Parts, r.Amount_Work, r.Repair_Km
+FROM Repair r LEFT JOIN Vehicle v ON r.Vehicle_ID = v.Vehicle_ID
+  LEFT JOIN Garage g ON r.Gar_ID = g.Gar_ID
+GO
+
 -- Rows the program assumes
 
 INSERT INTO Torlafen_App (AppID, AppName, AppText, AppVer, AppDate, IsActive) VALUES (71, 'ΓΡΑΦΕΙΟ ΚΙΝΗΣΗΣ ΟΧΗΜΑΤΩΝ', 'Διαχείριση Στόλου Οχημάτων', '1.0', '2008-01-01', 1)
@@ -524,3 +542,21 @@ INSERT INTO Torlafen_DD (OtaID, DDDescr, DDXaraktir, DDPopul, DDIsEdra, DDIsDimo
 INSERT INTO Torlafen_Ota_Params (OTA_IsDimos, OTA_Text, OTA_Name, OTA_Name_Gen, OTA_Nomarxia, OTA_Perifereia, OTA_DD_ID, OTA_ID, Place, Days_B_Expiration, Def_GazSt_ID, Icon_Dimou, Do_T) VALUES (1, 'ΔΗΜΟΣ', '', '', '', '', NULL, NULL, '', '', NULL, '', 0)
 
 INSERT INTO Torlafen_db_Version (Version_No) VALUES (1)
+
+-- The reports (their layouts are Reports\<ReportFileName> beside the program): the general ones of "Εκτυπώσεις"
+-- (frm_SelectReport), as Update.lfw's reports row inserts them, and one of each record the editors print
+-- (frm_SelectReportSmall, which gives the record's id to @Id)
+INSERT INTO Torlafen_Reports (ReportTitle, SQLQuery, ReportType, Sequence, ReportFileName, ReportCategory, Tag_Name, Changed) VALUES ('Αγορές Καυσίμων', 'select * from uvw_Fuel_Purchase where (@VehicleID is Null or Vehicle_ID = @VehicleID) And (F_Purchase_Date >= @From_Date and F_Purchase_Date <= @To_Date)', 'GENERAL', 1, 'rpt_Fuel_Purchase.rpt', 1, '01', 0)
+INSERT INTO Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) VALUES (1, 'Όχημα', '@VehicleID', 'Number', 'select Vehicle_ID, Vehicle_PlateNo from Vehicle', 1)
+INSERT INTO Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) VALUES (1, 'Από Ημ/νία', '@From_Date', 'Date', '', 2)
+INSERT INTO Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) VALUES (1, 'Έως Ημ/νία', '@To_Date', 'Date', '', 3)
+INSERT INTO Torlafen_Reports (ReportTitle, SQLQuery, ReportType, Sequence, ReportFileName, ReportCategory, Tag_Name, Changed) VALUES ('Επισκευές Οχημάτων', 'select * from uvw_Repair where (@VehicleID is Null or Vehicle_ID = @VehicleID) And (Repair_Date >= @From_Date and Repair_Date <= @To_Date)', 'GENERAL', 2, 'rpt_Repair.rpt', 1, '02', 0)
+INSERT INTO Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) VALUES (2, 'Όχημα', '@VehicleID', 'Number', 'select Vehicle_ID, Vehicle_PlateNo from Vehicle', 1)
+INSERT INTO Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) VALUES (2, 'Από Ημ/νία', '@From_Date', 'Date', '', 2)
+INSERT INTO Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) VALUES (2, 'Έως Ημ/νία', '@To_Date', 'Date', '', 3)
+INSERT INTO Torlafen_Reports (ReportTitle, SQLQuery, ReportType, Sequence, ReportFileName, ReportCategory, Tag_Name, Changed) VALUES ('Δελτίο Αγοράς Καυσίμου', 'select * from uvw_Fuel_Purchase where F_Purchase_ID = @Id', 'Fuel_Purchase', 1, 'rpt_Fuel_Purchase_Card.rpt', 1, '03', 0)
+INSERT INTO Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) VALUES (3, 'Κωδικός', '@Id', 'Number', '', 1)
+INSERT INTO Torlafen_Reports (ReportTitle, SQLQuery, ReportType, Sequence, ReportFileName, ReportCategory, Tag_Name, Changed) VALUES ('Δελτίο Επισκευής', 'select * from uvw_Repair where Repair_ID = @Id', 'Repair', 1, 'rpt_Repair_Card.rpt', 1, '04', 0)
+INSERT INTO Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) VALUES (4, 'Κωδικός', '@Id', 'Number', '', 1)
+INSERT INTO Torlafen_Reports (ReportTitle, SQLQuery, ReportType, Sequence, ReportFileName, ReportCategory, Tag_Name, Changed) VALUES ('Δελτίο Κίνησης', 'select a.Action_ID, a.Action_Order_No, t.Action_Type_Descr, a.Action_Date_Start, a.Action_Time_Start, a.Action_Date_End, a.Action_Time_End, v.Vehicle_PlateNo, v.Vehicle_Descr, d.Dr_LName, d.Dr_FName, r.Route_Descr, a.Action_Start_Place, a.Action_Destination, a.Action_End_Place, a.Action_Start_Km, a.Action_End_Km, a.Action_Text from F_Action a left join Action_Type t on a.Action_Type_ID = t.Action_Type_ID left join Vehicle v on a.Vehicle_ID = v.Vehicle_ID left join Driver d on a.Driver_ID = d.Driver_ID left join Route r on a.Route_ID = r.Route_ID where a.Action_ID = @Id', 'F_Action', 1, 'rpt_F_Action_Card.rpt', 1, '05', 0)
+INSERT INTO Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) VALUES (5, 'Κωδικός', '@Id', 'Number', '', 1)

@@ -24,88 +24,86 @@ Public Class AdminAndReportJobsTests
 
     <Fact>
     Public Sub GeneralReport_ChooseGiveParameters_PreviewAndPrint()
-        ' The report rows come from Update.lfw through the rebuild tab, the view through its views.
-        Rebuild("Chk_Rep", "Chk_V")
+        ' The report's row and view come with the database, its file with the program.
         Dim plate As String = Uniq("ΡΕΠ-")
         Exec("insert into Vehicle (Vehicle_Descr, Vehicle_PlateNo, Vehicle_IsActive) values ('Απορριμματοφόρο', @p0, 1)", plate)
         Dim vid As Integer = CInt(Scalar("select max(Vehicle_ID) from Vehicle"))
         Exec("insert into Repair (Vehicle_ID, Repair_Date, Repair_InvoiceNo, Amount_Parts) values (@p0, '2024-03-15', 'Τ-77', 120)", vid)
         Exec("insert into Repair (Vehicle_ID, Repair_Date, Repair_InvoiceNo, Amount_Parts) values (@p0, '2023-03-15', 'Τ-66', 80)", vid)
 
-        Using rpt As New ReportFile("rpt_Repair.rpt", "Parameter=@VehicleID" & vbLf & "Parameter=@From_Date" & vbLf & "Parameter=@To_Date")
-            Using main As New frm_Main
-                main.Show()
-                Dim f As New frm_SelectReport With {.MdiParent = main}
-                f.Show()
-                System.Windows.Forms.Application.DoEvents()
-                Dim reports = Ctl(Of Janus.Windows.GridEX.GridEX)(f, "grd_Reports")
-                Assert.True(reports.Find(reports.RootTable.Columns("ReportTitle"), Janus.Windows.GridEX.ConditionOperator.Equal, "Επισκευές Οχημάτων"))
-                Dim pars = CType(Ctl(Of Janus.Windows.GridEX.GridEX)(f, "grd_Parameters").DataSource, DataTable)
-                Assert.Equal({"@VehicleID", "@From_Date", "@To_Date"}, pars.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray())
-                ' The vehicle from its list, a start date; the end date left empty means "up to any date".
-                pars.Rows(0)("@VehicleID") = CStr(vid)
-                pars.Rows(0)("@From_Date") = New Date(2024, 1, 1)
+        Using main As New frm_Main
+            main.Show()
+            Dim f As New frm_SelectReport With {.MdiParent = main}
+            f.Show()
+            System.Windows.Forms.Application.DoEvents()
+            Dim reports = Ctl(Of Janus.Windows.GridEX.GridEX)(f, "grd_Reports")
+            Assert.True(reports.Find(reports.RootTable.Columns("ReportTitle"), Janus.Windows.GridEX.ConditionOperator.Equal, "Επισκευές Οχημάτων"))
+            Dim pars = CType(Ctl(Of Janus.Windows.GridEX.GridEX)(f, "grd_Parameters").DataSource, DataTable)
+            Assert.Equal({"@VehicleID", "@From_Date", "@To_Date"}, pars.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray())
+            ' The vehicle from its list, a start date; the end date left empty means "up to any date".
+            pars.Rows(0)("@VehicleID") = CStr(vid)
+            pars.Rows(0)("@From_Date") = New Date(2024, 1, 1)
 
-                Ctl(Of Button)(f, "bt_PrintPre").PerformClick()
-                Dim view As frm_Print = main.MdiChildren.OfType(Of frm_Print).Single()
-                Dim page As String = AllControls(view).OfType(Of TextBox).Single().Text
-                Assert.Contains("rpt_Repair.rpt", page)
-                Assert.Contains("@VehicleID = " & vid, page)
-                Assert.Contains("@From_Date = 2024-01-01", page)
-                Assert.Contains("Τ-77", page)
-                Assert.DoesNotContain("Τ-66", page)
+            Ctl(Of Button)(f, "bt_PrintPre").PerformClick()
+            Dim view As frm_Print = main.MdiChildren.OfType(Of frm_Print).Single()
+            Dim page As String = AllControls(view).OfType(Of TextBox).Single().Text
+            Assert.Contains("rpt_Repair.rpt", page)
+            Assert.Contains("@VehicleID = " & vid, page)
+            Assert.Contains("@From_Date = 2024-01-01", page)
+            Assert.Contains("Τ-77", page)
+            Assert.DoesNotContain("Τ-66", page)
 
-                Dim started As Date = Date.Now.AddSeconds(-1)
-                Ctl(Of Button)(f, "bt_Print").PerformClick()
-                Dim printed As FileInfo = New DirectoryInfo(Path.GetTempPath()).GetFiles("rpt_Repair_*.txt").Where(Function(p) p.LastWriteTime >= started).Single()
-                Try
-                    Assert.Contains("Τ-77", File.ReadAllText(printed.FullName))
-                Finally
-                    printed.Delete()
-                End Try
-                main.Close()
-            End Using
+            Dim started As Date = Date.Now.AddSeconds(-1)
+            Ctl(Of Button)(f, "bt_Print").PerformClick()
+            Dim printed As FileInfo = New DirectoryInfo(Path.GetTempPath()).GetFiles("rpt_Repair_*.txt").Where(Function(p) p.LastWriteTime >= started).Single()
+            Try
+                Assert.Contains("Τ-77", File.ReadAllText(printed.FullName))
+            Finally
+                printed.Delete()
+            End Try
+            main.Close()
         End Using
     End Sub
 
     <Fact>
     Public Sub RecordReport_TakesTheRecordsId_AndAMissingReportFileIsReported()
-        Dim title As String = Uniq("Δελτίο κίνησης ")
-        Exec("insert into Torlafen_Reports (ReportTitle, SQLQuery, ReportType, Sequence, ReportFileName, ReportCategory, Tag_Name, Changed) " &
-             "values (@p0, 'select ReportTitle from Torlafen_Reports where ReportID = @Id', 'F_Action', 1, 'rpt_F_Action_Card.rpt', 1, '90', 0)", title)
-        Dim rid As Integer = CInt(Scalar("select max(ReportID) from Torlafen_Reports"))
-        Exec("insert into Torlafen_Report_Parameters (ReportID, Caption, Name, ParameterType, SQLQuery, Sequence) values (@p0, 'Κωδικός', '@Id', 'Number', '', 1)", rid)
+        Dim place As String = Uniq("Χωματερή ")
+        Exec("insert into F_Action (Action_Destination) values (@p0)", place)
+        Dim aid As Integer = CInt(Scalar("select max(Action_ID) from F_Action"))
+        Dim rpt As String = Path.Combine(ReportsFolder, "rpt_F_Action_Card.rpt")
         Try
             Dim messages As New List(Of String)
             Using main As New frm_Main
                 main.Show()
                 Dim f As New frm_SelectReportSmall With {.MdiParent = main}
-                f.Init("F_Action", rid)
+                f.Init("F_Action", aid)
                 f.Show()
                 System.Windows.Forms.Application.DoEvents()
                 ' The record's id goes to the hidden parameter @Id.
                 Dim grid = Ctl(Of Janus.Windows.GridEX.GridEX)(f, "grd_Parameters")
-                Assert.Equal(CStr(rid), CStr(CType(grid.DataSource, DataTable).Rows(0)("@Id")))
+                Assert.Equal(CStr(aid), CStr(CType(grid.DataSource, DataTable).Rows(0)("@Id")))
                 Assert.False(grid.RootTable.Columns("@Id").Visible)
 
                 ' No report file: the form says so and opens no viewer.
-                Using New Answerer(messages)
-                    f.bt_Select_Click(Nothing, Nothing)
-                End Using
+                File.Move(rpt, rpt & ".away")
+                Try
+                    Using New Answerer(messages)
+                        f.bt_Select_Click(Nothing, Nothing)
+                    End Using
+                Finally
+                    File.Move(rpt & ".away", rpt)
+                End Try
                 Assert.Empty(main.MdiChildren.OfType(Of frm_Print))
                 Assert.Contains("Παρουσιάστηκε πρόβλημα στην εκτύπωση", messages.Single())
 
-                Using New ReportFile("rpt_F_Action_Card.rpt", "Parameter=@Id")
-                    f.bt_Select_Click(Nothing, Nothing)
-                End Using
+                f.bt_Select_Click(Nothing, Nothing)
                 Dim page As String = AllControls(main.MdiChildren.OfType(Of frm_Print).Single()).OfType(Of TextBox).Single().Text
-                Assert.Contains("@Id = " & rid, page)
-                Assert.Contains(title, page)
+                Assert.Contains("@Id = " & aid, page)
+                Assert.Contains(place, page)
                 main.Close()
             End Using
         Finally
-            Exec("delete from Torlafen_Report_Parameters where ReportID = @p0", rid)
-            Exec("delete from Torlafen_Reports where ReportID = @p0", rid)
+            Exec("delete from F_Action where Action_ID = @p0", aid)
         End Try
     End Sub
 
@@ -283,7 +281,9 @@ Public Class AdminAndReportJobsTests
                     cn.Open()
                     Assert.Equal(1, CInt(New SqlCommand("select count(*) from sysobjects where name = 'uvw_Pro_Timol'", cn).ExecuteScalar()))
                 End Using
-                Assert.Equal(5, CInt(Scalar("select count(*) from Torlafen_Reports where Tag_Name in ('16','17','18','19','20')")))
+                Dim files = GetDataSet("select ReportFileName from Torlafen_Reports where Tag_Name in ('16','17','18','19','20')").Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)))
+                Assert.Equal(5, files.Count())
+                Assert.All(files, Sub(name) Assert.True(File.Exists(Path.Combine(ReportsFolder, name)), name))
                 f.Close()
                 main.Close()
             End Using
@@ -527,24 +527,8 @@ Public Class AdminAndReportJobsTests
         End Sub
     End Class
 
-    ''' <summary>A report file in the stand-in's text form, beside the program under Reports\, for the time of a test.</summary>
-    Private Class ReportFile
-        Implements IDisposable
-        Private ReadOnly _file As String
-        Private ReadOnly _kept As String
-
-        Public Sub New(ByVal name As String, ByVal text As String)
-            Dim folder As String = Path.Combine(Path.GetDirectoryName(GetType(frm_Print).Assembly.Location), "Reports")
-            Directory.CreateDirectory(folder)
-            _file = Path.Combine(folder, name)
-            If File.Exists(_file) Then _kept = File.ReadAllText(_file)
-            File.WriteAllText(_file, text)
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            If _kept IsNot Nothing Then File.WriteAllText(_file, _kept) Else File.Delete(_file)
-        End Sub
-    End Class
+    ''' <summary>The report files beside the program.</summary>
+    Private Shared ReadOnly ReportsFolder As String = Path.Combine(Path.GetDirectoryName(GetType(frm_Print).Assembly.Location), "Reports")
 
 #End Region
 
