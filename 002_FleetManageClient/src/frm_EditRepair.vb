@@ -288,10 +288,10 @@ Public Class frm_EditRepair
                 End If
             Case API.ButtonTag.tagClose
                 Close()
-            Case API.ButtonTag.tagPrint
+            Case API.ButtonTag.tagSearch
                 Close()
                 SendKeys.Send("{F8}")
-            Case API.ButtonTag.tagSearch
+            Case API.ButtonTag.tagPrint
                 ShowReports()
             Case API.ButtonTag.tagHelp
         End Select

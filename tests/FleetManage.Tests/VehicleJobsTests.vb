@@ -208,6 +208,15 @@ Public Class VehicleJobsTests
                 Typed(f, "txt_Amount_Work", "80")
             End Sub,
             Sub(ui, f)
+                ' "Εκτ.": the repair's own report, previewed.
+                ui.Next("frm_SelectReportSmall", Sub(d)
+                                                     Click(d, "bt_PrintPre")
+                                                     Dim view As Form = WinApp.OpenForms.OfType(Of frm_Print)().Single()
+                                                     Assert.Contains("ΤΠΥ 77", Ctl(view, "CrystalReportViewer1").Controls(0).Text)
+                                                     view.Close()
+                                                     d.Close()
+                                                 End Sub)
+                Tool(f, API.ButtonTag.tagPrint)
                 ' "Επιλογή": tick the work done; the repair's works grid then lists it.
                 ui.Next("frm_SelectWorks", Sub(w)
                                                Dim list As Janus.Windows.GridEX.GridEX = Ctl(w, "GridEX2")
