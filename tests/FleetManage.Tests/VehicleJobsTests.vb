@@ -216,7 +216,7 @@ Public Class VehicleJobsTests
                 Typed(f, "txt_Amount_Work", "80")
             End Sub,
             Sub(ui, f)
-                ' "Εκτ.": the repair's own report, previewed.
+                ' "Εκτ.": the repair's own report, previewed; the editor stays open.
                 ui.Next("frm_SelectReportSmall", Sub(d)
                                                      Click(d, "bt_PrintPre")
                                                      Dim view As Form = WinApp.OpenForms.OfType(Of frm_Print)().Single()
@@ -234,9 +234,6 @@ Public Class VehicleJobsTests
                 Click(f, "ubt_Select")
                 Dim works As Janus.Windows.GridEX.GridEX = Ctl(f, "GridEX1")
                 Assert.Equal(work, CStr(works.GetRow(0).Cells("Work_Descr").Value))
-                ' "Εκτ." offers the repair's reports and leaves the editor open.
-                ui.Next("frm_SelectReportSmall", Sub(r) r.Close())
-                Tool(f, API.ButtonTag.tagPrint)
                 Typed(f, "txt_InvoiceNo", "ΤΠΥ 78")
             End Sub,
             Sub(rid)
