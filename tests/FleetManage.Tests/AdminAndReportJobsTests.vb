@@ -487,15 +487,6 @@ Public Class AdminAndReportJobsTests
         Return AllControls(f).OfType(Of Button).First(Function(b) TypeOf b.Tag Is API.ButtonTag AndAlso CType(b.Tag, API.ButtonTag) = tag)
     End Function
 
-    Private Shared Function AllControls(ByVal p As Control) As List(Of Control)
-        Dim l As New List(Of Control)
-        For Each c As Control In p.Controls
-            l.Add(c)
-            l.AddRange(AllControls(c))
-        Next
-        Return l
-    End Function
-
     ' Pumps the message loop until the condition holds (at most 60 seconds).
     Private Shared Sub WaitFor(ByVal condition As Func(Of Boolean))
         Dim until As Date = Date.Now.AddSeconds(60)

@@ -1,4 +1,5 @@
 Imports System.Collections
+Imports System.Collections.Generic
 Imports System.Data.SqlClient
 Imports System.Globalization
 Imports System.IO
@@ -192,5 +193,23 @@ Public MustInherit Class DbTest
             n += 1
         Next
         Return n
+    End Function
+
+    Protected Shared Function AllControls(ByVal p As System.Windows.Forms.Control) As List(Of System.Windows.Forms.Control)
+        Dim l As New List(Of System.Windows.Forms.Control)
+        For Each c As System.Windows.Forms.Control In p.Controls
+            l.Add(c)
+            l.AddRange(AllControls(c))
+        Next
+        Return l
+    End Function
+
+    ''' <summary>Answers Mono's message box with a button (OK, Cancel, Yes, No) and returns its text.</summary>
+    Protected Shared Function AnswerBox(ByVal box As System.Windows.Forms.Form, ByVal answer As System.Windows.Forms.DialogResult) As String
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim text As String = CStr(box.GetType().GetField("msgbox_text", flags).GetValue(box))
+        Dim handler As String = If(answer = System.Windows.Forms.DialogResult.OK, "Ok", answer.ToString()) & "Click"
+        box.GetType().GetMethod(handler, flags).Invoke(box, New Object() {Nothing, EventArgs.Empty})
+        Return text
     End Function
 End Class

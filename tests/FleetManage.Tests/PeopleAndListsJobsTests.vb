@@ -577,11 +577,7 @@ Public Class PeopleAndListsJobsTests
         End Sub
 
         Private Sub Answer(ByVal box As Form)
-            Dim text As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-            Dim a As DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
-            Messages.Add(text)
-            Dim handler As String = If(a = DialogResult.OK, "Ok", a.ToString()) & "Click"
-            box.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, New Object() {Nothing, EventArgs.Empty})
+            Messages.Add(AnswerBox(box, If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)))
         End Sub
     End Class
 #End Region

@@ -147,9 +147,7 @@ Public Class StartTests
     Private Shared Function AnswerMessage(ByVal asked As List(Of String), ByVal answer As DialogResult) As Boolean
         For Each box As Form In System.Windows.Forms.Application.OpenForms
             If box.Visible AndAlso box.GetType().Name = "MessageBoxForm" Then
-                Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-                asked.Add(CStr(box.GetType().GetField("msgbox_text", flags).GetValue(box)))
-                box.GetType().GetMethod(If(answer = DialogResult.OK, "Ok", answer.ToString()) & "Click", flags).Invoke(box, New Object() {Nothing, EventArgs.Empty})
+                asked.Add(AnswerBox(box, answer))
                 Return True
             End If
         Next
@@ -229,15 +227,6 @@ Public Class StartTests
             End If
         Next
         Return ex.GetType().Name & " " & ex.Message & at
-    End Function
-
-    Private Shared Function AllControls(ByVal p As Control) As List(Of Control)
-        Dim l As New List(Of Control)
-        For Each c As Control In p.Controls
-            l.Add(c)
-            l.AddRange(AllControls(c))
-        Next
-        Return l
     End Function
 
     Private Shared Function TabsOf(ByVal f As Form) As TabControl
