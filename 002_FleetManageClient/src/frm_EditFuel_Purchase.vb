@@ -110,7 +110,7 @@ Public Class frm_EditFuel_Purchase
 
             ' Applies the same date rule as dt_Date_BindableValueChanged. It has no final branch,
             ' because the FPA default was already set at the top of this method.
-            If Not o.F_Purchase_Date Is DBNull.Value Then
+            If Not o.F_Purchase_Date Is Nothing Then
                 If o.F_Purchase_Date < Convert.ToDateTime("15/03/2010") Then
                     Label7.Text = "Προτ. Φ.Π.Α. (19%)"
                     pFPA = 19

@@ -137,6 +137,7 @@ Namespace Janus.Windows.GridEX
             AddHandler g.MouseUp, Sub(s, e)
                                       Dim p = PointToClient(g.PointToScreen(e.Location))
                                       OnMouseUp(New MouseEventArgs(e.Button, e.Clicks, p.X, p.Y, e.Delta))
+                                      If e.Button = MouseButtons.Right AndAlso _menu IsNot Nothing Then _menu.Show(g, e.Location)
                                   End Sub
             ' Check boxes and lists take effect at once, not when the cell is left.
             AddHandler g.CurrentCellDirtyStateChanged,
@@ -279,14 +280,16 @@ Namespace Janus.Windows.GridEX
             End Set
         End Property
 
+        ' The grid shows its menu once the form has had the right-click's MouseUp (the search forms take the
+        ' column to hide from it). Mono shows a control's own ContextMenu before it raises MouseUp, so the
+        ' menu is kept here, not handed to the controls.
+        Private _menu As ContextMenu
         Public Overrides Property ContextMenu As ContextMenu
             Get
-                Return MyBase.ContextMenu
+                Return _menu
             End Get
             Set(value As ContextMenu)
-                MyBase.ContextMenu = value
-                _grid.ContextMenu = value
-                _card.ContextMenu = value
+                _menu = value
             End Set
         End Property
 

@@ -183,22 +183,31 @@ Public Class VehicleJobsTests
             Sub(ui, f)
                 Assert.NotEqual("", Ctl(Of Torlafen_NumericTextBox)(f, "txt_F_AA").Num_Text)
                 Pick(ui, f, "cmb_Gaz_Station", station)
-                ' Today: the day a new box already holds.
-                PickDate(f, "dt_Date", Date.Today)
+                ' No date: the box emptied with Delete.
+                GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl(f, "dt_Date"), {New KeyEventArgs(Keys.Delete)})
                 Typed(f, "txt_InvoiceNo", "ΤΔΑ 1182")
                 Typed(f, "txt_lt", "1,5")
                 Typed(f, "txt_volume", "40")
             End Sub,
             Sub(ui, f)
-                ' The stored date's rule suggests the VAT of the setting.
+                ' With no stored date the VAT of the setting is suggested for the amounts entered again.
                 Assert.Equal("Προτ. Φ.Π.Α. (24%)", Ctl(f, "Label7").Text)
+                Click(f, "Button1")
+                Typed(f, "txt_lt", "1,85")
+                Typed(f, "txt_volume", "40")
+                ' On through the fuel total to the other charges, which take the suggestion.
+                Ctl(f, "txt_FuelPrice").Focus()
+                Ctl(f, "txt_PriceMisc").Focus()
+                ' Today: the day the box shows when it is empty.
+                PickDate(f, "dt_Date", Date.Today)
                 Typed(f, "txt_InvoiceNo", "ΤΔΑ 1183")
             End Sub,
             Sub(rid)
                 Assert.Equal("ΤΔΑ 1183", CStr(Scalar("select F_Purchase_InvoiceNo from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
                 Assert.Equal(Date.Today, CDate(Scalar("select F_Purchase_Date from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
                 Assert.Equal(40.0, CDbl(Scalar("select F_Purchase_volume from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
-                Assert.Equal(1.5, CDbl(Scalar("select F_Purchase_price_lt from Fuel_Purchase where F_Purchase_ID = @p0", rid)))
+                Assert.Equal(1.85, CDbl(Scalar("select F_Purchase_price_lt from Fuel_Purchase where F_Purchase_ID = @p0", rid)), 3)
+                Assert.Equal(17.76, CDbl(Scalar("select F_Purchase_Price_misc from Fuel_Purchase where F_Purchase_ID = @p0", rid)), 3)
                 Assert.Equal(station, CStr(Scalar("select g.GazSt_Descr from Fuel_Purchase p join Gaz_Station g on g.GazSt_ID = p.GazSt_ID where F_Purchase_ID = @p0", rid)))
             End Sub)
     End Sub
@@ -375,9 +384,12 @@ Public Class VehicleJobsTests
                 Using search As New frm_SearchVehicles
                     search.Show()
                     WinApp.DoEvents()
-                    Dim color As Janus.Windows.GridEX.GridEXColumn = Ctl(Of Janus.Windows.GridEX.GridEX)(search, "GridEX1").RootTable.Columns("Vehicle_Color")
+                    Dim grid As Janus.Windows.GridEX.GridEX = Ctl(search, "GridEX1")
+                    Dim color As Janus.Windows.GridEX.GridEXColumn = grid.RootTable.Columns("Vehicle_Color")
                     Assert.Equal(i = 1, color.Visible)
-                    color.Visible = False
+                    ' Hidden with the menu of a right-click on its header.
+                    If i = 1 Then RightClickMenu(grid, -1, "Vehicle_Color", "Απόκρυψη Στήλης")
+                    Assert.False(color.Visible)
                     search.Close()
                 End Using
                 Assert.True(IO.File.Exists(file), "no layout file after close " & i)
@@ -401,13 +413,10 @@ Public Class VehicleJobsTests
             Dim grid As Janus.Windows.GridEX.GridEX = Ctl(search, "GridEX1")
             Assert.Equal(2, grid.RowCount)
             ' Both rows chosen (the first is, Ctrl+click adds the second), then a right-click on the second.
-            Dim rows As DataGridView = grid.Controls.OfType(Of DataGridView)().First()
-            rows.Rows(1).Selected = True
-            Dim cell As Drawing.Rectangle = rows.GetCellDisplayRectangle(rows.CurrentCell.ColumnIndex, 1, False)
-            GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rows, {New MouseEventArgs(MouseButtons.Right, 1, cell.X + 2, cell.Y + 2, 0)})
+            grid.Controls.OfType(Of DataGridView)().First().Rows(1).Selected = True
             Using ui As New Screen
                 ui.Answer(DialogResult.Yes)
-                grid.ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Διαγραφή εγγραφών").PerformClick()
+                RightClickMenu(grid, 1, "Vehicle_PlateNo", "Διαγραφή εγγραφών")
                 ui.Done()
             End Using
             Assert.Equal(0, CInt(Scalar("select count(*) from Vehicle where Vehicle_PlateNo like @p0", prefix & "%")))
@@ -540,6 +549,30 @@ Public Class VehicleJobsTests
     End Sub
 
 #Region "Driving the forms"
+
+    ''' <summary>
+    ''' A right-click on a cell (row -1: the header) as Mono raises it (button down, then up), and a click
+    ''' on the menu's entry when the menu shows.
+    ''' </summary>
+    Private Shared Sub RightClickMenu(ByVal grid As Janus.Windows.GridEX.GridEX, ByVal row As Integer, ByVal column As String, ByVal entry As String)
+        Dim rows As DataGridView = grid.Controls.OfType(Of DataGridView)().First()
+        Dim col As Integer = rows.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.Tag Is grid.RootTable.Columns(column)).Index
+        Dim cell As Drawing.Rectangle = rows.GetCellDisplayRectangle(col, row, False)
+        Dim menu As ContextMenu = grid.ContextMenu
+        ' Run from the menu's own message loop once it shows.
+        Dim shown As EventHandler = Sub() grid.BeginInvoke(New MethodInvoker(
+                                        Sub()
+                                            menu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = entry).PerformClick()
+                                            GetType(ContextMenu).GetMethod("Hide", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(menu, Nothing)
+                                        End Sub))
+        AddHandler menu.Popup, shown
+        For Each msg As Integer In {&H204, &H205}
+            Dim m As Message = Message.Create(rows.Handle, msg, New IntPtr(2), New IntPtr((cell.Y + 2) << 16 Or (cell.X + 2)))
+            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rows, {m})
+        Next
+        RemoveHandler menu.Popup, shown
+        WinApp.DoEvents()
+    End Sub
 
     ''' <summary>
     ''' Acts on the windows the program opens modally, as a person would: each step waits for its
