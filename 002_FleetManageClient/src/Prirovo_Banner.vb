@@ -155,6 +155,7 @@ Public Class Prirovo_Banner
         Dim use_lin_ex As String = ""
 
         Scrol_Text = News_Str
+        pURL_Link = ""
         ' Each "\{" adds one piece, so an upper bound above 0 means at least one marker. One
         ' marker gives two pieces, and CSS is redimmed to a single row.
         Dim Main_CSS_Spl As String() = Split(Scrol_Text, "\{")
@@ -175,9 +176,11 @@ Public Class Prirovo_Banner
                     use_lin_ex = Mid(scrl_Text_Temp, InStr(scrl_Text_Temp, "\{") + 8)
                     use_lin_ex = Mid(use_lin_ex, 1, InStr(use_lin_ex, ":") - 1)
                     scrl_Temp_CSS = Mid(scrl_Text_Temp, InStr(scrl_Text_Temp, "\{"))
-                    ' A link marker runs to the first space after it, so a link target cannot
-                    ' contain a space and must be followed by one.
-                    scrl_Temp_CSS = Mid(scrl_Temp_CSS, 1, InStr(scrl_Temp_CSS, " ") - 1)
+                    ' A link marker runs to the first space after it, or to the end of the text,
+                    ' so a link target cannot contain a space.
+                    If InStr(scrl_Temp_CSS, " ") > 0 Then
+                        scrl_Temp_CSS = Mid(scrl_Temp_CSS, 1, InStr(scrl_Temp_CSS, " ") - 1)
+                    End If
                     scrl_Text_Temp = scrl_Text_Temp.Replace(scrl_Temp_CSS, use_lin_ex)
                 Else
                     use_lin_ex = Mid(scrl_Text_Temp, InStr(scrl_Text_Temp, "\{"))
@@ -235,6 +238,8 @@ Public Class Prirovo_Banner
                     Scrol_Text = Scrol_Text.Replace("\{" + scrl_Temp_CSS + CSS(i - 1, 2) + ":" + scrl_Text_Temp + "}/", scrl_Text_Temp)
                 End If
             Next
+        Else
+            ReDim CSS(50, 5)
         End If
     End Sub
 #End Region
@@ -246,9 +251,13 @@ Public Class Prirovo_Banner
         If th.ThreadState = Threading.ThreadState.Stopped = False Then
             th.Abort()
             th.Join()
+            If Start_Disposing = False Then Me.BeginInvoke(New MethodInvoker(AddressOf Start_Timer))
         End If
         ' Parsing runs on the UI thread.
-        Me.Invoke(New MethodInvoker(AddressOf Prepare_Message))
+        Try
+            Me.Invoke(New MethodInvoker(AddressOf Prepare_Message))
+        Catch ex As Exception
+        End Try
 
         ' Each carriage return becomes a gap of Width/3 spaces. The Double is rounded to an
         ' Integer, so a width of 752 gives 250.67 and therefore 251 spaces.
@@ -553,6 +562,7 @@ Public Class Prirovo_Banner
                 psi.FileName = sWeb_Link
                 p.StartInfo = psi
                 p.Start()
+                p.Dispose()
                 Application.DoEvents()
             End If
 
