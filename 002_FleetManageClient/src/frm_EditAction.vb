@@ -80,8 +80,8 @@ Public Class frm_EditAction
             OLD_o.AppID = o.AppID
             OLD_o.ActionDateIn = o.ActionDateIn
         Else
-            Toolbar1.bt_Delete.Enabled = True
-            Toolbar1.bt_Edit.Enabled = True
+            Toolbar1.bt_Delete.Enabled = False
+            Toolbar1.bt_Edit.Enabled = False
             txt_ActionID.Text = ""
             txt_ActionDescr.Text = ""
             '
