@@ -165,6 +165,7 @@ Public Class frm_EditAction_Type
             ' and Next and Last stay enabled.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
     Private Sub DeleteRecord()
