@@ -138,6 +138,8 @@ Public Class frm_EditDepartment
                 CheckForChanges()
                 NewRecord()
             Case API.ButtonTag.tagSave
+                ' The F10 key also routes here, so the save state guards the keyboard path too.
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 Dim res As Boolean
                 res = SaveRecord()
                 If res Then
