@@ -220,6 +220,7 @@ Public Class frm_EditEmpl_Status
             ' Last stay on whenever the list has entries.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
 
     End Sub
