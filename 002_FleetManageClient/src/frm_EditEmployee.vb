@@ -224,7 +224,7 @@ Public Class frm_EditEmployee
             Case API.ButtonTag.tagSave
                 ' After a successful save the record is reloaded by ID, which also returns the
                 ' fields to read-only.
-                If SaveRecord() Then
+                If Toolbar1.SaveEnabled AndAlso SaveRecord() Then
                     InitData(CInt(txt_ID.Text))
 
                 End If
@@ -260,6 +260,7 @@ Public Class frm_EditEmployee
             ' index 0.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
 
         End If
 
