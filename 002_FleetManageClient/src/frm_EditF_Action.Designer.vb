@@ -600,13 +600,13 @@ Partial Class frm_EditF_Action
         Me.txt_Num_End_Km.Location = New System.Drawing.Point(404, 96)
         Me.txt_Num_End_Km.Name = "txt_Num_End_Km"
         Me.txt_Num_End_Km.Num_Border_Style = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.txt_Num_End_Km.Num_Decimal_Points = Torlafen_NumericTextBox.Decimal_Digits.Two
+        Me.txt_Num_End_Km.Num_Decimal_Points = Torlafen_NumericTextBox.Decimal_Digits.[Zero]
         Me.txt_Num_End_Km.Num_Format_Thousands = True
         Me.txt_Num_End_Km.Num_Range_Max = 0
         Me.txt_Num_End_Km.Num_Range_Min = 0
         Me.txt_Num_End_Km.Num_Size = 0
         Me.txt_Num_End_Km.Num_Text = ""
-        Me.txt_Num_End_Km.Num_Type = Torlafen_NumericTextBox.NType.Num_Decimal
+        Me.txt_Num_End_Km.Num_Type = Torlafen_NumericTextBox.NType.Num_Integer
         Me.txt_Num_End_Km.ReadOnly = False
         Me.txt_Num_End_Km.Size = New System.Drawing.Size(92, 24)
         Me.txt_Num_End_Km.TabIndex = 16
