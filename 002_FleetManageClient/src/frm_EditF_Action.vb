@@ -93,7 +93,9 @@ Partial Public Class frm_EditF_Action
             End If
 
         Catch ex As System.Exception
-            ' Any load error leaves the shift list as it stands, without a message.
+            ' Any load error is reported and leaves the shift list as it stands.
+            MessageBox.Show("Παρουσιάστηκε πρόβλημα κατά τη φόρτωση των βαρδιών : " & vbCrLf & vbCrLf & _
+                            ex.Message)
             Return
         End Try
 
@@ -114,9 +116,9 @@ Partial Public Class frm_EditF_Action
             txt_Action_Order_No.Num_Text = o.Action_Order_No
             txt_Action_Text.Text = o.Action_Text
             txt_Destination.Text = o.Action_Destination
-            txt_E_Place.Text = o.Action_End_Place
             txt_Num_End_Km.Num_Text = o.Action_End_Km
             txt_S_Place.Text = o.Action_Start_Place
+            txt_E_Place.Text = o.Action_End_Place
             txt_Num_Start_Km.Num_Text = o.Action_Start_Km
             ' A missing work-hours value is shown as "0000", which the "00:00" format mask
             ' displays as zero hours.
@@ -144,7 +146,16 @@ Partial Public Class frm_EditF_Action
             dt_Time_Action_End.BindableValue = o.Action_Time_End
             dt_Date_Action_End.BindableValue = o.Action_Date_End
 
-            cmb_Vardies.SelectedValue = o.Vardia
+            Dim k As Integer
+            cmb_Vardies.SelectedIndex = -1
+            For k = 0 To cmb_Vardies.Items.Count - 1
+                cmb_Vardies.SelectedIndex = k
+                If cmb_Vardies.SelectedItem.Text = o.Vardia Then Exit For
+                cmb_Vardies.SelectedIndex = -1
+            Next
+            If cmb_Vardies.SelectedItem Is Nothing Then
+                cmb_Vardies.SelectedValue = o.Vardia
+            End If
 
 
             Dim evOta As F_Event() = _
@@ -481,8 +492,9 @@ Partial Public Class frm_EditF_Action
                     EnableFields(True)
                 End If
             Case API.ButtonTag.tagNew
-                Me.CheckForChanges()
-                Me.NewRecord()
+                If Me.CheckForChanges() Then
+                    Me.NewRecord()
+                End If
             Case API.ButtonTag.tagSave
                 If Me.SaveRecord Then
                     ' Reloading by the new or current ID resets Changed, locks the fields and
@@ -828,8 +840,8 @@ Partial Public Class frm_EditF_Action
     End Sub
 
     ''' <summary>
-    ''' Every change to the start place overwrites the end place. InitData sets the start place
-    ''' after the end place, so once a record loads both boxes hold the start place.
+    ''' Every change to the start place overwrites the end place. InitData sets the end place
+    ''' after the start place, so a loaded record keeps its stored end place.
     ''' </summary>
     Private Sub txt_S_Place_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txt_S_Place.TextChanged
         txt_E_Place.Text = txt_S_Place.Text
