@@ -196,7 +196,7 @@ Public Class frm_EditFuel_Purchase
     ''' </summary>
     Public Overrides Function SaveRecord() As Boolean
         Dim o As New Fuel_Purchase
-        If txt_FuelPrice.Text = "0" AndAlso txt_FuelPrice.Text = "" AndAlso (Not IsNumeric(txt_lt.Text) Or txt_lt.Text = "0" Or _
+        If (txt_FuelPrice.Text = "0" OrElse txt_FuelPrice.Text = "") AndAlso (Not IsNumeric(txt_lt.Text) Or txt_lt.Text = "0" Or _
                 (Not IsNumeric(txt_volume.Text) Or txt_volume.Text = "0")) Then
 
             MessageBox.Show("Τα πεδία 'Τιμή Λίτρου' ή 'Ποσότητα(Lt)' πρέπει να έχουν τιμή.")
@@ -336,7 +336,7 @@ Public Class frm_EditFuel_Purchase
                     EnableFields(True)
                 End If
             Case API.ButtonTag.tagNew
-                CheckForChanges()
+                If CheckForChanges() = False Then Exit Sub
                 NewRecord()
             Case API.ButtonTag.tagSave
                 ' Reloading by ID shows the stored values and turns the form read-only again.
