@@ -231,6 +231,7 @@ Public Class frm_EditGaz_Station
             ' Next/Last on.
             Me.CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
     Private Sub DeleteRecord()
