@@ -168,6 +168,7 @@ Public Class frm_EditInsur_Co
             ' ShowRec reports -1.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 
