@@ -207,8 +207,9 @@ Public Class frm_EditInsurance
 
             Case API.ButtonTag.tagNew
                 ' Pending edits are checked before the form is cleared.
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then
+                    NewRecord()
+                End If
 
             Case API.ButtonTag.tagSave
                 Dim bResult As Boolean = SaveRecord()
@@ -370,7 +371,9 @@ Public Class frm_EditInsurance
         ElseIf e.KeyCode = Keys.F3 Then
             ToolBar1_ButtonClick(API.ButtonTag.tagNew)
         ElseIf e.KeyCode = Keys.F10 Then
-            ToolBar1_ButtonClick(API.ButtonTag.tagSave)
+            If Toolbar1.SaveEnabled Then
+                ToolBar1_ButtonClick(API.ButtonTag.tagSave)
+            End If
             e.Handled = True
         ElseIf e.KeyCode = Keys.F1 Then
             ToolBar1_ButtonClick(API.ButtonTag.tagHelp)
