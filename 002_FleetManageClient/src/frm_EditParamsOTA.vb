@@ -72,14 +72,13 @@ Public Class frm_EditParamsOTA
             Me.WindowState = FormWindowState.Normal
         End If
 
-        ' Nothing means no parameters are stored yet. The form then shows defaults and returns
-        ' before loading shifts and VAT, so those fields start empty.
+        ' Nothing means no parameters are stored yet. The form then shows defaults and still
+        ' loads shifts and VAT below.
         o = Load_Data.LoadAll_OTA_Params()
         If o Is Nothing Then
             chkB_IsDimos.Checked = True
             txt_OTAPerigr.Text = "ΔΗΜΟΣ"
-            Exit Sub
-        End If
+        Else
         txt_Onomastiki.Text = o.Ota_Name
         txt_Geniki.Text = o.Ota_Name_Gen
         txt_Nomarxia.Text = o.Ota_Nomarxia
@@ -93,6 +92,7 @@ Public Class frm_EditParamsOTA
         ' Kept so the trace call on save can record the values before and after the edit. If
         ' nothing was loaded, it stays a new Ota_Params.
         OLD_o = o
+        End If
 
         Try
             cmb_Vardies.Items.Clear()
@@ -112,7 +112,8 @@ Public Class frm_EditParamsOTA
                 txt_Num_FPA.Num_Text = Record(0).DefValue
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+            Button1.Enabled = False
         End Try
     End Sub
 
@@ -125,17 +126,20 @@ Public Class frm_EditParamsOTA
             ' run.
             cmb_Vardies.Items.Add(Me.cmb_Vardies.SelectedValue, "Vardia_1")
             Globals.SetDefaultValue(Globals.App_ID, cmb_Vardies.Items(0).Value, cmb_Vardies.Items(0).Text)
+            cm.Dispose()
+            cn.Close()
+            cn.Dispose()
         Else
 
             Try
                 cm = New SqlCommand
                 cm.Connection = cn
-                ' Takes the largest shift name, compared as text, and returns what follows its
-                ' first underscore. With Vardia_1 and Vardia_2 stored, the maximum is "Vardia_2",
-                ' this returns "2", and the next shift is Vardia_3.
-                cm.CommandText = "select right(max(defvaluename), len(max(defvaluename)) - charindex('_', max(defvaluename))) from Torlafen_DefaultValues where defvaluename like 'Vardia%'"
-                ' A suffix that is not a number makes this conversion throw, and the Catch below
-                ' reports it.
+                ' Takes what follows the first underscore of each shift name, compared as a number,
+                ' and returns the largest. With Vardia_1 and Vardia_2 stored, this returns 2, and
+                ' the next shift is Vardia_3.
+                cm.CommandText = "select max(cast(substring(defvaluename, charindex('_', defvaluename) + 1, len(defvaluename)) as int)) from Torlafen_DefaultValues where defvaluename like 'Vardia%'"
+                ' A suffix that is not a number makes the query or this conversion throw, and the
+                ' Catch below reports it.
                 Dim Num As Integer = CType(cm.ExecuteScalar(), Integer)
                 cmb_Vardies.Items.Add(cmb_Vardies.SelectedValue, "Vardia_" & CStr(Num + 1))
                 Globals.SetDefaultValue(Globals.App_ID, "Vardia_" & CStr(Num + 1), cmb_Vardies.SelectedValue)
@@ -154,11 +158,13 @@ Public Class frm_EditParamsOTA
 
     Private Sub ubt_Del_Vardia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Del_Vardia.Click
         Dim cn As SqlConnection = Globals.GetNewConnection()
+        Dim cm As SqlCommand = Nothing
         If cmb_Vardies.Items.Count = 0 Then
             cmb_Vardies.Text = ""
+            cn.Close()
+            cn.Dispose()
         Else
             Try
-                Dim cm As SqlCommand
                 cm = New SqlCommand
                 cm.Connection = cn
                 cm.CommandText = "Delete FROM Torlafen_DefaultValues WHERE DefValueName = @DefValueName"
@@ -178,6 +184,10 @@ Public Class frm_EditParamsOTA
             Catch ex As Exception
                 MessageBox.Show("Αδύνατη διαγραφή εγγραφής" & vbCrLf & _
             "[" & ex.Message & "]", "Διαγραφή...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+                If cm IsNot Nothing Then cm.Dispose()
+                cn.Close()
+                cn.Dispose()
             End Try
         End If
     End Sub
