@@ -279,8 +279,9 @@ Public Class frm_EditRepair
                     EnableFields(True)
                 End If
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then
+                    NewRecord()
+                End If
             Case API.ButtonTag.tagSave
                 If SaveRecord() Then
                     ' Reloading by ID after a save puts the fields back into read-only mode.
