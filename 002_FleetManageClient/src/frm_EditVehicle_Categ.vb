@@ -200,6 +200,7 @@ Public Class frm_EditVehicle_Categ : Inherits frm_EditBase
         ' -1 marks an unsaved record. First and Previous are disabled, and Next moves to index 0.
         CurrentIndex = -1
         EnableNavigation()
+        ShowRec()
 
     End Sub
     Private Sub DeleteRecord()
