@@ -464,8 +464,7 @@ Public Class frm_EditVehicles
 
             Case API.ButtonTag.tagNew
                 ' Pending changes are checked before the form is cleared for a new record.
-                CheckForChanges()
-                Call NewRecord()
+                If CheckForChanges() Then Call NewRecord()
 
             Case API.ButtonTag.tagSave
                 If Toolbar1.bt_Save.Enabled = True Then
@@ -546,10 +545,12 @@ Public Class frm_EditVehicles
             Me.Close()
 
         Catch ex As Exception
-            ' A message is shown only when the error text contains "FK", meaning related records
-            ' still point at this vehicle.
+            ' The related-records message is shown when the error text contains "FK", meaning
+            ' related records still point at this vehicle. Any other error is shown as it is.
             If InStr(ex.Message, "FK") <> 0 Then
                 MessageBox.Show("Υπάρχει εγγραφή συνδεδεμένη με το Όχημα." & vbCrLf & vbCrLf & "Λεπτομέρειες: " & vbCrLf & "[" & ex.Message & "]", "Παρουσιάστηκε πρόβλημα κατά τη διαγραφή...")
+            Else
+                MessageBox.Show(ex.Message, "Παρουσιάστηκε πρόβλημα κατά τη διαγραφή...")
             End If
 
         End Try
