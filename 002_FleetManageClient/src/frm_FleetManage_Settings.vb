@@ -35,7 +35,11 @@ Public Class frm_FleetManage_Settings
             ' No selected station is stored as DBNull, because ADO.NET treats a parameter whose
             ' value is Nothing as not supplied.
             MyCommand.Parameters.AddWithValue("@Def_GazSt_ID", IIf(W_Ota_Params.Def_GazSt_ID Is Nothing, DBNull.Value, W_Ota_Params.Def_GazSt_ID))
-            MyCommand.ExecuteNonQuery()
+            If MyCommand.ExecuteNonQuery() = 0 Then
+                MyCommand.CommandText = "insert into Torlafen_OTA_Params (Place, Days_B_Expiration, Def_GazSt_ID) " & _
+                                        "values (@Place, @Days_B_Expiration, @Def_GazSt_ID)"
+                MyCommand.ExecuteNonQuery()
+            End If
 
             MessageBox.Show("Τα στοιχεία αποθηκεύτηκαν.", "Αποθήκευση...")
             Me.Close()
@@ -71,7 +75,7 @@ Public Class frm_FleetManage_Settings
         End If
 
         W_Ota_Params = Fleet_Manage.DAL.Load_Data.LoadAll_OTA_Params()
-        ' With no parameters row the fields stay blank, and saving still runs the update.
+        ' With no parameters row the fields stay blank, and saving then inserts the row.
         If W_Ota_Params Is Nothing Then
             Exit Sub
         End If
