@@ -47,6 +47,7 @@ Public Class frm_LookUpOta
             RetOtaDescr = GridEX1.GetRow.Cells("OtaDescr").Value
             RetOtaID = GridEX1.GetRow.Cells("OtaID").Value
             RetNomosDescr = GridEX1.GetRow.Cells("NomosDescr").Value
+            RetNomosID = GridEX1.GetRow.Cells("NomosID").Value
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
             Me.Close()
