@@ -34,6 +34,7 @@ Public Class frm_LookUpVehicle
     Public Sub Init(ByVal sObjectName As String, ByVal I_Double As Boolean, ByVal sFilter As String)
 
         Dim I_Filt As Integer = 0
+        ObjectName = sObjectName
         If sFilter = "" OrElse InStr(sFilter, "%") <= 0 Then
             I_Filt = 0
         Else
