@@ -96,8 +96,11 @@ Public Class frm_LookUp_OikProm
         ' layout is kept.
         If Dir(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_OikProm_LookUp.gxl", Microsoft.VisualBasic.FileAttribute.Normal) <> "" Then
             Dim m_Stream As System.IO.Stream = System.IO.File.OpenRead(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_OikProm_LookUp.gxl")
-            GridEX1.LoadLayoutFile(m_Stream)
-            m_Stream.Close()
+            Try
+                GridEX1.LoadLayoutFile(m_Stream)
+            Finally
+                m_Stream.Close()
+            End Try
             ' A hidden column 0 still offered in the field chooser triggers a pass that removes
             ' every hidden column from the chooser.
             If Not GridEX1.RootTable.Columns(0).Visible AndAlso GridEX1.RootTable.Columns(0).ShowInFieldChooser Then
