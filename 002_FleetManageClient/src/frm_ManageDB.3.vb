@@ -7,6 +7,7 @@ Imports System.Threading
 Imports Microsoft.SqlServer.Management.Smo
 Imports Microsoft.SqlServer.Management.Common
 Imports System.Text
+Imports System.Text.RegularExpressions
 Imports System.Runtime.InteropServices
 
 Partial Public Class frm_ManageDB
@@ -315,7 +316,7 @@ Partial Public Class frm_ManageDB
                             ' "GO". Leading whitespace is trimmed, and empty pieces are skipped.
                             ' For example, "CREATE TABLE A(x int)" GO "INSERT ..." gives two
                             ' batches.
-                            s = Split(CStr(lds.Tables(0).Rows(li).Item(1)), "GO")
+                            s = Regex.Split(CStr(lds.Tables(0).Rows(li).Item(1)), "\bGO\b")
                             For lj = 0 To s.Length - 1
 
                                 s(lj) = s(lj).TrimStart(Nothing)
@@ -402,9 +403,9 @@ Partial Public Class frm_ManageDB
             If Not S_Type = "" And Not S_Type = "Only_Importants" And Not S_Type = "GoTo_S_ID" Then
                 lbl_Reconst_Info.Font = New Font("Microsoft Sans Serif", 8, FontStyle.Italic)
                 lbl_Reconst_Info.ForeColor = Color.Red
-                ' i and j are fields, so this reports the position last reached by the upgrade
-                ' loop, counted from 1.
-                lbl_Reconst_Info.Text = "Πρόβλημα Ανακατασκευής: " & vbCrLf & " Error #" & CStr(i + 1) & " - " & CStr(j + 1)
+                ' This reports the position of the failing rebuild script and batch, counted
+                ' from 1.
+                lbl_Reconst_Info.Text = "Πρόβλημα Ανακατασκευής: " & vbCrLf & " Error #" & CStr(li + 1) & " - " & CStr(lj + 1)
             Else
                 If S_Type = "GoTo_S_ID" Then
                     ' In redirect mode, this names the S_ID of the failing script and the batch
@@ -418,6 +419,9 @@ Partial Public Class frm_ManageDB
         Finally
             Con_.Close()
             Con_.Dispose()
+            If cn IsNot Nothing Then
+                cn.Dispose()
+            End If
         End Try
 
     End Function
