@@ -46,7 +46,6 @@ Partial Public Class frm_ManageDB
                 Else
                     dAllesFine_Ind = True
                 End If
-                dAllesFine_Ind = True
             Catch ex2 As Exception
                 eError = ex2
                 dAllesFine_Ind = False
