@@ -99,13 +99,12 @@ Partial Public Class frm_ManageDB
             If oArrayStr.Length > 0 Then
 
                 ' The loop never exits early, so the last segment containing "Database"
-                ' (case-sensitive) wins. "Database = Fleet" yields " Fleet", which is trimmed only
-                ' where the name is used in the SQL.
+                ' (case-sensitive) wins. "Database = Fleet" yields "Fleet", as the value is trimmed.
                 For i = 0 To oArrayStr.Length - 1
 
                     If InStr(oArrayStr(i), "Database") > 0 Then
 
-                        pdbName = Mid(oArrayStr(i).Trim, InStr(oArrayStr(i).Trim, "=") + 1)
+                        pdbName = Mid(oArrayStr(i).Trim, InStr(oArrayStr(i).Trim, "=") + 1).Trim
 
                     End If
 
@@ -143,7 +142,9 @@ Partial Public Class frm_ManageDB
                         Try
                             oManagementClass = New ManagementObjectSearcher("\\" & server_machine_name & "\root\CIMV2", "SELECT * FROM Win32_Share")
 
-                            For Each oManagementObject In oManagementClass.Get()
+                            Using oShares As ManagementObjectCollection = oManagementClass.Get()
+                            For Each oManagementObject In oShares
+                            Using oManagementObject
 
                                 ' InStr returns 0 when there is no match, and an Integer compared
                                 ' with Nothing compares with 0. So this picks the first share
@@ -163,12 +164,16 @@ Partial Public Class frm_ManageDB
 
                                 End If
 
+                            End Using
                             Next
+                            End Using
 
                         Catch ex As System.Exception
                             ' A WMI failure ends the whole backup, and the outer handler shows
                             ' this text.
                             Throw New Exception("Για να ολοκληρώσετε την δημιουργία του αντίγραφου βάσης," & ControlChars.NewLine & "επιλέξτε έναν φάκελο που να βρίσκεται στον υπολογιστή του SQL Server, υπολογιστής " & server_machine_name)
+                        Finally
+                            oManagementClass.Dispose()
                         End Try
 
                         ' With no matching share, bDir stays False. The backup stays in the
@@ -223,13 +228,16 @@ Partial Public Class frm_ManageDB
                         File.Copy("\\" & server_machine_name & "\" & server_name_bar_bar & "\" & Path.GetFileName(sBackup_File_Name), IIf(txt_SaveTo_Path.Text.EndsWith("\"), txt_SaveTo_Path.Text, txt_SaveTo_Path.Text & "\") & Path.GetFileName(sBackup_File_Name))
                     Catch ex As Exception
                         MessageBox.Show("Το Αντίγραφο θα το βρείτε στον κοινόχρηστο φάκελο '" & server_name_bar_bar & "' στον SQL Server, υπολογιστής " & server_machine_name & "." & ControlChars.NewLine & "[" & ex.Message & "]", "Αδύνατη Mετακίνηση Αντίγραφου στον Τοπικό Φάκελο...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        bDir = False
                     End Try
 
+                    If bDir Then
                     Try
                         File.Delete("\\" & server_machine_name & "\" & server_name_bar_bar & "\" & Path.GetFileName(sBackup_File_Name))
                     Catch ex As Exception
 
                     End Try
+                    End If
 
                 End If
 
