@@ -332,7 +332,7 @@ Partial Public Class frm_ManageDB
                         " VALUES ('Προτιμολόγιση ανά Προμηθευτή', 'select * from uvw_Pro_Timol where (@Prom is Null or TimolPromithID = @Prom) And (TimolDateEkdos>=@From_DateEkdosis and TimolDateEkdos<=@To_DateEkdosis)', 'GENERAL', 4, '" & _
                         "rpt_Pro_Timol_Prom.rpt', 1, '19', 0) " & vbCrLf & _
                         " INSERT INTO [dbo].[Torlafen_Report_Parameters]([ReportID], [Caption], [Name], [ParameterType], [SQLQuery], [Sequence])  " & vbCrLf & _
-                        " select max(reportid), 'Προμηθευτής', '@Prom', 'Number', 'select distinct o.TimolPromithID, p.OikPromEponymia from pro_oiktimol as o inner join OikProm as p on o.TimolPromithID = p.OikPromID where o.oikexodaid is not null and o.oikexodaid <> ''''', 1  " & vbCrLf & _
+                        " select max(reportid), 'Προμηθευτής', '@Prom', 'Number', 'select distinct o.TimolPromithID, p.OikPromEponymia from pro_oiktimol as o inner join OikProm as p on o.TimolPromithID = p.OikPromID where o.TimolPromithID is not null and o.TimolPromithID <> ''''', 1  " & vbCrLf & _
                         " from Torlafen_Reports  " & vbCrLf & _
                         " INSERT INTO [dbo].[Torlafen_Report_Parameters]([ReportID], [Caption], [Name], [ParameterType], [SQLQuery], [Sequence])  " & vbCrLf & _
                         " select max(reportid), 'Από Ημ/νία Έκδοσης', '@From_DateEkdosis', 'Date', '', 2  " & vbCrLf & _
