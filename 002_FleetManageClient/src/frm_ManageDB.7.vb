@@ -71,9 +71,11 @@ Partial Public Class frm_ManageDB
         End If
 
         ' RESTORE cannot run while this session is using the target database, so the connection
-        ' goes to master. Every occurrence of the database name in the string is swapped, e.g.
+        ' goes to master. Only the database part of the string is swapped, e.g.
         ' "Server=S;Database=Fleet" becomes "Server=S;Database=master".
-        sConString = ConString.Replace(Database_Name, "master")
+        Dim csb As New SqlConnectionStringBuilder(ConString)
+        csb.InitialCatalog = "master"
+        sConString = csb.ConnectionString
 
         Try
             cn_DB = New SqlConnection(sConString)
@@ -131,9 +133,8 @@ Partial Public Class frm_ManageDB
                 Next
 
                 If Not mBool_Local_DB Then
-                    MessageBox.Show("Δεν υπάρχει κοινόχρηστος φάκελος 'Share' στον" & vbCrLf _
-                                     & "υπολογιστή του SQL Server, υπολογιστής " & Server_Name, _
-                                   "Αδύνατη Επαναφορά Βάσης...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Throw New Exception("Δεν υπάρχει κοινόχρηστος φάκελος 'Share' στον" & vbCrLf _
+                                     & "υπολογιστή του SQL Server, υπολογιστής " & Server_Name)
                 Else
 
                     ' A backup already under \\<server> can be read by the server as it is, so it
@@ -141,11 +142,12 @@ Partial Public Class frm_ManageDB
                     If UCase(Bak_Path).StartsWith("\\" & UCase(Server_Name)) = False Then
                         ' The file is written through \\server\<last folder of the share path>,
                         ' e.g. "\\SRV\Share\x.bak", and RESTORE then reads it as
-                        ' "D:\Data\Share\x.bak". A file that already has that name is not copied
-                        ' over.
-                        If File.Exists("\\" & Server_Name & "\" & Path.GetFileName(Data_DIR) & "\" & Path.GetFileName(Bak_Path)) = False Then
+                        ' "D:\Data\Share\x.bak". A file that already has that name is only kept
+                        ' when its last write time matches the chosen backup.
+                        If File.Exists("\\" & Server_Name & "\" & Path.GetFileName(Data_DIR) & "\" & Path.GetFileName(Bak_Path)) = False _
+                            OrElse File.GetLastWriteTimeUtc("\\" & Server_Name & "\" & Path.GetFileName(Data_DIR) & "\" & Path.GetFileName(Bak_Path)) <> File.GetLastWriteTimeUtc(Bak_Path) Then
                             Try
-                                File.Copy(Bak_Path, "\\" & Server_Name & "\" & Path.GetFileName(Data_DIR) & "\" & Path.GetFileName(Bak_Path))
+                                File.Copy(Bak_Path, "\\" & Server_Name & "\" & Path.GetFileName(Data_DIR) & "\" & Path.GetFileName(Bak_Path), True)
 
                             Catch ex As Exception
                                 Throw New Exception( _
@@ -182,9 +184,13 @@ Partial Public Class frm_ManageDB
                 ' restored from there, and then deleted.
                 If Bak_Path.StartsWith("\\") Then
 
-                    If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\" & Path.GetFileName(Bak_Path)) = False Then
+                    Dim sLocal_Bak As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\" & Path.GetFileName(Bak_Path)
+                    ' A file that already has this name is left alone and the copy gets a unique name.
+                    If File.Exists(sLocal_Bak) Then sLocal_Bak = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\" & Guid.NewGuid().ToString("N") & "_" & Path.GetFileName(Bak_Path)
+
+                    If File.Exists(sLocal_Bak) = False Then
                         Try
-                            File.Copy(Bak_Path, Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\" & Path.GetFileName(Bak_Path))
+                            File.Copy(Bak_Path, sLocal_Bak)
 
                         Catch ex As Exception
                             Throw New Exception( _
@@ -194,7 +200,7 @@ Partial Public Class frm_ManageDB
 
                     End If
 
-                    cmd_DB.Parameters.AddWithValue("@BakFile", Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\" & Path.GetFileName(Bak_Path))
+                    cmd_DB.Parameters.AddWithValue("@BakFile", sLocal_Bak)
                     SQLtextDB = "Restore Database @DbName " _
                                     & "From Disk = @BakFile" & _
                                 " WITH REPLACE"
@@ -204,7 +210,7 @@ Partial Public Class frm_ManageDB
                     Try
                         ' A failed delete is ignored so it cannot turn a finished restore into a
                         ' failure.
-                        File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\" & Path.GetFileName(Bak_Path))
+                        File.Delete(sLocal_Bak)
                     Catch ex As Exception
                     End Try
 
@@ -367,8 +373,9 @@ Partial Public Class frm_ManageDB
             ' False asks for servers across the network, not only on this machine.
             DtSQLServers = Microsoft.SqlServer.Management.Smo.SmoApplication.EnumAvailableSqlServers(False)
 
+            txt_SQLServer.Items.Clear()
             For i = 0 To DtSQLServers.Rows.Count - 1
-                ' Items are added to the existing list without clearing it first.
+                ' Items are added to the list after clearing it first.
                 txt_SQLServer.Items.Add(DtSQLServers.Rows(i)("Name"))
             Next
 
@@ -390,7 +397,7 @@ Partial Public Class frm_ManageDB
 
         Dim i As Integer
 
-        If txt_SQLServer.SelectedValue Is Nothing Then
+        If txt_SQLServer.Text.Trim = "" Then
             MessageBox.Show("Παρακαλώ επιλέξτε ή πληκτρολογήστε έναν SQL Server στη λίστα.", _
                             "Σύνδεση με SQL Server...", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txt_SQLServer.Focus()
