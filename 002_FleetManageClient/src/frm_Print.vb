@@ -52,6 +52,8 @@ Public Class frm_Print
         If myDataset.Tables.Count = 0 Then
             ' When there are no tables the viewer gets no report source, even though the
             ' subreports were already queried.
+            reportDocument.Close()
+            reportDocument.Dispose()
             Exit Sub
         End If
         reportDocument.SetDataSource(myDataset.Tables(0))
@@ -140,6 +142,8 @@ Public Class frm_Print
 
         If myDataset.Tables.Count = 0 Then
             ' With no tables nothing is printed.
+            reportDocument.Close()
+            reportDocument.Dispose()
             Exit Sub
         End If
         reportDocument.SetDataSource(myDataset.Tables(0))
@@ -180,7 +184,12 @@ Public Class frm_Print
 
 
         ' Prints one copy, not collated; start and end page 0 print every page.
-        reportDocument.PrintToPrinter(1, False, 0, 0)
+        Try
+            reportDocument.PrintToPrinter(1, False, 0, 0)
+        Finally
+            reportDocument.Close()
+            reportDocument.Dispose()
+        End Try
 
 
         ' Print never gives the report to the viewer, which is disposed once the job has been

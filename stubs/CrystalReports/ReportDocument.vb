@@ -3,7 +3,8 @@
 ' fields and subreports (a blank file declares none). The document lays out its name, the parameter values it
 ' was given and its data rows (and those of its subreports) as one text page; CrystalReportViewer shows that page
 ' and PrintToPrinter writes it to a file in the folder named by the appSettings key "CrystalPrintFolder" of the
-' program's .exe.config (the temporary folder when unset), since no printer exists here.
+' program's .exe.config (the temporary folder when unset), since no printer exists here. Close and Dispose drop
+' the data given.
 Imports System.Configuration
 Imports System.Data
 Imports System.IO
@@ -13,6 +14,7 @@ Imports CrystalDecisions.Shared
 Namespace CrystalDecisions.CrystalReports.Engine
 
     Public Class ReportDocument
+        Implements IDisposable
 
         Private _name As String = ""
         Private _table As DataTable
@@ -78,6 +80,17 @@ Namespace CrystalDecisions.CrystalReports.Engine
                 copies.Append(PageText())
             Next
             IO.File.WriteAllText(file, copies.ToString(), Encoding.UTF8)
+        End Sub
+
+        Public Sub Close()
+            _table = Nothing
+            For i As Integer = 0 To _subreports.Count - 1
+                _subreports(i).Close()
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
         End Sub
 
         ' The one page of the report: its name, each parameter with the value given, then the data rows
