@@ -157,6 +157,7 @@ Partial Public Class frm_SearchApplications
         If frmEdit.ChangesMade Then
             ShowData()
         End If
+        frmEdit.Dispose()
     End Sub
     Private Sub NewApp()
         Dim frmEdit As New frm_EditApplication
