@@ -31,8 +31,11 @@ Public Class frm_SearchDriver
         If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Driver.gxl") <> "" Then
             Dim from As System.IO.Stream
             from = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
-            GridEX1.LoadLayoutFile(from)
-            from.Close()
+            Try
+                GridEX1.LoadLayoutFile(from)
+            Finally
+                from.Close()
+            End Try
             ' The loop runs only when column 0 is hidden but still listed in the field chooser. It
             ' then removes every hidden column from the chooser.
             If Not GridEX1.RootTable.Columns(0).Visible AndAlso GridEX1.RootTable.Columns(0).ShowInFieldChooser Then
