@@ -20,8 +20,11 @@ Public Class frm_SearchExhaustGas_Card
         ' the startup path.
         If Dir(System.Windows.Forms.Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl") <> "" Then
             Dim s As Stream = File.OpenRead(System.Windows.Forms.Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
-            GridEX1.LoadLayoutFile(s)
-            s.Close()
+            Try
+                GridEX1.LoadLayoutFile(s)
+            Finally
+                s.Close()
+            End Try
 
             ' If the first column is hidden but still offered in the field chooser, every hidden
             ' column is taken out of the field chooser.
@@ -273,6 +276,7 @@ Public Class frm_SearchExhaustGas_Card
             If f.ChangesMade Then
                 ShowData()
             End If
+            f.Dispose()
         End If
     End Sub
 
@@ -290,6 +294,7 @@ Public Class frm_SearchExhaustGas_Card
         If f.ChangesMade Then
             ShowData()
         End If
+        f.Dispose()
     End Sub
 
 
@@ -352,9 +357,14 @@ Public Class frm_SearchExhaustGas_Card
                     Dim xstream As System.IO.Stream
                     ' File.Create overwrites any existing layout file.
                     xstream = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
-                    GridEX1.SaveLayoutFile(xstream)
-                    xstream.Flush()
-                    xstream.Close()
+                    Try
+                        GridEX1.SaveLayoutFile(xstream)
+                        xstream.Flush()
+                        xstream.Close()
+                    Catch
+                        xstream.Close()
+                        File.Delete(System.Windows.Forms.Application.StartupPath & "\" & "1032" & "\" & Fleet_Manage.DAL.Globals.UserName & "_ExhaustGas_Card.gxl")
+                    End Try
 
                 End If
 
