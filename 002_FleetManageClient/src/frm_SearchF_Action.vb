@@ -29,8 +29,11 @@ Public Class frm_SearchF_Action
         If Dir$(System.Windows.Forms.Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl") <> "" Then
             Dim objStream1 As System.IO.Stream
             objStream1 = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
-            Me.GridEX1.LoadLayoutFile(objStream1)
-            objStream1.Close()
+            Try
+                Me.GridEX1.LoadLayoutFile(objStream1)
+            Finally
+                objStream1.Close()
+            End Try
             ' Only when column 0 is hidden yet listed in the field chooser is every hidden column
             ' taken off the chooser list. Otherwise the loaded layout is left as saved.
             If GridEX1.RootTable.Columns.Item(0).Visible = False AndAlso GridEX1.RootTable.Columns.Item(0).ShowInFieldChooser = True Then
@@ -276,6 +279,7 @@ Public Class frm_SearchF_Action
         cmb_Driver.Text = ""
         cmb_Route.SelectedIndex = -1
         cmb_Route.Text = ""
+        cmb_Vardia.SelectedIndex = -1
         txt_Destination.Text = ""
         txt_Action_Order_No.Num_Text = ""
         dt_To_Date.BindableValue = Nothing
@@ -332,6 +336,7 @@ Public Class frm_SearchF_Action
             Dim result As DialogResult = VIEW.ShowDialog(Me)
             ' Reloads only when the edit form reports changes, which keeps the current row.
             If VIEW.ChangesMade = True Then ShowData()
+            VIEW.Dispose()
         End If
     End Sub
     Private Sub NewF_Action()
@@ -349,6 +354,7 @@ Public Class frm_SearchF_Action
             End If
             Dim result As DialogResult = VIEW.ShowDialog(Me)
             If VIEW.ChangesMade = True Then ShowData()
+            VIEW.Dispose()
         End If
 
     End Sub
