@@ -32,8 +32,11 @@ Public Class frm_SearchKteo
         ' folder under the startup path. When there is no file, the designer layout is used.
         If Dir(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Kteo.gxl") <> "" Then
             m_Stream = IO.File.OpenRead(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Kteo.gxl")
-            GridEX1.LoadLayoutFile(m_Stream)
-            m_Stream.Close()
+            Try
+                GridEX1.LoadLayoutFile(m_Stream)
+            Finally
+                m_Stream.Close()
+            End Try
 
             ' Only when the first column is hidden yet still offered in the field chooser, every
             ' hidden column is removed from the chooser, so the loaded layout cannot bring those
