@@ -31,8 +31,11 @@ Public Class frm_SearchVehicles
         If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl") <> "" Then
             Dim str As IO.Stream
             str = File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
-            GridEX1.LoadLayoutFile(str)
-            str.Close()
+            Try
+                GridEX1.LoadLayoutFile(str)
+            Finally
+                str.Close()
+            End Try
             '
             If (Not GridEX1.RootTable.Columns(0).Visible) AndAlso (GridEX1.RootTable.Columns(0).ShowInFieldChooser) Then
                 For i As Integer = 0 To GridEX1.RootTable.Columns.Count - 1
@@ -231,6 +234,7 @@ Public Class frm_SearchVehicles
         ' Reloads only when the edit form reports changes, which keeps the current filter and
         ' selection otherwise.
         If frm.ChangesMade Then ShowData()
+        frm.Dispose()
     End Sub
     ''
     Private Sub NewVehicle()
@@ -245,6 +249,7 @@ Public Class frm_SearchVehicles
         frm.InitData(-1)
         Dim dr As DialogResult = frm.ShowDialog(Me)
         If frm.ChangesMade Then ShowData()
+        frm.Dispose()
     End Sub
     ''
     Private Sub frm_SearchVehicles_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
