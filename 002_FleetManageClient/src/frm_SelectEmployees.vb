@@ -87,14 +87,28 @@ Public Class frm_SelectEmployees
             ' Existing assignments are deleted first, so confirming replaces them rather than
             ' adding to them.
             Provide_Data.DeleteSqlEmployee_Action(Action_ID)
+            For r As Integer = 0 To pTrace.GetUpperBound(0)
+                If pTrace(r, 1) IsNot Nothing Then
+                    pTr1 = New Objects.Trace
+                    pTr1.Trace_App_ID = Globals.App_ID
+                    pTr1.Trace_UserID = Globals.User_ID
+                    pTr1.Trace_RecID = Action_ID
+                    pTr1.Trace_Procedure = "ΔΙΑΓΡΑΦΗ ΣΕ ΠΙΝΑΚΑ '" & 
+                    "Employee_Action" & "'"
+                    pTr1.Trace_Column_Name = "Empl_ID"
+                    pTr1.Trace_Old_Value = pTrace(r, 1)
+                    pTr1.Trace_New_Value = ""
+                    Provide_Data.AddSqlTrace(pTr1)
+                End If
+            Next
             ' "-1" tells the caller that nobody is assigned.
             IDs = "-1"
         Else
             Provide_Data.DeleteSqlEmployee_Action(Action_ID) 'Διαγραφή προηγυμένων pTrace(k, 1)
             Dim k As Integer = 0
-            ' Writes one removal trace per slot from row 0 onward and stops at the first slot with
-            ' no recorded ID, so only a leading run of pre-assigned rows is logged.
-            Do While k <= pTrace.GetUpperBound(0) AndAlso pTrace(k, 1) IsNot Nothing
+            ' Writes one removal trace for every slot that holds a recorded ID.
+            Do While k <= pTrace.GetUpperBound(0)
+                If pTrace(k, 1) IsNot Nothing Then
                 pTr1 = New Objects.Trace
                 pTr1.Trace_App_ID = Globals.App_ID
                 pTr1.Trace_UserID = Globals.User_ID
@@ -105,6 +119,7 @@ Public Class frm_SelectEmployees
                 pTr1.Trace_Old_Value = pTrace(k, 1)
                 pTr1.Trace_New_Value = ""
                 Provide_Data.AddSqlTrace(pTr1)
+                End If
                 k += 1
             Loop
             ' This means exactly one row, because zero is handled above.
