@@ -139,10 +139,11 @@ Public Class frm_SelectReport
 
                     If InStr(UCase(par.SQLQuery), "PRO_TIMOL") > 0 Or InStr(UCase(par.SQLQuery), "PRO_OIKTIMOL") > 0 Then
                         desc = New DataSet
-                        Dim cn As New SqlConnection(Globals.Oik_ConString)
-                        cn.Open()
-                        Dim da As New SqlDataAdapter("" & par.SQLQuery, cn)
-                        da.Fill(desc)
+                        Using cn As New SqlConnection(Globals.Oik_ConString)
+                            cn.Open()
+                            Dim da As New SqlDataAdapter("" & par.SQLQuery, cn)
+                            da.Fill(desc)
+                        End Using
 
                     Else
                         desc = Globals.GetDataSet("" & par.SQLQuery)
@@ -328,11 +329,12 @@ Public Class frm_SelectReport
             strFileApp = System.IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location)
 
             If InStr("" & report.SQLQuery, "Pro_Timol") > 0 Or InStr("" & report.SQLQuery, "Pro_OikTimol") > 0 Then
-                Dim CN As New SqlConnection(Globals.Oik_ConString)
                 Dim ds As New DataSet
-                CN.Open()
-                Dim da As New SqlDataAdapter(strSQL, CN)
-                da.Fill(ds)
+                Using CN As New SqlConnection(Globals.Oik_ConString)
+                    CN.Open()
+                    Dim da As New SqlDataAdapter(strSQL, CN)
+                    da.Fill(ds)
+                End Using
 
                 Dim f As New frm_Print
                 f.Init(strFileApp & "\Reports\" & report.ReportFileName, "", params, ds)
@@ -524,11 +526,12 @@ Public Class frm_SelectReport
             Dim frm As New frm_Print
 
             If InStr("" & report.SQLQuery, "Pro_Timol") > 0 Or InStr("" & report.SQLQuery, "Pro_OikTimol") > 0 Then
-                Dim CN As New SqlConnection(Globals.Oik_ConString)
                 Dim ds As New DataSet
-                CN.Open()
-                Dim da As New SqlDataAdapter(strSQL, CN)
-                da.Fill(ds)
+                Using CN As New SqlConnection(Globals.Oik_ConString)
+                    CN.Open()
+                    Dim da As New SqlDataAdapter(strSQL, CN)
+                    da.Fill(ds)
+                End Using
                 frm.Print(strFileApp & "\Reports\" & report.ReportFileName, "", params, ds)
                 frm.MdiParent = Me.MdiParent
                 frm.Show()
