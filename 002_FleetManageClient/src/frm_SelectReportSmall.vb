@@ -100,7 +100,7 @@ Public Class frm_SelectReportSmall
                     Else
                         Try
                             Dim d As Date = Convert.ToDateTime(sParamItem)
-                            sParamItem = "#" & d.ToString("yyyy-MM-dd") & "#"
+                            sParamItem = "'" & d.ToString("yyyy-MM-dd") & "'"
                         Catch ex As Exception
                             sParamItem = "NULL"
                         End Try
@@ -112,7 +112,7 @@ Public Class frm_SelectReportSmall
                     Else
                         Try
                             Dim d As Date = Convert.ToDateTime(sParamItem)
-                            sParamItem = "#" & d.ToString("yyyy-MM-dd") & "#"
+                            sParamItem = "'" & d.ToString("yyyy-MM-dd HH:mm") & "'"
                         Catch ex As Exception
                             sParamItem = "NULL"
                         End Try
@@ -151,11 +151,12 @@ Public Class frm_SelectReportSmall
 
 
             If ReportType = "Pro_Timol" Then
-                Dim con As New System.Data.SqlClient.SqlConnection(DAL.Globals.Oik_ConString)
                 Dim ds As New DataSet
-                con.Open()
-                Dim da As New System.Data.SqlClient.SqlDataAdapter(sqlQuery, con)
-                da.Fill(ds)
+                Using con As New System.Data.SqlClient.SqlConnection(DAL.Globals.Oik_ConString)
+                    con.Open()
+                    Dim da As New System.Data.SqlClient.SqlDataAdapter(sqlQuery, con)
+                    da.Fill(ds)
+                End Using
 
                 frm_Print.Init(rptPath & "\Reports\" & rep.ReportFileName, "", pars, ds)
                 frm_Print.MdiParent = Me.MdiParent
@@ -324,7 +325,7 @@ Public Class frm_SelectReportSmall
     Private Sub frm_SelectReportSmall_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.P And e.Control = True Then
             Call bt_Select_Click(Nothing, Nothing)
-        ElseIf e.KeyCode = Keys.Cancel Then
+        ElseIf e.KeyCode = Keys.Escape Then
             Me.Close()
 
         ElseIf e.KeyCode = Keys.F1 Then
@@ -452,11 +453,12 @@ Public Class frm_SelectReportSmall
             Dim frm_Print As New frm_Print
 
             If InStr(rep.SQLQuery, "Pro_Timol") > 0 Or InStr(rep.SQLQuery, "Pro_OikTimol") > 0 Then
-                Dim con As New System.Data.SqlClient.SqlConnection(DAL.Globals.Oik_ConString)
                 Dim ds As New DataSet
-                con.Open()
-                Dim da As New System.Data.SqlClient.SqlDataAdapter(sqlQuery, con)
-                da.Fill(ds)
+                Using con As New System.Data.SqlClient.SqlConnection(DAL.Globals.Oik_ConString)
+                    con.Open()
+                    Dim da As New System.Data.SqlClient.SqlDataAdapter(sqlQuery, con)
+                    da.Fill(ds)
+                End Using
 
                 frm_Print.Print(rptPath & "\Reports\" & rep.ReportFileName, "", pars, ds)
                 frm_Print.MdiParent = Me.MdiParent
