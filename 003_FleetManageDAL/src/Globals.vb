@@ -88,6 +88,7 @@ Public Class Globals
             End If
         Catch ex As Exception
             DS = Nothing
+            Throw
         End Try
 
     End Sub
@@ -838,7 +839,7 @@ Public Class Globals
         If d2 <> "" Then
             d2 = IIf(d1 <> "", " And ", "") & "('" & System.Convert.ToDateTime(Action_Date_End).ToString("yyyy-MM-dd") & "' <= Dr_Lic_ExpDate) And "
         End If
-        mySQLCommand = New SqlCommand("SELECT * FROM DRIVER WHERE " & d1 & IIf(d2 = "", " And ", "") & d2 & " Driver_ID=@Driver_ID", Myconnection)
+        mySQLCommand = New SqlCommand("SELECT * FROM DRIVER WHERE " & d1 & IIf(d2 = "" AndAlso d1 <> "", " And ", "") & d2 & " Driver_ID=@Driver_ID", Myconnection)
         mySQLCommand.Parameters.AddWithValue("@Driver_ID", Dr_ID)
         myReader = mySQLCommand.ExecuteReader()
         If myReader.Read = True Then
@@ -1004,6 +1005,9 @@ Public Class Globals
         End If
         Dim sum As Integer = 0
         Dim pos As Byte = 0
+        For Each ch As Char In VatId
+            If ch < "0"c OrElse ch > "9"c Then Return False
+        Next
         While pos < 8
             sum += (2 ^ (8 - pos)) * CInt(VatId.Substring(pos, 1))
             pos += 1
