@@ -189,6 +189,7 @@ Partial Public Class Load_Data
             cmd.Parameters.AddWithValue("@Gar_AFM", pGar_AFM.Replace("*", "%") & "%")
         End If
 
+        Try
         dr = cmd.ExecuteReader()
         myGarageCollection = New GarageCollection()
 
@@ -210,10 +211,12 @@ Partial Public Class Load_Data
             myGarageCollection.Add(myGarage)
         End While
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myGarageCollection
     End Function
@@ -384,6 +387,7 @@ Partial Public Class Load_Data
             cmd.Parameters.AddWithValue("@GazSt_AFM", pGazSt_AFM.Replace("*", "%") & "%")
         End If
 
+        Try
         dr = cmd.ExecuteReader()
         myGaz_StationCollection = New Gaz_StationCollection()
 
@@ -405,10 +409,12 @@ Partial Public Class Load_Data
             myGaz_StationCollection.Add(myGaz_Station)
         End While
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myGaz_StationCollection
     End Function
@@ -543,6 +549,7 @@ Partial Public Class Load_Data
             cmd.Parameters.AddWithValue("@Insur_Co_Descr", pInsur_Co_Descr.Replace("*", "%") & "%")
         End If
 
+        Try
         dr = cmd.ExecuteReader()
         myInsur_CoCollection = New Insur_CoCollection()
 
@@ -553,10 +560,12 @@ Partial Public Class Load_Data
             myInsur_CoCollection.Add(myInsur_Co)
         End While
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myInsur_CoCollection
     End Function
@@ -693,6 +702,7 @@ Partial Public Class Load_Data
             cmd.Parameters.AddWithValue("@Action_Type_Descr", pAction_Type_Descr.Replace("*", "%") & "%")
         End If
 
+        Try
         dr = cmd.ExecuteReader()
         myAction_TypeCollection = New Action_TypeCollection()
 
@@ -703,10 +713,12 @@ Partial Public Class Load_Data
             myAction_TypeCollection.Add(myAction_Type)
         End While
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myAction_TypeCollection
     End Function
