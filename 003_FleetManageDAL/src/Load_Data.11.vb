@@ -118,19 +118,23 @@ Partial Public Class Load_Data
         End If
 
         ' Execute the command and copy the value of the Row.
-        Dim RouteReader As SqlDataReader = mySelectRoute.ExecuteReader()
-        col = New RouteCollection()
-        Dim obj As Route
-        While RouteReader.Read()
-            obj = New Route()
-            obj.Route_ID = Convert.ToInt32(RouteReader("Route_ID"))
-            obj.Route_Descr = "" & RouteReader("Route_Descr")
-            col.Add(obj)
-        End While
-        RouteReader.Close()
-        mySelectRoute.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Dim RouteReader As SqlDataReader = Nothing
+        Try
+            RouteReader = mySelectRoute.ExecuteReader()
+            col = New RouteCollection()
+            Dim obj As Route
+            While RouteReader.Read()
+                obj = New Route()
+                obj.Route_ID = Convert.ToInt32(RouteReader("Route_ID"))
+                obj.Route_Descr = "" & RouteReader("Route_Descr")
+                col.Add(obj)
+            End While
+        Finally
+            If RouteReader IsNot Nothing Then RouteReader.Close()
+            mySelectRoute.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return col
     End Function
 
@@ -373,35 +377,39 @@ Partial Public Class Load_Data
         End If
 
         ' Execute the command and copy the value of the Row.
-        Dim EventReader As SqlDataReader = mySelectEvent.ExecuteReader()
-        col = New F_EventCollection()
-        Dim obj As F_Event
-        While EventReader.Read()
-            obj = New F_Event()
-            obj.Event_ID = Convert.ToInt32(EventReader("Event_ID"))
-            If DBNull.Value Is EventReader("Event_Type_ID") Then
-                obj.Event_Type_ID = Nothing
-            Else
-                obj.Event_Type_ID = Convert.ToInt32(EventReader("Event_Type_ID"))
-            End If
-            obj.Event_Type_Descr = "" & EventReader("Event_Type_Descr")
-            If DBNull.Value Is EventReader("Event_Date") Then
-                obj.Event_Date = Nothing
-            Else
-                obj.Event_Date = Convert.ToDateTime(EventReader("Event_Date"))
-            End If
-            If DBNull.Value Is EventReader("Event_Time") Then
-                obj.Event_Time = Nothing
-            Else
-                obj.Event_Time = Convert.ToDateTime(EventReader("Event_Time"))
-            End If
-            obj.Event_Text = "" & EventReader("Event_Text")
-            col.Add(obj)
-        End While
-        EventReader.Close()
-        mySelectEvent.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Dim EventReader As SqlDataReader = Nothing
+        Try
+            EventReader = mySelectEvent.ExecuteReader()
+            col = New F_EventCollection()
+            Dim obj As F_Event
+            While EventReader.Read()
+                obj = New F_Event()
+                obj.Event_ID = Convert.ToInt32(EventReader("Event_ID"))
+                If DBNull.Value Is EventReader("Event_Type_ID") Then
+                    obj.Event_Type_ID = Nothing
+                Else
+                    obj.Event_Type_ID = Convert.ToInt32(EventReader("Event_Type_ID"))
+                End If
+                obj.Event_Type_Descr = "" & EventReader("Event_Type_Descr")
+                If DBNull.Value Is EventReader("Event_Date") Then
+                    obj.Event_Date = Nothing
+                Else
+                    obj.Event_Date = Convert.ToDateTime(EventReader("Event_Date"))
+                End If
+                If DBNull.Value Is EventReader("Event_Time") Then
+                    obj.Event_Time = Nothing
+                Else
+                    obj.Event_Time = Convert.ToDateTime(EventReader("Event_Time"))
+                End If
+                obj.Event_Text = "" & EventReader("Event_Text")
+                col.Add(obj)
+            End While
+        Finally
+            If EventReader IsNot Nothing Then EventReader.Close()
+            mySelectEvent.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return col
     End Function
 
