@@ -61,30 +61,32 @@ Partial Public Class Load_Data
         If pWork_Descr <> "" Then oCMD.Parameters.AddWithValue("@Work_Descr", pWork_Descr.Replace("*", "%") & "%")
         If pRepair_ID <> "" Then oCMD.Parameters.AddWithValue("@Repair_ID", pRepair_ID)
 
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        Dim oWorkCollection As New WorkCollection()
-        While dr.Read()
-            oWork = New Works()
-            ' Convert.ToInt32 throws on a NULL or out-of-range key, so the whole load fails rather
-            ' than skipping the row.
-            oWork.Work_ID = Convert.ToInt32(dr("Work_ID"))
-            ' Concatenating with "" turns a NULL column into an empty string instead of raising an
-            ' error.
-            oWork.Work_Descr = "" & dr("Work_Descr")
+            Dim oWorkCollection As New WorkCollection()
+            While dr.Read()
+                oWork = New Works()
+                ' Convert.ToInt32 throws on a NULL or out-of-range key, so the whole load fails rather
+                ' than skipping the row.
+                oWork.Work_ID = Convert.ToInt32(dr("Work_ID"))
+                ' Concatenating with "" turns a NULL column into an empty string instead of raising an
+                ' error.
+                oWork.Work_Descr = "" & dr("Work_Descr")
 
-            oWorkCollection.Add(oWork)
-        End While
+                oWorkCollection.Add(oWork)
+            End While
 
-        ' The reader is closed before the connection, because the connection cannot be reused
-        ' while a reader is open on it.
-        dr.Close()
+            ' The reader is closed before the connection, because the connection cannot be reused
+            ' while a reader is open on it.
+            dr.Close()
 
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
-
-        Return oWorkCollection
+            Return oWorkCollection
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
     End Function
 
     '**********************************************
@@ -105,24 +107,26 @@ Partial Public Class Load_Data
         oCMD = New SqlCommand("SELECT " & Repair_Works.SQL_Script & " " & c & " ORDER BY Work_ID ", oDB)
 
         ' Rows come back ordered by Work_ID within the selection.
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        Dim oRepair_WorksCollection As New Repair_WorksCollection()
-        While dr.Read()
-            oRepair_Works = New Repair_Works()
-            oRepair_Works.Repair_ID = Convert.ToInt32(dr("Repair_ID"))
-            oRepair_Works.Work_ID = Convert.ToInt32(dr("Work_ID"))
+            Dim oRepair_WorksCollection As New Repair_WorksCollection()
+            While dr.Read()
+                oRepair_Works = New Repair_Works()
+                oRepair_Works.Repair_ID = Convert.ToInt32(dr("Repair_ID"))
+                oRepair_Works.Work_ID = Convert.ToInt32(dr("Work_ID"))
 
-            oRepair_WorksCollection.Add(oRepair_Works)
-        End While
+                oRepair_WorksCollection.Add(oRepair_Works)
+            End While
 
-        dr.Close()
+            dr.Close()
 
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
-
-        Return oRepair_WorksCollection
+            Return oRepair_WorksCollection
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
     End Function
 
 
@@ -185,23 +189,25 @@ Partial Public Class Load_Data
         Dim prmDep_ID As New SqlParameter("@Dep_ID", SqlDbType.Decimal)
         prmDep_ID.Value = Dep_ID
         oCMD.Parameters.Add(prmDep_ID)
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        ' If no row matches, the method returns a new Department with only its default values,
-        ' never Nothing. Callers detect a missing record from those defaults.
-        If dr.Read() Then
-            ' The key is read back as Int32, so a stored value above Int32.MaxValue raises an
-            ' OverflowException even though a Long was accepted.
-            oDepartment.Dep_ID = Convert.ToInt32(dr("Dep_ID"))
-            oDepartment.Dep_Descr = "" & dr("Dep_Descr")
+            ' If no row matches, the method returns a new Department with only its default values,
+            ' never Nothing. Callers detect a missing record from those defaults.
+            If dr.Read() Then
+                ' The key is read back as Int32, so a stored value above Int32.MaxValue raises an
+                ' OverflowException even though a Long was accepted.
+                oDepartment.Dep_ID = Convert.ToInt32(dr("Dep_ID"))
+                oDepartment.Dep_Descr = "" & dr("Dep_Descr")
 
-        End If
+            End If
 
-        dr.Close()
-
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
+            dr.Close()
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
 
         Return oDepartment
 
@@ -505,29 +511,31 @@ Partial Public Class Load_Data
         Dim prmOikPromID As New SqlParameter("@OikPromID", SqlDbType.Decimal)
         prmOikPromID.Value = OikPromID
         oCMD.Parameters.Add(prmOikPromID)
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        ' When no partner matches, every text field keeps its default value and the object is
-        ' still returned.
-        If dr.Read() Then
-            oOikProm.OikPromID = Convert.ToInt32(dr("OikPromID"))
-            oOikProm.OikPromEponymia = "" & dr("OikPromEponymia")
-            oOikProm.OikDoyDescr = "" & dr("OikDoyDescr")
-            oOikProm.OikPoliDescr = "" & dr("OikPoliDescr")
-            oOikProm.OikPromAddress = "" & dr("OikPromAddress")
-            oOikProm.OikPromZip = "" & dr("OikPromZip")
-            oOikProm.OikPromTel = "" & dr("OikPromTel")
-            oOikProm.OikPromAFM = "" & dr("OikPromAFM")
-            oOikProm.OikPromEponymo = "" & dr("OikPromEponymo")
-            oOikProm.OikPromOnoma = "" & dr("OikPromOnoma")
+            ' When no partner matches, every text field keeps its default value and the object is
+            ' still returned.
+            If dr.Read() Then
+                oOikProm.OikPromID = Convert.ToInt32(dr("OikPromID"))
+                oOikProm.OikPromEponymia = "" & dr("OikPromEponymia")
+                oOikProm.OikDoyDescr = "" & dr("OikDoyDescr")
+                oOikProm.OikPoliDescr = "" & dr("OikPoliDescr")
+                oOikProm.OikPromAddress = "" & dr("OikPromAddress")
+                oOikProm.OikPromZip = "" & dr("OikPromZip")
+                oOikProm.OikPromTel = "" & dr("OikPromTel")
+                oOikProm.OikPromAFM = "" & dr("OikPromAFM")
+                oOikProm.OikPromEponymo = "" & dr("OikPromEponymo")
+                oOikProm.OikPromOnoma = "" & dr("OikPromOnoma")
 
-        End If
+            End If
 
-        dr.Close()
-
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
+            dr.Close()
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
 
         Return oOikProm
 
