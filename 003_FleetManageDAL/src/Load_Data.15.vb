@@ -28,6 +28,7 @@ Partial Public Class Load_Data
         Dim ParamTimolID As SqlParameter = New SqlParameter("@TimolID", SqlDbType.Decimal)
         ParamTimolID.Value = TimolID
         oCommand.Parameters.Add(ParamTimolID)
+        Try
         oDataReader = oCommand.ExecuteReader()
         If oDataReader.Read Then
             ' The key column is read with no DBNull check, so sSQL must never yield a null
@@ -135,10 +136,12 @@ Partial Public Class Load_Data
         End If
         ' The reader is closed before the connection it runs on. The entity is returned after
         ' cleanup because its fields have already been copied out of the reader.
-        oDataReader.Close()
+        Finally
+        If oDataReader IsNot Nothing Then oDataReader.Close()
         oCommand.Dispose()
         oConnection.Close()
         oConnection.Dispose()
+        End Try
         Return oEntity
     End Function
 
@@ -164,8 +167,9 @@ Partial Public Class Load_Data
         Dim oCommand As SqlCommand = New SqlCommand("SELECT " & oTopItem & " " & Pro_Timol.sSQL, oConnection)
         Dim oDataReader As SqlDataReader = Nothing
         Dim oEntity As New Pro_Timol
-        oDataReader = oCommand.ExecuteReader()
         Dim oCollection As New Pro_TimolCollection
+        Try
+        oDataReader = oCommand.ExecuteReader()
         While oDataReader.Read
             ' A fresh instance is needed for each row. Reusing the one created before the loop
             ' would add the same object again and again, so every entry would end up holding the
@@ -269,10 +273,12 @@ Partial Public Class Load_Data
             oCollection.Add(oEntity)
         End While
 
-        oDataReader.Close()
+        Finally
+        If oDataReader IsNot Nothing Then oDataReader.Close()
         oCommand.Dispose()
         oConnection.Close()
         oConnection.Dispose()
+        End Try
 
         Return oCollection
     End Function
