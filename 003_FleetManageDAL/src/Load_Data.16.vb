@@ -11,7 +11,7 @@ Partial Public Class Load_Data
     ''' when the connection cannot be opened, and otherwise a collection that may be empty.
     ''' </summary>
     Public Shared Function LoadAllPro_TimolFromDb(ByVal pTimol_ID As String, ByVal pXrisi As String, ByVal pFrom_Paral As String, ByVal pTo_Paral As String, ByVal pFrom_Ekdosi As String, ByVal pTo_Ekdosi As String, ByVal pSeira As String, ByVal pTimol_Num As String, ByVal pKat_KA As String, ByVal pPromID As String, ByVal iCount As Integer) As Pro_TimolCollection
-        Dim Oik_Connection As New SqlConnection(Oik_ConString)
+        Using Oik_Connection As New SqlConnection(Oik_ConString)
         Try
             Oik_Connection.Open()
         Catch ex As Exception
@@ -211,6 +211,7 @@ Partial Public Class Load_Data
         Oik_Connection.Dispose()
 
         Return Oik_Pro_TimolCollection
+        End Using
     End Function
 
     ''' <summary>
@@ -219,7 +220,7 @@ Partial Public Class Load_Data
     ''' detect a missing id.
     ''' </summary>
     Public Shared Function LoadPro_Timol_DetailFromDb(ByVal Timol_DetailID As Int64) As Pro_Timol_Detail
-        Dim Oik_Connection As New SqlConnection(Oik_ConString)
+        Using Oik_Connection As New SqlConnection(Oik_ConString)
         Try
             Oik_Connection.Open()
         Catch ex As Exception
@@ -304,6 +305,7 @@ Partial Public Class Load_Data
         Oik_Connection.Dispose()
 
         Return Oik_Pro_Timol_Detail
+        End Using
     End Function
 #End Region
 End Class
