@@ -160,9 +160,10 @@ Partial Public Class Load_Data
             Oik_Cmd.Parameters.AddWithValue("@OikPromAFM", pOikPromAFM)
         End If
         Dim rdr As SqlDataReader
-        rdr = Oik_Cmd.ExecuteReader()
         Dim oTimol_Detail As Pro_Timol_Detail
         Dim oTimol_DetailColl As New Pro_Timol_DetailCollection
+        Try
+        rdr = Oik_Cmd.ExecuteReader()
 
         While rdr.Read
 
@@ -224,9 +225,11 @@ Partial Public Class Load_Data
             oTimol_DetailColl.Add(oTimol_Detail)
         End While
         rdr.Close()
+        Finally
         Oik_Cmd.Dispose()
         Oik_Con.Close()
         Oik_Con.Dispose()
+        End Try
         Return oTimol_DetailColl
 
     End Function
@@ -366,9 +369,10 @@ Partial Public Class Load_Data
             Oik_Cmd.Parameters.AddWithValue("@P_Cat_Descr", pTimol_Cat_Descr)
         End If
         Dim rdr As SqlDataReader
-        rdr = Oik_Cmd.ExecuteReader()
         Dim oPro_Timol_Cat_KA As Pro_Timol_Cat_KA
         Dim oPro_Timol_Cat_KAColl As New Pro_Timol_Cat_KACollection
+        Try
+        rdr = Oik_Cmd.ExecuteReader()
 
         While rdr.Read
 
@@ -382,9 +386,11 @@ Partial Public Class Load_Data
             oPro_Timol_Cat_KAColl.Add(oPro_Timol_Cat_KA)
         End While
         rdr.Close()
+        Finally
         Oik_Cmd.Dispose()
         Oik_Con.Close()
         Oik_Con.Dispose()
+        End Try
         Return oPro_Timol_Cat_KAColl
 
     End Function
