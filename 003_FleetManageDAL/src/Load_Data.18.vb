@@ -54,7 +54,9 @@ Partial Public Class Load_Data
         ' A "*" in the plate number acts as a wildcard and a trailing "%" makes it a prefix match,
         ' e.g. "AB*12" becomes "AB%12%".
         If pVehicle_PlateNo <> "" Then cmd.Parameters.AddWithValue("@Vehicle_PlateNo", pVehicle_PlateNo.Replace("*", "%") & "%")
-        Dim reader As SqlDataReader = cmd.ExecuteReader()
+        Dim reader As SqlDataReader = Nothing
+        Try
+        reader = cmd.ExecuteReader()
         Dim coll As New Objects.ExhaustGas_CardCollection()
         Dim aExhaustGas_Card As Objects.ExhaustGas_Card
 
@@ -86,11 +88,13 @@ Partial Public Class Load_Data
             coll.Add(aExhaustGas_Card)
         End While
 
-        reader.Close()
-        cmd.Dispose()
-        conn.Close()
-        conn.Dispose()
         Return coll
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            cmd.Dispose()
+            conn.Close()
+            conn.Dispose()
+        End Try
     End Function
 #End Region
 
