@@ -152,6 +152,7 @@ Partial Public Class Load_Data
 
         Dim objReportCollection As New ReportCollection()
 
+        Try
         myReader = objCommand.ExecuteReader()
 
         While myReader.Read()
@@ -173,9 +174,11 @@ Partial Public Class Load_Data
 
         ' Close the reader and the database connection
         myReader.Close()
+        Finally
         objCommand.Dispose()
         objConnection.Close()
         objConnection.Dispose()
+        End Try
         Return objReportCollection
     End Function
 
@@ -311,6 +314,7 @@ Partial Public Class Load_Data
 
         Dim objReportParameterCollection As New ReportParameterCollection()
 
+        Try
         myReader = objCommand.ExecuteReader()
 
         While myReader.Read()
@@ -332,9 +336,11 @@ Partial Public Class Load_Data
 
         ' Close the reader and the database connection
         myReader.Close()
+        Finally
         objCommand.Dispose()
         objConnection.Close()
         objConnection.Dispose()
+        End Try
         Return objReportParameterCollection
     End Function
 
@@ -461,6 +467,7 @@ Partial Public Class Load_Data
 
         Dim objDefaultValueCollection As New DefaultValueCollection()
 
+        Try
         myReader = objCommand.ExecuteReader()
 
         While myReader.Read()
@@ -480,9 +487,11 @@ Partial Public Class Load_Data
 
         ' Close the reader and the database connection
         myReader.Close()
+        Finally
         objCommand.Dispose()
         objConnection.Close()
         objConnection.Dispose()
+        End Try
         Return objDefaultValueCollection
     End Function
 
