@@ -15,16 +15,16 @@ Partial Public Class Load_Data
     Public Shared Function LoadVehicleFromDb(ByVal Vehicle_ID As Long) As Objects.Vehicle
         ' ExecuteReader below needs an open connection, so GetNewConnection must hand back one
         ' that is already open.
-        Dim cn As SqlConnection = GetNewConnection()
+        Using cn As SqlConnection = GetNewConnection()
 
         ' SQL_Script goes between SELECT and WHERE, so it must supply both the column list and the
         ' FROM clause. It must also name every column read below, or the reader lookup throws.
-        Dim cm As SqlCommand = New SqlCommand("SELECT " & Objects.Vehicle.SQL_Script & " WHERE  Vehicle_ID=@Vehicle_ID", cn)
+        Using cm As SqlCommand = New SqlCommand("SELECT " & Objects.Vehicle.SQL_Script & " WHERE  Vehicle_ID=@Vehicle_ID", cn)
         Dim param1 As SqlParameter = New SqlParameter("@Vehicle_ID", SqlDbType.Decimal)
         param1.Value = Vehicle_ID
         cm.Parameters.Add(param1)
 
-        Dim dr As SqlDataReader = cm.ExecuteReader()
+        Using dr As SqlDataReader = cm.ExecuteReader()
         Dim General_Data As New Objects.Vehicle
         ' Only the first matching row is read; any further rows are ignored.
         If dr.Read() Then
@@ -148,13 +148,16 @@ Partial Public Class Load_Data
         cn.Close()
         cn.Dispose()
         Return General_Data
+        End Using
+        End Using
+        End Using
     End Function
     ''' <summary>
     ''' Returns vehicles in ascending Vehicle_ID order. An iCount of -1 means no limit; any other
     ''' value is placed straight into TOP.
     ''' </summary>
     Public Shared Function LoadAllVehicleFromDb(ByVal iCount As Integer) As Objects.VehicleCollection
-        Dim cn As SqlConnection = GetNewConnection()
+        Using cn As SqlConnection = GetNewConnection()
         Dim str_Top As String = ""
         ' Example: iCount = 10 gives "SELECT  TOP 10   " followed by SQL_Script and " ORDER BY
         ' Vehicle_ID". iCount = 0 gives TOP 0, which returns an empty collection. Other negative
@@ -164,8 +167,8 @@ Partial Public Class Load_Data
         End If
         ' ORDER BY makes TOP pick the lowest IDs every time. This means SQL_Script must not end
         ' with its own ORDER BY.
-        Dim cm As SqlCommand = New SqlCommand("SELECT " & str_Top & " " & Objects.Vehicle.SQL_Script & " ORDER BY Vehicle_ID", cn)
-        Dim dr As SqlDataReader = cm.ExecuteReader()
+        Using cm As SqlCommand = New SqlCommand("SELECT " & str_Top & " " & Objects.Vehicle.SQL_Script & " ORDER BY Vehicle_ID", cn)
+        Using dr As SqlDataReader = cm.ExecuteReader()
         Dim oCollection As New Objects.VehicleCollection
         ' The row mapping here repeats LoadVehicleFromDb field for field. A column change must be
         ' made in both places, or the two loaders will disagree.
@@ -282,6 +285,9 @@ Partial Public Class Load_Data
         cn.Close()
         cn.Dispose()
         Return oCollection
+        End Using
+        End Using
+        End Using
     End Function
 #End Region
 
