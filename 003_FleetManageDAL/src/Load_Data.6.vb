@@ -47,8 +47,10 @@ Partial Public Class Load_Data
         If pVehicle_Type <> "" Then sqlComm.Parameters.AddWithValue("@Vehicle_Type", pVehicle_Type)
         If pDep_ID <> "" Then sqlComm.Parameters.AddWithValue("@Dep_ID", pDep_ID)
 
-        Dim dr As SqlDataReader = sqlComm.ExecuteReader
+        Dim dr As SqlDataReader = Nothing
         Dim coll As New VehicleCollection
+        Try
+        dr = sqlComm.ExecuteReader
 
         Do While dr.Read
             Dim objVehicle As New Vehicle()
@@ -168,12 +170,14 @@ Partial Public Class Load_Data
 
             coll.Add(objVehicle)
         Loop
+        Finally
         ' The reader occupies the connection until it is closed, so it is closed before the
         ' connection.
-        dr.Close()
+        If dr IsNot Nothing Then dr.Close()
         sqlComm.Dispose()
         oConnection.Close()
         oConnection.Dispose()
+        End Try
 
         Return coll
     End Function
@@ -202,7 +206,9 @@ Partial Public Class Load_Data
         sqlParam.Value = Action_ID
         sqlComm.Parameters.Add(sqlParam)
 
-        Dim dr As SqlDataReader = sqlComm.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
+        Try
+        dr = sqlComm.ExecuteReader()
 
         ' Only the first row is read, so Action_ID is expected to match at most one record.
         If dr.Read() Then
@@ -276,11 +282,12 @@ Partial Public Class Load_Data
             oF_Action.Vardia = "" & dr("Vardia")
         End If
 
-
-        dr.Close()
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         sqlComm.Dispose()
         oConnection.Close()
         oConnection.Dispose()
+        End Try
 
         Return oF_Action
     End Function
@@ -297,8 +304,10 @@ Partial Public Class Load_Data
         ' ORDER BY makes TOP keep the lowest Action_IDs.
         Dim sqlComm As New SqlCommand("SELECT " & TopNumber & " " & F_Action.SQL_Script & " ORDER BY Action_ID", oConnection)
 
-        Dim dr As SqlDataReader = sqlComm.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
         Dim coll As New F_ActionCollection
+        Try
+        dr = sqlComm.ExecuteReader()
 
         Do While dr.Read
             Dim oF_Action As New F_Action()
@@ -367,11 +376,12 @@ Partial Public Class Load_Data
 
             coll.Add(oF_Action)
         Loop
-
-        dr.Close()
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         sqlComm.Dispose()
         oConnection.Close()
         oConnection.Dispose()
+        End Try
 
         Return coll
     End Function
