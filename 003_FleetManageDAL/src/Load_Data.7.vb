@@ -43,20 +43,24 @@ Partial Public Class Load_Data
 
         If pAction_FromDateStart <> "" Then
             Try
-                ' If the text cannot be parsed, Convert.ToDateTime throws before the append, so
-                ' the catch leaves the WHERE clause unchanged and this bound is silently dropped.
+                ' If the text cannot be parsed, Convert.ToDateTime throws before the append, and
+                ' the catch passes the exception on to the caller.
                 ' Only the date part of the input is kept, and it goes into the SQL as a literal,
                 ' not a parameter.
                 strSQL_Where &= " AND f.Action_Date_Start>='" & Convert.ToDateTime(pAction_FromDateStart).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                oConn.Dispose()
+                Throw
             End Try
         End If
         If pAction_ToDateStart <> "" Then
             Try
-                ' Same handling as the start bound: unparseable text drops this bound, and the
+                ' Same handling as the start bound: unparseable text raises an error, and the
                 ' comparison includes the given day.
                 strSQL_Where &= " AND f.Action_Date_Start<='" & Convert.ToDateTime(pAction_ToDateStart).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                oConn.Dispose()
+                Throw
             End Try
         End If
 
@@ -92,9 +96,11 @@ Partial Public Class Load_Data
         ' clause after it.
         ocmd = New SqlCommand("SELECT " & iSQL_Top & " " & F_Action.SQL_Script & " " & strSQL_Where & " ORDER BY Action_ID", oConn)
         ocmd.Parameters.AddRange(oParams.ToArray())
-        Dim dr As SqlDataReader = ocmd.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
 
         Dim oColl As New F_ActionCollection()
+        Try
+            dr = ocmd.ExecuteReader()
         Do While dr.Read()
             Dim vF_Action As New F_Action
 
@@ -176,11 +182,13 @@ Partial Public Class Load_Data
             oColl.Add(vF_Action)
         Loop
 
-        dr.Close()
-        ocmd.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            ocmd.Dispose()
 
-        oConn.Close()
-        oConn.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
 
         Return oColl
     End Function
@@ -206,7 +214,9 @@ Partial Public Class Load_Data
         oParam.Value = Driver_ID
         ocmd.Parameters.Add(oParam)
 
-        Dim dr As SqlDataReader = ocmd.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
+        Try
+            dr = ocmd.ExecuteReader()
 
         If dr.Read() Then
 
@@ -251,11 +261,13 @@ Partial Public Class Load_Data
 
         End If
 
-        dr.Close()
-        ocmd.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            ocmd.Dispose()
 
-        oConn.Close()
-        oConn.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
 
         Return odrv
 
@@ -273,9 +285,11 @@ Partial Public Class Load_Data
             iSQL_Top = " TOP " & iCount & " "
         End If
         ocmd = New SqlCommand("SELECT " & iSQL_Top & " " & Driver.SQL_Script & " ORDER BY d.Driver_ID", oConn)
-        Dim dr As SqlDataReader = ocmd.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
 
         Dim oColl As New DriverCollection()
+        Try
+            dr = ocmd.ExecuteReader()
         Do While dr.Read()
             Dim vdrv As New Driver()
 
@@ -321,11 +335,13 @@ Partial Public Class Load_Data
             oColl.Add(vdrv)
         Loop
 
-        dr.Close()
-        ocmd.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            ocmd.Dispose()
 
-        oConn.Close()
-        oConn.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
 
         Return oColl
     End Function
@@ -372,18 +388,22 @@ Partial Public Class Load_Data
 
         If pFrom_Dr_Lic_ExpDate <> "" Then
             Try
-                ' If the text cannot be parsed, the append never happens and the lower expiry
-                ' bound is dropped. Only the date part is kept.
+                ' If the text cannot be parsed, the append never happens and the exception is
+                ' passed on to the caller. Only the date part is kept.
                 strSQL_Where &= " AND d.Dr_Lic_ExpDate>='" & Convert.ToDateTime(pFrom_Dr_Lic_ExpDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                oConn.Dispose()
+                Throw
             End Try
         End If
         If pTo_Dr_Lic_ExpDate <> "" Then
             Try
-                ' Same handling as the lower bound: unparseable text drops this bound, and the
+                ' Same handling as the lower bound: unparseable text raises an error, and the
                 ' given day itself is included.
                 strSQL_Where &= " AND d.Dr_Lic_ExpDate <='" & Convert.ToDateTime(pTo_Dr_Lic_ExpDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                oConn.Dispose()
+                Throw
             End Try
         End If
 
@@ -400,9 +420,11 @@ Partial Public Class Load_Data
 
         ocmd = New SqlCommand("SELECT " & iSQL_Top & " " & Driver.SQL_Script & " " & strSQL_Where & " ORDER BY d.Driver_ID", oConn)
         ocmd.Parameters.AddRange(oParams.ToArray())
-        Dim dr As SqlDataReader = ocmd.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
 
         Dim oColl As New DriverCollection()
+        Try
+            dr = ocmd.ExecuteReader()
         Do While dr.Read()
             Dim vdrv As New Driver()
 
@@ -448,11 +470,13 @@ Partial Public Class Load_Data
             oColl.Add(vdrv)
         Loop
 
-        dr.Close()
-        ocmd.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            ocmd.Dispose()
 
-        oConn.Close()
-        oConn.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
 
         Return oColl
     End Function
@@ -476,7 +500,9 @@ Partial Public Class Load_Data
         oParam.Value = Empl_ID
         ocmd.Parameters.Add(oParam)
 
-        Dim dr As SqlDataReader = ocmd.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
+        Try
+            dr = ocmd.ExecuteReader()
 
         If dr.Read() Then
 
@@ -505,11 +531,13 @@ Partial Public Class Load_Data
 
         End If
 
-        dr.Close()
-        ocmd.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            ocmd.Dispose()
 
-        oConn.Close()
-        oConn.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
 
         Return oempl
 
