@@ -31,6 +31,8 @@ Partial Public Class Load_Data
         End If
 
         cmd = New SqlClient.SqlCommand("SELECT " & Objects.Employee.SQL_Script & " " & SQL & " Order by e.Empl_ID ", con)
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
         ' When no list was given, ids is empty, so no parameters are added.
         For i As Integer = 0 To ids.Length - 1
             Dim p As New SqlClient.SqlParameter("@Empl_ID" & i, SqlDbType.Int)
@@ -40,7 +42,7 @@ Partial Public Class Load_Data
             p.Value = Integer.Parse(ids(i).Trim(), Globalization.CultureInfo.InvariantCulture)
             cmd.Parameters.Add(p)
         Next
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        dr = cmd.ExecuteReader()
         Dim objColl As New Objects.EmployeeCollection
         While dr.Read()
             Dim obj As New Objects.Employee
@@ -69,11 +71,13 @@ Partial Public Class Load_Data
             obj.Empl_Expertise = "" & dr("Empl_Expertise")
             objColl.Add(obj)
         End While
-        dr.Close()
+        Return objColl
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return objColl
+        End Try
     End Function
 
     ''' <summary>
@@ -176,7 +180,9 @@ Partial Public Class Load_Data
         If (pEmpl_Status_Descr <> "") Then cmd.Parameters.AddWithValue("@Empl_Status_Descr", pEmpl_Status_Descr.Replace("*", "%") & "%")
         If (pEmpl_Expertise <> "") Then cmd.Parameters.AddWithValue("@Empl_Expertise", pEmpl_Expertise.Replace("*", "%") & "%")
         If (pAction_ID <> "") Then cmd.Parameters.AddWithValue("@Action_ID", pAction_ID)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
         Dim objColl As New Objects.EmployeeCollection
         While dr.Read()
             Dim obj As New Objects.Employee
@@ -200,11 +206,13 @@ Partial Public Class Load_Data
             obj.Empl_Expertise = "" & dr("Empl_Expertise")
             objColl.Add(obj)
         End While
-        dr.Close()
+        Return objColl
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return objColl
+        End Try
     End Function
 
     ''' <summary>
@@ -254,7 +262,9 @@ Partial Public Class Load_Data
         If (pEmpl_Status_Descr <> "") Then cmd.Parameters.AddWithValue("@Empl_Status_Descr", pEmpl_Status_Descr.Replace("*", "%") & "%")
         If (pEmpl_Expertise <> "") Then cmd.Parameters.AddWithValue("@Empl_Expertise", pEmpl_Expertise.Replace("*", "%") & "%")
         If (pAction_ID <> "") Then cmd.Parameters.AddWithValue("@Action_ID", pAction_ID)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
         Dim objColl As New Objects.EmployeeCollection
         While dr.Read()
             Dim obj As New Objects.Employee
@@ -278,11 +288,13 @@ Partial Public Class Load_Data
             obj.Empl_Expertise = "" & dr("Empl_Expertise")
             objColl.Add(obj)
         End While
-        dr.Close()
+        Return objColl
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return objColl
+        End Try
     End Function
 
     ''' <summary>
@@ -432,7 +444,9 @@ Partial Public Class Load_Data
         If (pVehicle_Categ_ID <> "") Then cmd.Parameters.AddWithValue("@Vehicle_Categ_ID", pVehicle_Categ_ID)
         If (pVehicle_Categ_Code <> "") Then cmd.Parameters.AddWithValue("@Vehicle_Categ_Code", pVehicle_Categ_Code.Replace("*", "%") & "%")
         If (pVehicle_Categ_Descr <> "") Then cmd.Parameters.AddWithValue("@Vehicle_Categ_Descr", pVehicle_Categ_Descr.Replace("*", "%") & "%")
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
         Dim objColl As New Objects.Vehicle_CategCollection
         While dr.Read()
             Dim obj As New Objects.Vehicle_Categ
@@ -441,11 +455,13 @@ Partial Public Class Load_Data
             obj.Vehicle_Categ_Descr = "" & dr("Vehicle_Categ_Descr")
             objColl.Add(obj)
         End While
-        dr.Close()
+        Return objColl
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return objColl
+        End Try
     End Function
 
     ''' <summary>
