@@ -42,6 +42,7 @@ Partial Public Class Load_Data
 		' "For*d" becomes "For%d%", a prefix match. A literal "%" or "_" typed by the user also
 		' acts as a wildcard.
 		If pManuf_Co_Descr <> "" Then objSqlCommand.Parameters.AddWithValue("@pManuf_Co_Descr", pManuf_Co_Descr.Replace("*", "%") & "%")
+		Try
 		oData = objSqlCommand.ExecuteReader()
 		objArrayList = New Manuf_CoCollection()
 		Do While oData.Read()
@@ -53,10 +54,12 @@ Partial Public Class Load_Data
 			objArrayList.Add(oManuf_Co)
 		Loop
 
-		oData.Close()
-		objSqlCommand.Dispose()
-		objConnection.Close()
-		objConnection.Dispose()
+		Finally
+			If oData IsNot Nothing Then oData.Close()
+			objSqlCommand.Dispose()
+			objConnection.Close()
+			objConnection.Dispose()
+		End Try
 		Return objArrayList
 	End Function
 
@@ -140,6 +143,7 @@ Partial Public Class Load_Data
 		objSqlCommand = New SqlCommand("SELECT " & sTopSQL & " " & Vehicle_Type.SQL_Script & " " & sSql & " ORDER BY Vehicle_Type_Descr", objConnection)
 		If pVehicle_Type_ID <> "" Then objSqlCommand.Parameters.AddWithValue("@pVehicle_Type_ID", pVehicle_Type_ID)
 		If pVehicle_Type_Descr <> "" Then objSqlCommand.Parameters.AddWithValue("@pVehicle_Type_Descr", pVehicle_Type_Descr.Replace("*", "%") & "%")
+		Try
 		oData = objSqlCommand.ExecuteReader()
 		objArrayList = New Vehicle_TypeCollection()
 		Do While oData.Read()
@@ -149,10 +153,12 @@ Partial Public Class Load_Data
 			objArrayList.Add(oVehicle_Type)
 		Loop
 
-		oData.Close()
-		objSqlCommand.Dispose()
-		objConnection.Close()
-		objConnection.Dispose()
+		Finally
+			If oData IsNot Nothing Then oData.Close()
+			objSqlCommand.Dispose()
+			objConnection.Close()
+			objConnection.Dispose()
+		End Try
 		Return objArrayList
 	End Function
 
@@ -255,6 +261,7 @@ Partial Public Class Load_Data
 		Dim vParam2 As New SqlParameter("@Repair_ID", System.Data.SqlDbType.Decimal)
 		vParam2.Value = Repair_ID
 		objSqlCommand.Parameters.Add(vParam2)
+		Try
 		oData = objSqlCommand.ExecuteReader()
 		If oData.Read() Then
 			oRepair.Repair_ID = Convert.ToInt32(oData("Repair_ID"))
@@ -280,10 +287,12 @@ Partial Public Class Load_Data
 			oRepair.R_KA = "" & oData("R_KA")
 		End If
 
-		oData.Close()
-		objSqlCommand.Dispose()
-		objConnection.Close()
-		objConnection.Dispose()
+		Finally
+			If oData IsNot Nothing Then oData.Close()
+			objSqlCommand.Dispose()
+			objConnection.Close()
+			objConnection.Dispose()
+		End Try
 		Return oRepair
 	End Function
 
@@ -355,11 +364,12 @@ Partial Public Class Load_Data
 			Try
 				' The date bounds are parsed with Convert.ToDateTime under the current culture,
 				' then written into the SQL as a 'yyyy-MM-dd' literal instead of a parameter. Text
-				' that does not parse is caught and silently drops this bound, so the query runs
+				' that does not parse is caught and rethrown, so the query does not run
 				' without it.
 				sSql = sSql & " AND r.Repair_Date>='" & Convert.ToDateTime(pFromRepair_Date).ToString("yyyy-MM-dd") & "'"
 			Catch ex As Exception
-
+				objConnection.Dispose()
+				Throw
 			End Try
 		End If
 		If pToRepair_Date <> "" Then
@@ -368,7 +378,8 @@ Partial Public Class Load_Data
 				' after midnight on the end date falls outside it.
 				sSql = sSql & " AND r.Repair_Date<='" & Convert.ToDateTime(pToRepair_Date).ToString("yyyy-MM-dd") & "'"
 			Catch ex As Exception
-
+				objConnection.Dispose()
+				Throw
 			End Try
 		End If
 
@@ -381,6 +392,7 @@ Partial Public Class Load_Data
 		If pVehicle_ID <> "" Then objSqlCommand.Parameters.AddWithValue("@pVehicle_ID", pVehicle_ID)
 		' The plate uses the same "*" to "%" prefix rule as the description filters.
 		If pVehicle_PlateNo <> "" Then objSqlCommand.Parameters.AddWithValue("@pVehicle_PlateNo", pVehicle_PlateNo.Replace("*", "%") & "%")
+		Try
 		oData = objSqlCommand.ExecuteReader()
 		objArrayList = New RepairCollection()
 		Do While oData.Read()
@@ -405,10 +417,12 @@ Partial Public Class Load_Data
 			objArrayList.Add(oRepair)
 		Loop
 
-		oData.Close()
-		objSqlCommand.Dispose()
-		objConnection.Close()
-		objConnection.Dispose()
+		Finally
+			If oData IsNot Nothing Then oData.Close()
+			objSqlCommand.Dispose()
+			objConnection.Close()
+			objConnection.Dispose()
+		End Try
 		Return objArrayList
 	End Function
 
