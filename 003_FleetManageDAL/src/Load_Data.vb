@@ -21,6 +21,7 @@ Partial Public Class Load_Data
         Dim oParam As New SqlParameter("@OtaID", SqlDbType.Decimal)
         oParam.Value = OtaID
         oCmd.Parameters.Add(oParam)
+        Try
         oReader = oCmd.ExecuteReader()
 
         If oReader.Read() Then
@@ -60,10 +61,12 @@ Partial Public Class Load_Data
             oReturn.NomosDescr = "" & oReader("NomosDescr")
             oReturn.NomarxDescr = "" & oReader("NomarxDescr")
         End If
-        oReader.Close()
-        oCmd.Dispose()
-        oConn.Close()
-        oConn.Dispose()
+        Finally
+            If oReader IsNot Nothing Then oReader.Close()
+            oCmd.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
         Return oReturn
     End Function
 
@@ -85,6 +88,7 @@ Partial Public Class Load_Data
 
         oCmd = New SqlCommand("SELECT " & strTakeTopX & " " & Ota.SelectStatement & " ORDER BY OtaDescr" _
         , oConn)
+        Try
         oReader = oCmd.ExecuteReader()
 
         oReturn = New OtaCollection
@@ -129,10 +133,12 @@ Partial Public Class Load_Data
 
             oReturn.Add(oTemp)
         End While
-        oReader.Close()
-        oCmd.Dispose()
-        oConn.Close()
-        oConn.Dispose()
+        Finally
+            If oReader IsNot Nothing Then oReader.Close()
+            oCmd.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
         Return oReturn
     End Function
 
@@ -208,6 +214,7 @@ Partial Public Class Load_Data
                                                 & " ORDER BY OtaDescr" _
                                                 , oConn)
         oCmd.Parameters.AddRange(oParams.ToArray())
+        Try
         oReader = oCmd.ExecuteReader()
 
         oReturn = New OtaCollection
@@ -251,10 +258,12 @@ Partial Public Class Load_Data
 
             oReturn.Add(oTemp)
         End While
-        oReader.Close()
-        oCmd.Dispose()
-        oConn.Close()
-        oConn.Dispose()
+        Finally
+            If oReader IsNot Nothing Then oReader.Close()
+            oCmd.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
         Return oReturn
     End Function
 
@@ -277,6 +286,7 @@ Partial Public Class Load_Data
         Dim oParam As New SqlParameter("@DDID", SqlDbType.Decimal)
         oParam.Value = DDID
         oCmd.Parameters.Add(oParam)
+        Try
         oReader = oCmd.ExecuteReader()
 
         If oReader.Read() Then
@@ -310,10 +320,12 @@ Partial Public Class Load_Data
             End If
             oReturn.OtaDescr = "" & oReader("OtaDescr")
         End If
-        oReader.Close()
-        oCmd.Dispose()
-        oConn.Close()
-        oConn.Dispose()
+        Finally
+            If oReader IsNot Nothing Then oReader.Close()
+            oCmd.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
         Return oReturn
     End Function
 
@@ -335,6 +347,7 @@ Partial Public Class Load_Data
 
         oCmd = New SqlCommand("SELECT " & strTakeTopX & " " & DD.SelectStatement & " ORDER BY DDDescr" _
         , oConn)
+        Try
         oReader = oCmd.ExecuteReader()
 
         oReturn = New DDCollection
@@ -373,10 +386,12 @@ Partial Public Class Load_Data
 
             oReturn.Add(oTemp)
         End While
-        oReader.Close()
-        oCmd.Dispose()
-        oConn.Close()
-        oConn.Dispose()
+        Finally
+            If oReader IsNot Nothing Then oReader.Close()
+            oCmd.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
         Return oReturn
     End Function
 
@@ -446,6 +461,7 @@ Partial Public Class Load_Data
                                                 & " ORDER BY DDDescr" _
                                                 , oConn)
         oCmd.Parameters.AddRange(oParams.ToArray())
+        Try
         oReader = oCmd.ExecuteReader()
 
         oReturn = New DDCollection
@@ -483,10 +499,12 @@ Partial Public Class Load_Data
 
             oReturn.Add(oTemp)
         End While
-        oReader.Close()
-        oCmd.Dispose()
-        oConn.Close()
-        oConn.Dispose()
+        Finally
+            If oReader IsNot Nothing Then oReader.Close()
+            oCmd.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
         Return oReturn
     End Function
 
@@ -509,12 +527,13 @@ Partial Public Class Load_Data
         Dim oParam As New SqlParameter("@UserID", SqlDbType.Decimal)
         oParam.Value = UserID
         oCmd.Parameters.Add(oParam)
+        Try
         oReader = oCmd.ExecuteReader()
 
         If oReader.Read() Then
             oReturn.UserID = Convert.ToInt32(oReader("UserID"))
 
-            If InStr(oReader("UserPass"), "#") <> 0 Then
+            If InStr("" & oReader("UserPass"), "#") <> 0 Then
                 oReturn.UserPass = "" & DecryptText(oReader("UserPass"))
             Else
                 oReturn.UserPass = "" & oReader("UserPass")
@@ -524,10 +543,12 @@ Partial Public Class Load_Data
             oReturn.UserPassNT = "" & oReader("UserPassNT")
             oReturn.UserNameNT = "" & oReader("UserNameNT")
         End If
-        oReader.Close()
-        oCmd.Dispose()
-        oConn.Close()
-        oConn.Dispose()
+        Finally
+            If oReader IsNot Nothing Then oReader.Close()
+            oCmd.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
         Return oReturn
     End Function
 
@@ -549,6 +570,7 @@ Partial Public Class Load_Data
 
         oCmd = New SqlCommand("SELECT " & strTakeTopX & " " & AppUser.SelectStatement & " ORDER BY UserFullName" _
         , oConn)
+        Try
         oReader = oCmd.ExecuteReader()
 
         oReturn = New AppUserCollection
@@ -556,7 +578,7 @@ Partial Public Class Load_Data
             Dim oTemp As New AppUser
             oTemp.UserID = Convert.ToInt32(oReader("UserID"))
 
-            If InStr(oReader("UserPass"), "#") <> 0 Then
+            If InStr("" & oReader("UserPass"), "#") <> 0 Then
                 oTemp.UserPass = "" & DecryptText(oReader("UserPass"))
             Else
                 oTemp.UserPass = "" & oReader("UserPass")
@@ -569,10 +591,12 @@ Partial Public Class Load_Data
 
             oReturn.Add(oTemp)
         End While
-        oReader.Close()
-        oCmd.Dispose()
-        oConn.Close()
-        oConn.Dispose()
+        Finally
+            If oReader IsNot Nothing Then oReader.Close()
+            oCmd.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
         Return oReturn
     End Function
 
@@ -607,8 +631,9 @@ Partial Public Class Load_Data
         End If
         '---> UserPass
         If pUserPass <> "" Then
-            strWhere &= " AND T1.UserPass LIKE @UserPass"
-            oParams.Add(New SqlParameter("@UserPass", EncryptText(pUserPass.Replace("*", "%"))))
+            strWhere &= " AND (T1.UserPass LIKE @UserPass OR T1.UserPass = @UserPassEnc)"
+            oParams.Add(New SqlParameter("@UserPass", pUserPass.Replace("*", "%")))
+            oParams.Add(New SqlParameter("@UserPassEnc", EncryptText(pUserPass)))
         End If
         '---> UserName
         If pUserName <> "" Then
@@ -636,6 +661,7 @@ Partial Public Class Load_Data
                                                 & " ORDER BY UserID" _
                                                 , oConn)
         oCmd.Parameters.AddRange(oParams.ToArray())
+        Try
         oReader = oCmd.ExecuteReader()
 
         oReturn = New AppUserCollection
@@ -643,7 +669,7 @@ Partial Public Class Load_Data
             Dim oTemp As New AppUser
             oTemp.UserID = Convert.ToInt32(oReader("UserID"))
 
-            If InStr(oReader("UserPass"), "#") <> 0 Then
+            If InStr("" & oReader("UserPass"), "#") <> 0 Then
                 oTemp.UserPass = "" & DecryptText(oReader("UserPass"))
             Else
                 oTemp.UserPass = "" & oReader("UserPass")
@@ -655,10 +681,12 @@ Partial Public Class Load_Data
 
             oReturn.Add(oTemp)
         End While
-        oReader.Close()
-        oCmd.Dispose()
-        oConn.Close()
-        oConn.Dispose()
+        Finally
+            If oReader IsNot Nothing Then oReader.Close()
+            oCmd.Dispose()
+            oConn.Close()
+            oConn.Dispose()
+        End Try
         Return oReturn
     End Function
 
