@@ -456,10 +456,9 @@ Partial Public Class Provide_Data
         Try
             myConnection.Open()
         Catch e1 As Exception
-            ' If the connection cannot be opened, the function ends here without an error and
-            ' returns 0, not -1, because Exit Function leaves the return value at its default. No
+            ' If the connection cannot be opened, the error is passed back to the caller. No
             ' row is written.
-            Exit Function
+            Throw
         End Try
 
         myCommand.Connection = myConnection
@@ -503,9 +502,9 @@ Partial Public Class Provide_Data
         Try
             myConnection.Open()
         Catch e1 As Exception
-            ' A connection that will not open ends the call silently, so the caller cannot tell
-            ' that the update did not happen.
-            Exit Sub
+            ' A connection that will not open raises the error to the caller, so the caller can
+            ' tell that the update did not happen.
+            Throw
         End Try
 
         myCommand.Connection = myConnection
@@ -548,9 +547,9 @@ Partial Public Class Provide_Data
         Try
             myConnection.Open()
         Catch e1 As Exception
-            ' A failed open exits the same way as the update: no exception is raised and the row
+            ' A failed open exits the same way as the update: the exception is raised and the row
             ' stays in place.
-            Exit Sub
+            Throw
         End Try
 
         myCommand.Connection = myConnection
