@@ -175,12 +175,12 @@ Partial Public Class Provide_Data
         Dim thisConnection As New SqlClient.SqlConnection(Globals.Oik_ConString)
         Dim thisCommand As New SqlClient.SqlCommand
         Dim myParameter As SqlClient.SqlParameter
-        ' If the connection cannot be opened, the method returns without raising, and the caller
-        ' cannot tell that no update happened.
+        ' If the connection cannot be opened, the error is passed on to the caller, so a failed
+        ' update is never reported as done.
         Try
             thisConnection.Open()
         Catch ex As Exception
-            Return
+            Throw
         End Try
         thisCommand.Connection = thisConnection
         ' The SET list covers every column except the key, so the update is always a full
@@ -315,8 +315,8 @@ Partial Public Class Provide_Data
 
 
     ''' <summary>
-    ''' Deletes the invoice header with the given TimolID. A connection that fails to open returns
-    ''' silently. A missing row is not an error, because the row count is ignored.
+    ''' Deletes the invoice header with the given TimolID. A connection that fails to open raises
+    ''' its error to the caller. A missing row is not an error, because the row count is ignored.
     ''' </summary>
     Public Shared Sub DeleteSqlPro_Timol(ByVal TimolID As Long)
         Dim thisConnection As New SqlClient.SqlConnection(Globals.Oik_ConString)
@@ -325,7 +325,7 @@ Partial Public Class Provide_Data
         Try
             thisConnection.Open()
         Catch ex As Exception
-            Return
+            Throw
         End Try
         thisCommand.Connection = thisConnection
         ' Only the header row is removed. No statement here touches Pro_OikTimolDetail.
@@ -476,7 +476,7 @@ Partial Public Class Provide_Data
         Try
             thisConnection.Open()
         Catch ex As Exception
-            Return
+            Throw
         End Try
         thisCommand.Connection = thisConnection
         ' TimolID is part of the SET list, so an update can move a line to another header, or
