@@ -16,13 +16,14 @@ Partial Public Class Provide_Data
         'Create a command
         Dim cmd As New SqlCommand
         Dim tmpParam As SqlParameter 'Takes the parameter in SqlParameter class
-        ' If the connection cannot be opened, the method returns quietly with nothing deleted, so
-        ' callers cannot tell this apart from a successful delete.
+        ' If the connection cannot be opened, nothing is deleted and the exception is passed on
+        ' to the caller.
         Try
             cony.Open()
         Catch ex As Exception
-            'We propably have NO database connection, just exit this method
-            Exit Sub
+            'We propably have NO database connection, pass the error on
+            cony.Dispose()
+            Throw ex
         End Try
         'Set the connection
         cmd.Connection = cony
