@@ -367,7 +367,7 @@ Partial Public Class Provide_Data
         cmd = New SqlCommand
         cmd.Connection = cn
 
-        cmd.CommandText = "UPDATE Torlafen_UserRole SET  WHERE  UserID=@UserID AND  RoleID=@RoleID"
+        cmd.CommandText = "UPDATE Torlafen_UserRole SET  UserID=@UserID, RoleID=@RoleID WHERE  UserID=@UserID AND  RoleID=@RoleID"
 
 
         ' @UserID/UserID
@@ -547,7 +547,7 @@ Partial Public Class Provide_Data
         cmd = New SqlCommand
         cmd.Connection = cn
 
-        cmd.CommandText = "UPDATE Torlafen_UserRight SET  WHERE  RoleID=@RoleID AND  ActionID=@ActionID"
+        cmd.CommandText = "UPDATE Torlafen_UserRight SET  RoleID=@RoleID, ActionID=@ActionID WHERE  RoleID=@RoleID AND  ActionID=@ActionID"
 
 
         ' @RoleID/RoleID
