@@ -582,9 +582,10 @@ Partial Public Class Provide_Data
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            ' Unlike the other methods, a failure here is only written to the console. The caller
-            ' gets no exception and cannot tell that the update did not happen.
+            ' A failure here is written to the console and then passed on to the caller, as in the
+            ' other methods.
             Console.WriteLine(ex.Message)
+            Throw ex
         Finally
             CN.Close()
             CN.Dispose()
