@@ -205,7 +205,7 @@ Partial Public Class Provide_Data
         p = New SqlParameter("@Repair_Km", SqlDbType.VarChar, 50)
         p.Value = "" & e.Repair_Km
         cmd.Parameters.Add(p)
-        p = New SqlParameter("@R_AA", SqlDbType.NVarChar, 30)
+        p = New SqlParameter("@R_AA", SqlDbType.NVarChar, 50)
         p.Value = "" & e.R_AA
         cmd.Parameters.Add(p)
         p = New SqlParameter("@R_KA", SqlDbType.VarChar, 50)
