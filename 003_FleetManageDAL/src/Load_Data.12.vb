@@ -361,7 +361,7 @@ Partial Public Class Load_Data
             If dr("Synolo") Is DBNull.Value Then
                 obj_CurrentRecord.Synolo = Nothing
             Else
-                obj_CurrentRecord.Synolo = Convert.ToSingle(dr("Synolo"))
+                obj_CurrentRecord.Synolo = Convert.ToDecimal(dr("Synolo"))
             End If
             obj_CurrentRecord.F_KA = "" & dr("F_KA")
 
@@ -460,7 +460,7 @@ Partial Public Class Load_Data
             If dr("Synolo") Is DBNull.Value Then
                 obj_CurrentRecord.Synolo = Nothing
             Else
-                obj_CurrentRecord.Synolo = Convert.ToSingle(dr("Synolo"))
+                obj_CurrentRecord.Synolo = Convert.ToDecimal(dr("Synolo"))
             End If
             obj_CurrentRecord.F_KA = "" & dr("F_KA")
 

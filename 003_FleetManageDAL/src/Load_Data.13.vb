@@ -180,7 +180,7 @@ Partial Public Class Load_Data
             If (DBNull.Value Is myReader("Synolo")) Then
                 new_Fuel_Purchase.Synolo = Nothing
             Else
-                new_Fuel_Purchase.Synolo = Convert.ToSingle(myReader("Synolo"))
+                new_Fuel_Purchase.Synolo = Convert.ToDecimal(myReader("Synolo"))
             End If
             new_Fuel_Purchase.F_KA = "" & myReader("F_KA")
 

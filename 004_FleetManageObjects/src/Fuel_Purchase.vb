@@ -533,8 +533,8 @@ Public Class Fuel_Purchase
 
     ''' <summary>
     ''' Not among the columns Item and Value expose. It is filled
-    ''' from the computed column in SQL_Script. It returns Single, which holds about seven
-    ''' significant digits, so 123456.78 from the decimal(10,2) column displays as 123456.8.
+    ''' from the computed column in SQL_Script. It returns Decimal, so 123456.78 from the
+    ''' decimal(10,2) column keeps its cents.
     ''' </summary>
     Public Property Synolo() As Object Implements Fleet_Manage.Interfaces.IFuel_Purchase.Synolo
         Get
@@ -543,7 +543,7 @@ Public Class Fuel_Purchase
             End If
             Try
                 If IsNumeric(_Synolo) Then
-                    Return CSng(_Synolo)
+                    Return CDec(_Synolo)
                 Else
                     Return Nothing
                 End If
@@ -556,16 +556,19 @@ Public Class Fuel_Purchase
         End Set
     End Property
     ''' <summary>
-    ''' Unlike the other getters, this one has no Try. A value CStr cannot convert, such as a
-    ''' database null, raises an exception to the caller instead of reading as Nothing.
+    ''' As in the other getters, a value CStr cannot convert, such as a database null, is caught
+    ''' and reads as Nothing.
     ''' </summary>
     Public Property F_KA() As Object Implements Fleet_Manage.Interfaces.IFuel_Purchase.F_KA
         Get
             If f_F_KA Is Nothing Then
                 Return Nothing
-            Else
-                Return CStr(f_F_KA)
             End If
+            Try
+                Return CStr(f_F_KA)
+            Catch ex As Exception
+                Return Nothing
+            End Try
         End Get
         Set(ByVal Value As Object)
             f_F_KA = Value
