@@ -56,9 +56,10 @@ Imports Fleet_Manage.Interfaces
 
         ' Every getter runs on each call, whatever i is, so one failing read fails the whole
         ' call. The getters of Vehicle_Mikto, Vehicle_Ofelimo, Vehicle_Apovaro,
-        ' Change_Oils_Sec, Service_Master and Service_Sec have no Try, so a DBNull stored in
-        ' any of them makes CStr throw InvalidCastException here even when a different index
-        ' was asked for. Entries keep the order of Item, so index k here is the value of the
+        ' Change_Oils_Sec, Service_Master and Service_Sec have no Try. A DBNull stored in any
+        ' of them reads as Nothing, but another value CStr cannot convert throws
+        ' InvalidCastException here even when a different index was asked for. Entries keep
+        ' the order of Item, so index k here is the value of the
         ' column named Item(k).
         Dim Items As String() = {CStr(Vehicle_ID), CStr(Vehicle_Descr), CStr(Vehicle_Categ_ID), CStr(Manuf_Co_ID), CStr(Vehicle_Model), CStr(Vehicle_Color), CStr(Vehicle_PlateNo), _
             CStr(Vehicle_IsActive), CStr(Vehicle_Type_ID), CStr(Fuel_Type_ID), CStr(Vehicle_Engine_Manuf), CStr(Vehicle_Engine_Serial), CStr(Vehicle_Plaisio_Manuf), CStr(Vehicle_Plaisio_Serial), CStr(Vehicle_SeatNo), CStr(Vehicle_tires_Manuf), _
@@ -427,9 +428,9 @@ Imports Fleet_Manage.Interfaces
     Dim _Vehicle_Mikto As Object
     Public Property Vehicle_Mikto() As Object Implements IVehicle.Vehicle_Mikto
         Get
-            If _Vehicle_Mikto Is Nothing Then Return Nothing
-            ' There is no Try here. A stored DBNull, or any value CStr cannot convert, throws
-            ' InvalidCastException to the caller instead of reading as Nothing.
+            If _Vehicle_Mikto Is Nothing OrElse IsDBNull(_Vehicle_Mikto) Then Return Nothing
+            ' There is no Try here. A stored DBNull reads as Nothing, but any other value CStr
+            ' cannot convert throws InvalidCastException to the caller instead of reading as Nothing.
             ' Vehicle_Ofelimo and Vehicle_Apovaro behave the same way.
             Return CStr(_Vehicle_Mikto)
         End Get
@@ -441,7 +442,7 @@ Imports Fleet_Manage.Interfaces
     Dim _Vehicle_Ofelimo As Object
     Public Property Vehicle_Ofelimo() As Object Implements IVehicle.Vehicle_Ofelimo
         Get
-            If _Vehicle_Ofelimo Is Nothing Then Return Nothing
+            If _Vehicle_Ofelimo Is Nothing OrElse IsDBNull(_Vehicle_Ofelimo) Then Return Nothing
             Return CStr(_Vehicle_Ofelimo)
         End Get
         Set(ByVal Value As Object)
@@ -452,7 +453,7 @@ Imports Fleet_Manage.Interfaces
     Dim _Vehicle_Apovaro As Object
     Public Property Vehicle_Apovaro() As Object Implements IVehicle.Vehicle_Apovaro
         Get
-            If _Vehicle_Apovaro Is Nothing Then Return Nothing
+            If _Vehicle_Apovaro Is Nothing OrElse IsDBNull(_Vehicle_Apovaro) Then Return Nothing
             Return CStr(_Vehicle_Apovaro)
         End Get
         Set(ByVal Value As Object)
@@ -769,10 +770,11 @@ Imports Fleet_Manage.Interfaces
     Dim f_Change_Oils_Sec As Object
     Public Property Change_Oils_Sec() As Object Implements IVehicle.Change_Oils_Sec
         Get
-            If f_Change_Oils_Sec Is Nothing Then Return Nothing
-            ' There is no Try here. A stored DBNull throws InvalidCastException to the caller,
-            ' and through Value it does so for every index. Service_Master, Service_Sec and
-            ' Vehicle_End_Km behave the same way.
+            If f_Change_Oils_Sec Is Nothing OrElse IsDBNull(f_Change_Oils_Sec) Then Return Nothing
+            ' There is no Try here. A stored DBNull reads as Nothing, but another value CStr
+            ' cannot convert throws InvalidCastException to the caller, and through Value it
+            ' does so for every index. Service_Master and Service_Sec behave the same way, and
+            ' Vehicle_End_Km also throws on a stored DBNull.
             Return CStr(f_Change_Oils_Sec)
         End Get
         Set(ByVal Value As Object)
@@ -783,7 +785,7 @@ Imports Fleet_Manage.Interfaces
     Dim f_Service_Master As Object
     Public Property Service_Master() As Object Implements IVehicle.Service_Master
         Get
-            If f_Service_Master Is Nothing Then Return Nothing
+            If f_Service_Master Is Nothing OrElse IsDBNull(f_Service_Master) Then Return Nothing
             Return CStr(f_Service_Master)
         End Get
         Set(ByVal Value As Object)
@@ -794,7 +796,7 @@ Imports Fleet_Manage.Interfaces
     Dim f_Service_Sec As Object
     Public Property Service_Sec() As Object Implements IVehicle.Service_Sec
         Get
-            If f_Service_Sec Is Nothing Then Return Nothing
+            If f_Service_Sec Is Nothing OrElse IsDBNull(f_Service_Sec) Then Return Nothing
             Return CStr(f_Service_Sec)
         End Get
         Set(ByVal Value As Object)
