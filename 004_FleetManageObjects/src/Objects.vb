@@ -637,8 +637,12 @@ Public Class ExhaustGas_Card : Implements Interfaces.IExhaustGas_Card
 
     Public Property Vehicle_PlateNo() As Object Implements Interfaces.IExhaustGas_Card.Vehicle_PlateNo
         Get
-            ' There is no Try here, so a conversion failure reaches the caller.
-            If f_Vehicle_PlateNo Is Nothing Then Return Nothing Else Return CType(f_Vehicle_PlateNo, String)
+            Try
+                ' A value that can't become a String, such as DBNull, reads as Nothing.
+                If f_Vehicle_PlateNo Is Nothing Then Return Nothing Else Return CType(f_Vehicle_PlateNo, String)
+            Catch ex As Exception
+                Return Nothing
+            End Try
         End Get
         Set(ByVal Value As Object)
             f_Vehicle_PlateNo = Value
