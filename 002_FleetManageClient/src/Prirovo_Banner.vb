@@ -383,7 +383,8 @@ Public Class Prirovo_Banner
                 ' Process.Start.
                 Dim sWeb_Link As String = Get_Web_Link(Visit_URL)
                 If sWeb_Link <> "" Then
-                    System.Diagnostics.Process.Start(sWeb_Link)
+                    Dim p As Process = System.Diagnostics.Process.Start(sWeb_Link)
+                    If p IsNot Nothing Then p.Dispose()
                 End If
             End If
         Catch ex As Exception
