@@ -347,7 +347,7 @@ Partial Public Class frm_ManageDB
                             ' The maximum equals the row count, so Value = i + 1 never exceeds it.
                             ProgressBar1.Maximum = ds.Tables(0).Rows.Count
                             Curr_S_ID = CInt(ds.Tables(0).Rows(i).Item(0))
-                            s = Split(CStr(ds.Tables(0).Rows(i).Item(1)), "GO")
+                            s = Regex.Split(CStr(ds.Tables(0).Rows(i).Item(1)), "\bGO\b")
 
                             For j = 0 To s.Length - 1
                                 s(j) = s(j).TrimStart(Nothing)

@@ -51,7 +51,7 @@ Partial Public Class frm_ManageDB
             ' later matching piece overrides an earlier one.
             For i = 0 To comps.Length - 1
                 'Database...
-                If InStr(comps(i), "Database") > 0 Then Database_Name = Mid(comps(i).Trim, InStr(comps(i).Trim, "=") + 1)
+                If InStr(comps(i), "Database") > 0 Then Database_Name = Mid(comps(i).Trim, InStr(comps(i).Trim, "=") + 1).Trim
 
             Next
         End If
