@@ -81,7 +81,7 @@ Partial Public Class Provide_Data
         cmd.Connection = CN
 
         ' No WHERE clause: every row of Torlafen_Ota_Params gets these values, OTA_ID included, so
-        ' the table is treated as one settings row.
+        ' the table is treated as one settings row. With no row yet, the row is inserted.
         cmd.CommandText = "UPDATE Torlafen_Ota_Params SET OTA_IsDimos=@OTA_IsDimos, OTA_Text=@OTA_Text, OTA_Name=@OTA_Name, OTA_Name_Gen=@OTA_Name_Gen, OTA_Nomarxia=@OTA_Nomarxia, OTA_Perifereia=@OTA_Perifereia, OTA_DD_ID=@OTA_DD_ID, OTA_ID=@OTA_ID"
 
         Dim prmOTA_IsDimos As New SqlParameter("@OTA_IsDimos", SqlDbType.Bit)
@@ -130,7 +130,10 @@ Partial Public Class Provide_Data
         cmd.Parameters.Add(prmOta_ID)
 
         Try
-            cmd.ExecuteNonQuery()
+            If cmd.ExecuteNonQuery() = 0 Then
+                cmd.CommandText = "INSERT INTO Torlafen_Ota_Params (OTA_IsDimos, OTA_Text, OTA_Name, OTA_Name_Gen, OTA_Nomarxia, OTA_Perifereia, OTA_DD_ID, OTA_ID) VALUES (@OTA_IsDimos, @OTA_Text, @OTA_Name, @OTA_Name_Gen, @OTA_Nomarxia, @OTA_Perifereia, @OTA_DD_ID, @OTA_ID)"
+                cmd.ExecuteNonQuery()
+            End If
         Catch ex As Exception
             Throw ex
         Finally
