@@ -129,9 +129,9 @@ Public Class frm_EditAction
                 txt_ActionID.ReadOnly = True
             Case API.ButtonTag.tagNew
                 ' Pending edits are checked before the form is cleared.
-                Call CheckForChanges()
-                Call NewAction()
+                If CheckForChanges() Then Call NewAction()
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If SaveRecord() Then
                     ' Reloading by ID re-reads the saved row, refreshes OLD_o and returns the form
                     ' to read-only view.
@@ -154,6 +154,7 @@ Public Class frm_EditAction
         ' moves to index 0.
         CurrentIndex = -1
         Call EnableNavigation()
+        Call ShowRec()
         txt_ActionDateIn.Value = Date.Today
         '
     End Sub

@@ -133,10 +133,10 @@ Public Class frm_EditAction_Type
                 If Toolbar1.bt_Edit.Enabled Then EnableFields(True)
 
             Case ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
 
             Case ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 ' After an insert, txt_ID already holds the new ID, so this reloads the saved
                 ' record read-only.
                 If SaveRecord() Then InitData(CInt(txt_ID.Text))

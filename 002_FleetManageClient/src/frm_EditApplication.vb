@@ -141,9 +141,10 @@ Public Class frm_EditApplication
             Case API.ButtonTag.tagEdit
                 If Toolbar1.bt_Edit.Enabled Then EnableFields(True)
             Case API.ButtonTag.tagNew
-                CheckForChanges()
+                If CheckForChanges() = False Then Exit Sub
                 NewRecord()
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If SaveRecord() Then
                     InitData(CInt(txt_ID.Text))
                 End If
@@ -166,6 +167,7 @@ Public Class frm_EditApplication
             EnableFields(True)
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 

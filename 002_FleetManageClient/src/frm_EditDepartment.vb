@@ -135,8 +135,7 @@ Public Class frm_EditDepartment
                     EnableFields(True)
                 End If
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case API.ButtonTag.tagSave
                 ' The F10 key also routes here, so the save state guards the keyboard path too.
                 If Not Toolbar1.SaveEnabled Then Exit Sub
@@ -169,6 +168,7 @@ Public Class frm_EditDepartment
             ' and leaves Next and Last on whenever IDs holds a record.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 

@@ -130,9 +130,9 @@ Public Class frm_EditDr_LicenceCateg
                 End If
             Case ButtonTag.tagNew
                 ' Pending edits are checked before the fields are cleared.
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If SaveRecord() Then
                     InitData(CInt(txt_ID.Text))
                 End If
@@ -158,6 +158,7 @@ Public Class frm_EditDr_LicenceCateg
             ' records, and MoveNext then goes to index 0.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
     Private Sub DeleteRecord()

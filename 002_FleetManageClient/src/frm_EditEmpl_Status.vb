@@ -177,10 +177,10 @@ Public Class frm_EditEmpl_Status
                     EnableFields(True)
                 End If
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
 
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If SaveRecord() Then
                     ' Reloading after a successful save refreshes the fields and the old values
                     ' used for tracing, and makes the fields read-only again.

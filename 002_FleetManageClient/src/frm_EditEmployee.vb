@@ -219,8 +219,7 @@ Public Class frm_EditEmployee
 
                 End If
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case API.ButtonTag.tagSave
                 ' After a successful save the record is reloaded by ID, which also returns the
                 ' fields to read-only.

@@ -152,10 +152,10 @@ Public Class frm_EditEvent_Type
                 End If
 
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
 
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 ' Reloads by the key in txt_ID, which an insert has just filled in. A single match
                 ' reloads the record read-only.
                 If SaveRecord() Then InitData(CInt(txt_ID.Text))
@@ -184,6 +184,7 @@ Public Class frm_EditEvent_Type
             ' and Last are enabled, First and Previous are not, and MoveNext goes to index 0.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 

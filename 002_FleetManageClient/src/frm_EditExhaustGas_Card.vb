@@ -219,10 +219,10 @@ Public Class frm_EditExhaustGas_Card
 
             Case API.ButtonTag.tagNew
                 ' CheckForChanges runs before the fields are cleared for the new card.
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
 
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 Dim bSucces As Boolean = SaveRecord()
                 If bSucces Then
                     ' Reloading by id shows the stored values and returns the form to read-only.
@@ -257,6 +257,7 @@ Public Class frm_EditExhaustGas_Card
             ' and end of IDs.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 

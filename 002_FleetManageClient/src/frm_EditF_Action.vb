@@ -496,6 +496,7 @@ Partial Public Class frm_EditF_Action
                     Me.NewRecord()
                 End If
             Case API.ButtonTag.tagSave
+                If Not Me.Toolbar1.SaveEnabled Then Exit Sub
                 If Me.SaveRecord Then
                     ' Reloading by the new or current ID resets Changed, locks the fields and
                     ' refreshes the passengers and events.
@@ -544,6 +545,7 @@ Partial Public Class frm_EditF_Action
         ' moves to index 0.
         Me.CurrentIndex = -1
         Me.EnableNavigation()
+        Me.ShowRec()
         ' InitData does not touch the passengers grid for a new record, so the grid is emptied
         ' here.
         Me.GridEX1.DataSource = Nothing

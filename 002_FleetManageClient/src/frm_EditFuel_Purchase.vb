@@ -339,6 +339,7 @@ Public Class frm_EditFuel_Purchase
                 If CheckForChanges() = False Then Exit Sub
                 NewRecord()
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 ' Reloading by ID shows the stored values and turns the form read-only again.
                 If SaveRecord() Then
                     InitData(CInt(txt_ID.Text))
@@ -371,6 +372,7 @@ Public Class frm_EditFuel_Purchase
         ' then goes to index 0.
         CurrentIndex = -1
         EnableNavigation()
+        ShowRec()
     End Sub
     Private Sub DeleteRecord()
         If txt_ID.Text = "" Then

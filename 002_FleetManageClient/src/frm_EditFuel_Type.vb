@@ -167,10 +167,10 @@ Public Class frm_EditFuel_Type
                 End If
 
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
 
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If SaveRecord() Then
                     ' Reloading from the database shows the values as stored and puts the form
                     ' back into read-only mode. CInt relies on txt_ID holding the ID that was just
@@ -202,6 +202,7 @@ Public Class frm_EditFuel_Type
             ' and Last still lead to index 0 and the end of IDs.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
     Private Sub DeleteRecord()

@@ -210,9 +210,9 @@ Public Class frm_EditGarage
                 ' here too.
                 If Toolbar1.bt_Edit.Enabled Then EnableFields(True)
             Case ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 Dim bRet As Boolean
                 bRet = SaveRecord()
                 ' Reloads the saved row by key, which makes the fields read-only again and takes a
@@ -243,6 +243,7 @@ Public Class frm_EditGarage
             ' entries, and MoveNext goes from -1 to index 0.
             Me.CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 

@@ -205,9 +205,9 @@ Public Class frm_EditGaz_Station
                 End If
             Case API.ButtonTag.tagNew
                 ' Pending edits are checked before the form is cleared for a new record.
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If SaveRecord() = True Then
                     ' Reloading by ID puts the form back into read-only mode with fresh values.
                     InitData(Me.txt_ID.Text)

@@ -133,9 +133,9 @@ Public Class frm_EditInsur_Co
                 End If
             Case API.ButtonTag.tagNew
                 ' Pending edits are handled before NewRecord clears the fields.
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 ' The reload runs only on success; after a failed insert txt_ID is still empty and
                 ' CInt would throw.
                 If SaveRecord() Then

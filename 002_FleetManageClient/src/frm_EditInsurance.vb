@@ -243,6 +243,7 @@ Public Class frm_EditInsurance
             ' whenever IDs has entries, and MoveNext goes to index 0.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 

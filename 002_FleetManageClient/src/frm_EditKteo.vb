@@ -165,9 +165,10 @@ Public Class frm_EditKteo
             Case API.ButtonTag.tagEdit
                 If Toolbar1.bt_Edit.Enabled Then EnableFields(True)
             Case API.ButtonTag.tagNew
-                CheckForChanges()
+                If CheckForChanges() = False Then Exit Sub
                 NewRecord()
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If SaveRecord() Then
                     InitData(CInt(txt_ID.Text))
                 End If
@@ -190,6 +191,7 @@ Public Class frm_EditKteo
             EnableFields(True)
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 

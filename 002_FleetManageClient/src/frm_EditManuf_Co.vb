@@ -136,10 +136,10 @@ Public Class frm_EditManuf_Co
                 End If
 
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
 
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 Dim bSaved As Boolean = SaveRecord()
                 If bSaved Then
                     ' Reloading by ID shows the stored values and puts the form back into
@@ -179,6 +179,7 @@ Public Class frm_EditManuf_Co
             ' entries, leading to index 0 and the end.
             CurrentIndex = -1
             EnableNavigation()
+            Me.ShowRec()
         End If
     End Sub
 

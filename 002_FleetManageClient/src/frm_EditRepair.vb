@@ -283,6 +283,7 @@ Public Class frm_EditRepair
                     NewRecord()
                 End If
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If SaveRecord() Then
                     ' Reloading by ID after a save puts the fields back into read-only mode.
                     InitData(CInt(txt_ID.Text))
@@ -316,6 +317,7 @@ Public Class frm_EditRepair
             ' disabled.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
             GridEX1.DataSource = Nothing
         End If
     End Sub
@@ -510,8 +512,11 @@ Public Class frm_EditRepair
 
 		If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl") <> "" Then
 			Dim reader As System.IO.Stream = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
-			GridEX1.LoadLayoutFile(reader)
-			reader.Close()
+			Try
+				GridEX1.LoadLayoutFile(reader)
+			Finally
+				reader.Close()
+			End Try
 			' If a saved layout hides the first column but still lists it in the field chooser,
 			' every hidden column is removed from the chooser.
 			If Not GridEX1.RootTable.Columns(0).Visible AndAlso GridEX1.RootTable.Columns(0).ShowInFieldChooser Then
@@ -541,9 +546,12 @@ Public Class frm_EditRepair
 					System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
 				Else
 					Dim fs As System.IO.Stream = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")
-					GridEX1.SaveLayoutFile(fs)
-					fs.Flush()
-					fs.Close()
+					Try
+						GridEX1.SaveLayoutFile(fs)
+						fs.Flush()
+					Finally
+						fs.Close()
+					End Try
 				End If
 			Else
 				System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair_Works.gxl")

@@ -129,8 +129,7 @@ Partial Public Class frm_EditRoute
                     EnableFields(True)
                 End If
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case API.ButtonTag.tagSave
                 If SaveRecord() Then
                     ' Reloading from the database makes the fields read-only again and refreshes
@@ -164,6 +163,7 @@ Partial Public Class frm_EditRoute
             ' index 0.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 

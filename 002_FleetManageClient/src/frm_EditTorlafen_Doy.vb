@@ -139,9 +139,9 @@ Partial Public Class frm_EditTorlafen_Doy
                 If Toolbar1.bt_Edit.Enabled = True Then _
                     EnableFields(True)
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If SaveRecord() Then
                     ' Reloading by ID resets Changed and makes the fields read-only again. It runs
                     ' only after a successful save, when txt_ID holds a number.
@@ -169,6 +169,7 @@ Partial Public Class frm_EditTorlafen_Doy
             ' -1 marks a record outside IDs, so First and Previous stay disabled.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 

@@ -172,9 +172,9 @@ Public Class frm_EditVehicle_Categ : Inherits frm_EditBase
                 ' state, as NewRecord does for F3.
                 If Toolbar1.bt_Edit.Enabled Then EnableFields(True)
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 ' After an insert txt_ID holds the new ID, so this reload shows the saved record
                 ' read-only in both the insert and the update case.
                 If SaveRecord() Then InitData(CInt(txt_ID.Text))

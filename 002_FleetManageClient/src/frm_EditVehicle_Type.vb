@@ -127,9 +127,9 @@ Public Class frm_EditVehicle_Type
                     Me.EnableFields(True)
                 End If
             Case API.ButtonTag.tagNew
-                Me.CheckForChanges()
-                Me.NewRecord()
+                If Me.CheckForChanges() Then Me.NewRecord()
             Case API.ButtonTag.tagSave
+                If Not Me.Toolbar1.SaveEnabled Then Exit Sub
                 Dim vRes As Boolean
                 vRes = Me.SaveRecord()
                 If vRes = True Then
@@ -156,6 +156,7 @@ Public Class frm_EditVehicle_Type
             ' 0.
             CurrentIndex = -1
             EnableNavigation()
+            Me.ShowRec()
 
         End If
 

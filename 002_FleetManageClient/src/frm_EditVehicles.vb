@@ -512,6 +512,7 @@ Public Class frm_EditVehicles
             ' lands on index 0.
             CurrentIndex = -1
             Call EnableNavigation()
+            Call ShowRec()
 
         End If
     End Sub

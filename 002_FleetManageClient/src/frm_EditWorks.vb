@@ -145,9 +145,9 @@ Public Class frm_EditWorks
                     EnableFields(True)
                 End If
             Case API.ButtonTag.tagNew ' Δημιουργία νέας εγγραφής
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case API.ButtonTag.tagSave ' Αποθήκευση εγγραφής
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If Me.SaveRecord Then
                     ' Reloading by key refreshes OLD_o as the next audit before-image and puts the
                     ' fields back into read-only mode.
@@ -179,6 +179,7 @@ Public Class frm_EditWorks
             ' entries, and MoveNext from here goes to index 0.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 

@@ -153,9 +153,9 @@ Public Class frm_Edit_Prot_Timol_Cat
             Case API.ButtonTag.tagEdit
                 If Toolbar1.bt_Edit.Enabled Then EnableFields(True)
             Case API.ButtonTag.tagNew
-                CheckForChanges()
-                NewRecord()
+                If CheckForChanges() Then NewRecord()
             Case API.ButtonTag.tagSave
+                If Not Toolbar1.SaveEnabled Then Exit Sub
                 If SaveRecord() Then
                     ' The record is reloaded by its ID after a successful save, which puts the
                     ' form back into read-only mode with the stored values.
@@ -182,6 +182,7 @@ Public Class frm_Edit_Prot_Timol_Cat
             ' Next and Last stay on if IDs holds more than one entry.
             CurrentIndex = -1
             EnableNavigation()
+            ShowRec()
         End If
     End Sub
 
