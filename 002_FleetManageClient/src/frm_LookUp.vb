@@ -765,29 +765,34 @@ Public Class frm_LookUp
                 formEditVehicle_Categ.InitData(-1)
                 formEditVehicle_Categ.txt_Descr.Text = txt_Filter.Text
                 formEditVehicle_Categ.ShowDialog()
+                formEditVehicle_Categ.Dispose()
             Case "Garage"
                 Dim formEditGarage As New Client.frm_EditGarage
                 formEditGarage.InitData(-1)
                 formEditGarage.cmb_Descr.Text = txt_Filter.Text
                 formEditGarage.ShowDialog()
+                formEditGarage.Dispose()
 
             Case "Driver"
                 Dim formEditDriver As New Client.frm_EditDriver
                 formEditDriver.InitData(-1)
                 formEditDriver.txt_LName.Text = txt_Filter.Text
                 formEditDriver.ShowDialog()
+                formEditDriver.Dispose()
 
             Case "Employee"
                 Dim formEditEmployee As New Client.frm_EditEmployee
                 formEditEmployee.InitData(-1)
                 formEditEmployee.txt_LName.Text = txt_Filter.Text
                 formEditEmployee.ShowDialog()
+                formEditEmployee.Dispose()
 
             Case "Gaz_Station"
                 Dim formEditGaz_Station As New Client.frm_EditGaz_Station
                 formEditGaz_Station.InitData(-1)
                 formEditGaz_Station.cmb_Descr.Text = txt_Filter.Text
                 formEditGaz_Station.ShowDialog()
+                formEditGaz_Station.Dispose()
 
         End Select
     End Sub

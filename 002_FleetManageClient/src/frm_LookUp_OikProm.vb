@@ -209,9 +209,14 @@ Public Class frm_LookUp_OikProm
                     IO.File.Delete(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_OikProm_LookUp.gxl")
                 Else
                     Dim objStream As System.IO.Stream = System.IO.File.Create(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_OikProm_LookUp.gxl")
-                    GridEX1.SaveLayoutFile(objStream)
-                    objStream.Flush()
-                    objStream.Close()
+                    Try
+                        GridEX1.SaveLayoutFile(objStream)
+                        objStream.Flush()
+                        objStream.Close()
+                    Catch
+                        objStream.Close()
+                        IO.File.Delete(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_OikProm_LookUp.gxl")
+                    End Try
                 End If
             Else
                 IO.File.Delete(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_OikProm_LookUp.gxl")

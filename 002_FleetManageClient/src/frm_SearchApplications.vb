@@ -167,6 +167,7 @@ Partial Public Class frm_SearchApplications
         If frmEdit.ChangesMade Then
             ShowData()
         End If
+        frmEdit.Dispose()
 
     End Sub
     Private Sub frm_SearchUsers_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown

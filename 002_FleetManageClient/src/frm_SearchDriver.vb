@@ -227,6 +227,7 @@ Public Class frm_SearchDriver
         If frmEditDriver.ChangesMade Then
             ShowData()
         End If
+        frmEditDriver.Dispose()
 
     End Sub
 
@@ -245,6 +246,7 @@ Public Class frm_SearchDriver
         If frmEditDriver.ChangesMade Then
             ShowData()
         End If
+        frmEditDriver.Dispose()
     End Sub
 
     Private Sub frm_SearchDriver_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
@@ -288,9 +290,14 @@ Public Class frm_SearchDriver
                 Else
                     Dim strm As System.IO.Stream
                     strm = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
-                    GridEX1.SaveLayoutFile(strm)
-                    strm.Flush()
-                    strm.Close()
+                    Try
+                        GridEX1.SaveLayoutFile(strm)
+                        strm.Flush()
+                        strm.Close()
+                    Catch
+                        strm.Close()
+                        System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")
+                    End Try
                 End If
             Else
                 System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Driver.gxl")

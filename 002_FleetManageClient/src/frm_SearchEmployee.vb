@@ -28,8 +28,11 @@ Public Class frm_SearchEmployee
 
         Else
             Dim FS As IO.Stream = IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
-            GridEX1.LoadLayoutFile(FS)
-            FS.Close()
+            Try
+                GridEX1.LoadLayoutFile(FS)
+            Finally
+                FS.Close()
+            End Try
 
             ' Only the first column is tested. If it is hidden yet still offered in the field
             ' chooser, every hidden column is removed from the chooser, so users cannot bring
@@ -215,6 +218,7 @@ Public Class frm_SearchEmployee
         Dim Res As DialogResult = frm.ShowDialog(Me)
         ' The grid is reloaded only when the edit form reports changes.
         If frm.ChangesMade = True Then ShowData()
+        frm.Dispose()
 
     End Sub
 
@@ -233,6 +237,7 @@ Public Class frm_SearchEmployee
         frm.InitData(-1)
         Dim Res As DialogResult = frm.ShowDialog(Me)
         If frm.ChangesMade = True Then ShowData()
+        frm.Dispose()
     End Sub
 
     Private Sub frm_SearchEmployee_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
@@ -277,9 +282,14 @@ Public Class frm_SearchEmployee
                 Else
 
                     Dim strm As IO.Stream = IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
-                    GridEX1.SaveLayoutFile(strm)
-                    strm.Flush()
-                    strm.Close()
+                    Try
+                        GridEX1.SaveLayoutFile(strm)
+                        strm.Flush()
+                        strm.Close()
+                    Catch
+                        strm.Close()
+                        IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")
+                    End Try
                 End If
             Else
                 IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & globals.UserName & "_Employee" & ".gxl")

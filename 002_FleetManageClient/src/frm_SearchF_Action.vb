@@ -425,9 +425,14 @@ Public Class frm_SearchF_Action
                 Else
                     Dim objStream As System.IO.Stream
                     objStream = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
-                    Me.GridEX1.SaveLayoutFile(objStream)
-                    objStream.Flush()
-                    objStream.Close()
+                    Try
+                        Me.GridEX1.SaveLayoutFile(objStream)
+                        objStream.Flush()
+                        objStream.Close()
+                    Catch
+                        objStream.Close()
+                        System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")
+                    End Try
                 End If
             Else
                 System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Fleet_Manage.DAL.Globals.UserName & "_F_Action.gxl")

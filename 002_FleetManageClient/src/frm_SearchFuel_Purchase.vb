@@ -44,8 +44,11 @@ Public Class frm_SearchFuel_Purchase
         If Not Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl") = "" Then
 
             MyFilestream = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
-            GridEX1.LoadLayoutFile(MyFilestream)
-            MyFilestream.Close()
+            Try
+                GridEX1.LoadLayoutFile(MyFilestream)
+            Finally
+                MyFilestream.Close()
+            End Try
 
             ' Runs only when column 1 is hidden but still offered in the field chooser. In that
             ' case every hidden column is removed from the chooser.
@@ -371,6 +374,7 @@ Public Class frm_SearchFuel_Purchase
         ' Reload only when the dialog reports changes, which keeps the current selection
         ' otherwise.
         If Edit_Form.ChangesMade Then ShowData()
+        Edit_Form.Dispose()
 
     End Sub
 
@@ -392,6 +396,7 @@ Public Class frm_SearchFuel_Purchase
         result = Edit_Form.ShowDialog(Me)
 
         If Edit_Form.ChangesMade Then ShowData()
+        Edit_Form.Dispose()
 
     End Sub
 
@@ -459,10 +464,15 @@ Public Class frm_SearchFuel_Purchase
                     Dim MyFilestream As System.IO.Stream
 
                     MyFilestream = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
-                    GridEX1.SaveLayoutFile(MyFilestream)
+                    Try
+                        GridEX1.SaveLayoutFile(MyFilestream)
 
-                    MyFilestream.Flush()
-                    MyFilestream.Close()
+                        MyFilestream.Flush()
+                        MyFilestream.Close()
+                    Catch
+                        MyFilestream.Close()
+                        System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
+                    End Try
                 End If
 
             Else

@@ -30,8 +30,11 @@ Public Class frm_SearchInsurance
         If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl") <> "" Then
             Dim objStream As Stream
             objStream = File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
-            Me.GridEX1.LoadLayoutFile(objStream)
-            objStream.Close()
+            Try
+                Me.GridEX1.LoadLayoutFile(objStream)
+            Finally
+                objStream.Close()
+            End Try
 
             ' Only column 0 is checked as the trigger. If it is hidden but still offered in the
             ' field chooser, every hidden column is removed from the field chooser.
@@ -310,6 +313,7 @@ Public Class frm_SearchInsurance
         If frmEdit.ChangesMade = True Then
             ShowData()
         End If
+        frmEdit.Dispose()
 
     End Sub
     Private Sub NewInsurance()
@@ -328,6 +332,7 @@ Public Class frm_SearchInsurance
         If frmEdit.ChangesMade = True Then
             ShowData()
         End If
+        frmEdit.Dispose()
     End Sub
 
     Private Sub frm_SearchInsurance_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
@@ -381,9 +386,14 @@ Public Class frm_SearchInsurance
                 Else
                     Dim objStream As Stream
                     objStream = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
-                    Me.GridEX1.SaveLayoutFile(objStream)
-                    objStream.Flush()
-                    objStream.Close()
+                    Try
+                        Me.GridEX1.SaveLayoutFile(objStream)
+                        objStream.Flush()
+                        objStream.Close()
+                    Catch
+                        objStream.Close()
+                        System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")
+                    End Try
                 End If
             Else
                 System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Insurance.gxl")

@@ -321,6 +321,7 @@ Public Class frm_SearchKteo
         Dim dlg As DialogResult = a.ShowDialog(Me)
         ' The grid is reloaded only when the editor reports changes.
         If a.ChangesMade = True Then ShowData()
+        a.Dispose()
     End Sub
 
     Private Sub NewKteo()
@@ -335,6 +336,7 @@ Public Class frm_SearchKteo
         End If
         Dim dlg As DialogResult = a.ShowDialog(Me)
         If a.ChangesMade = True Then ShowData()
+        a.Dispose()
     End Sub
 
     ''' <summary>
@@ -392,9 +394,14 @@ Public Class frm_SearchKteo
                 Else
                     Dim oStream As IO.Stream
                     oStream = IO.File.Create(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Kteo.gxl")
-                    GridEX1.SaveLayoutFile(oStream)
-                    oStream.Flush()
-                    oStream.Close()
+                    Try
+                        GridEX1.SaveLayoutFile(oStream)
+                        oStream.Flush()
+                        oStream.Close()
+                    Catch
+                        oStream.Close()
+                        IO.File.Delete(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Kteo.gxl")
+                    End Try
                 End If
             Else
                 IO.File.Delete(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Kteo.gxl")

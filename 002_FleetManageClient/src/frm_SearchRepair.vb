@@ -34,8 +34,11 @@ Public Class frm_SearchRepair
             Dim FS As System.IO.Stream
 
             FS = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
-            GridEX1.LoadLayoutFile(FS)
-            FS.Close()
+            Try
+                GridEX1.LoadLayoutFile(FS)
+            Finally
+                FS.Close()
+            End Try
 
             ' This check runs only when column 1 is hidden but still listed in the field chooser.
             ' Then every hidden column is taken out of the chooser, not just column 1.
@@ -299,6 +302,7 @@ Public Class frm_SearchRepair
         Result = EditForm.ShowDialog(Me)
         ' The grid is reloaded only when the edit form reports changes.
         If EditForm.ChangesMade Then ShowData()
+        EditForm.Dispose()
 
     End Sub
 
@@ -316,6 +320,7 @@ Public Class frm_SearchRepair
         Result = EditForm.ShowDialog(Me)
 
         If EditForm.ChangesMade Then ShowData()
+        EditForm.Dispose()
     End Sub
 
     Private Sub frm_SearchRepair_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
@@ -371,9 +376,14 @@ Public Class frm_SearchRepair
 
                     ' ΑΠΟΘΗΚΕΥΣΗ ΤΩΝ ΡΥΘΜΙΣΕΩΝ
                     FS = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
-                    GridEX1.SaveLayoutFile(FS)
-                    FS.Flush()
-                    FS.Close()
+                    Try
+                        GridEX1.SaveLayoutFile(FS)
+                        FS.Flush()
+                        FS.Close()
+                    Catch
+                        FS.Close()
+                        System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Repair.gxl")
+                    End Try
                 End If
 
             Else 'Διαφορετικό πλήθος στηλών - Διέγραψε τις ρυθμίσεις 

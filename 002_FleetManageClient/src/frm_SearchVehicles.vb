@@ -297,9 +297,14 @@ Public Class frm_SearchVehicles
                 Else
                     Dim str As IO.Stream
                     str = File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
-                    Me.GridEX1.SaveLayoutFile(str)
-                    str.Flush()
-                    str.Close()
+                    Try
+                        Me.GridEX1.SaveLayoutFile(str)
+                        str.Flush()
+                        str.Close()
+                    Catch
+                        str.Close()
+                        System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")
+                    End Try
                 End If
             Else
                 System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_Vehicles.gxl")

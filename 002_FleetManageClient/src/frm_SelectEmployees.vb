@@ -40,8 +40,11 @@ Public Class frm_SelectEmployees
         If Dir$(Application.StartupPath & "\1032\" & Globals.UserName & "_SelectEmployee.gxl") <> "" Then
             Dim gxLay As IO.Stream
             gxLay = IO.File.OpenRead(Application.StartupPath & "\1032\" & Globals.UserName & "_SelectEmployee.gxl")
-            GridEX2.LoadLayoutFile(gxLay)
-            gxLay.Close()
+            Try
+                GridEX2.LoadLayoutFile(gxLay)
+            Finally
+                gxLay.Close()
+            End Try
             'Αν απουσιάζει έστω και μία στήλη επαναφέρουμε την default κατάσταση  του gridex
             If Not GridEX2.RootTable.Columns(0).Visible AndAlso GridEX2.RootTable.Columns(0).ShowInFieldChooser Then
                 ' When column 0 is hidden but offered in the field chooser, every hidden column is
@@ -212,9 +215,14 @@ Public Class frm_SelectEmployees
                 Else
                     Dim gxLay As IO.Stream
                     gxLay = IO.File.Create(Application.StartupPath & "\1032\" & Globals.UserName & "_SelectEmployee.gxl")
-                    Me.GridEX2.SaveLayoutFile(gxLay)
-                    gxLay.Flush()
-                    gxLay.Close()
+                    Try
+                        Me.GridEX2.SaveLayoutFile(gxLay)
+                        gxLay.Flush()
+                        gxLay.Close()
+                    Catch
+                        gxLay.Close()
+                        IO.File.Delete(Application.StartupPath & "\1032\" & Globals.UserName & "_SelectEmployee.gxl")
+                    End Try
                 End If
             Else
                 IO.File.Delete(Application.StartupPath & "\1032\" & Globals.UserName & "_SelectEmployee.gxl")

@@ -47,8 +47,11 @@ Public Class frm_SelectWorks
         If Dir(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl") <> "" Then
             Dim GridEXLayoutFile As System.IO.Stream
             GridEXLayoutFile = System.IO.File.OpenRead(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
-            GridEX2.LoadLayoutFile(GridEXLayoutFile)
-            GridEXLayoutFile.Close()
+            Try
+                GridEX2.LoadLayoutFile(GridEXLayoutFile)
+            Finally
+                GridEXLayoutFile.Close()
+            End Try
             ' When the first column is hidden and offered in the field chooser, every hidden
             ' column is taken out of the chooser.
             If GridEX2.RootTable.Columns(0).Visible = False Then
@@ -214,9 +217,14 @@ Public Class frm_SelectWorks
                 Else
                     Dim GridEXLayoutFile As System.IO.Stream
                     GridEXLayoutFile = System.IO.File.Create(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
-                    GridEX2.SaveLayoutFile(GridEXLayoutFile)
-                    GridEXLayoutFile.Flush()
-                    GridEXLayoutFile.Close()
+                    Try
+                        GridEX2.SaveLayoutFile(GridEXLayoutFile)
+                        GridEXLayoutFile.Flush()
+                        GridEXLayoutFile.Close()
+                    Catch
+                        GridEXLayoutFile.Close()
+                        System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
+                    End Try
                 End If
             Else
                 System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & Globals.UserName & "_SelectWorks.gxl")
@@ -242,6 +250,7 @@ Public Class frm_SelectWorks
         frmEW.EnableFields(True)
         frmEW.CurrentIndex = -1
         frmEW.ShowDialog()
+        frmEW.Dispose()
         Me.Refresh()
 
         ' After the new-work dialog the list is reloaded and the checks are set again from the
