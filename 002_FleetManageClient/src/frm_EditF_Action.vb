@@ -757,19 +757,20 @@ Partial Public Class frm_EditF_Action
             Exit Sub
         End If
 
-        Dim fDial As New frm_SelectEmployees
-        fDial.Init(CInt(txt_ID.Text))
-        fDial.ShowDialog(Me.ParentForm)
-        If fDial.DialogResult = DialogResult.OK Then
-            ' An empty selection leaves the passengers grid as it was.
-            If fDial.IDs = "" Then
-                Exit Sub
-            End If
+        Using fDial As New frm_SelectEmployees
+            fDial.Init(CInt(txt_ID.Text))
+            fDial.ShowDialog(Me.ParentForm)
+            If fDial.DialogResult = DialogResult.OK Then
+                ' An empty selection leaves the passengers grid as it was.
+                If fDial.IDs = "" Then
+                    Exit Sub
+                End If
 
-            Dim a_EMP As Employee() = _
-            Load_Data.LoadInEmployeeFromDb(fDial.IDs).ToArray()
-            GridEX1.DataSource = a_EMP
-        End If
+                Dim a_EMP As Employee() = _
+                Load_Data.LoadInEmployeeFromDb(fDial.IDs).ToArray()
+                GridEX1.DataSource = a_EMP
+            End If
+        End Using
     End Sub
     Private Sub GridEX2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEX2.DoubleClick
         Dim row As Janus.Windows.GridEX.GridEXRow = GridEX2.GetRow()

@@ -463,7 +463,6 @@ Public Class frm_EditRepair
     End Sub
 
     Private Sub ubt_Select_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ubt_Select.Click
-        Dim f As frm_SelectWorks
         Dim x() As Works
 
         ' Works can be selected only for a saved record, because the selection form is opened with
@@ -471,14 +470,15 @@ Public Class frm_EditRepair
         If txt_ID.Text = "" Then
             MessageBox.Show("Η εγγραφή δεν έχει αποθηκευτεί.")
         Else
-            f = New frm_SelectWorks
-            f.Init(txt_ID.Text)
-            f.ShowDialog(Me.ParentForm)
-            If f.DialogResult = System.Windows.Forms.DialogResult.OK Then
-                If f.IDs = "" Then Return
-                x = Load_Data.LoadInWorksFromDb(f.IDs).ToArray
-                Me.GridEX1.DataSource = x
-            End If
+            Using f As New frm_SelectWorks
+                f.Init(txt_ID.Text)
+                f.ShowDialog(Me.ParentForm)
+                If f.DialogResult = System.Windows.Forms.DialogResult.OK Then
+                    If f.IDs = "" Then Return
+                    x = Load_Data.LoadInWorksFromDb(f.IDs).ToArray
+                    Me.GridEX1.DataSource = x
+                End If
+            End Using
         End If
     End Sub
 
