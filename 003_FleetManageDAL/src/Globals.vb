@@ -378,7 +378,9 @@ Public Class Globals
         mySQLCommand.Connection = Myconnection
 
         mySQLCommand.CommandText = "Select F_Purchase_ID from Fuel_Purchase where F_AA=" & pF_AA
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
 
         If myReader.Read Then
             OElines = True
@@ -386,11 +388,13 @@ Public Class Globals
             OElines = False
         End If
 
-        myReader.Close()
-        mySQLCommand.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            mySQLCommand.Dispose()
 
-        Myconnection.Close()
-        Myconnection.Dispose()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
         Return OElines
 
@@ -406,7 +410,9 @@ Public Class Globals
         mySQLCommand.Connection = Myconnection
 
         mySQLCommand.CommandText = "Select Repair_ID from Repair where R_AA=" & pR_AA
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
 
         If myReader.Read Then
             OElines = True
@@ -414,11 +420,13 @@ Public Class Globals
             OElines = False
         End If
 
-        myReader.Close()
-        mySQLCommand.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            mySQLCommand.Dispose()
 
-        Myconnection.Close()
-        Myconnection.Dispose()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
         Return OElines
 
@@ -434,7 +442,9 @@ Public Class Globals
         mySQLCommand.Connection = Myconnection
 
         mySQLCommand.CommandText = "Select Action_ID from F_Action where Action_Order_No=" & pAction_No
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
 
         If myReader.Read Then
             OElines = True
@@ -442,11 +452,13 @@ Public Class Globals
             OElines = False
         End If
 
-        myReader.Close()
-        mySQLCommand.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            mySQLCommand.Dispose()
 
-        Myconnection.Close()
-        Myconnection.Dispose()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
         Return OElines
 
@@ -462,7 +474,9 @@ Public Class Globals
         mySQLCommand.Connection = Myconnection
 
         mySQLCommand.CommandText = "Select max(F_AA) as F_AA from Fuel_Purchase"
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
 
         If myReader.Read Then
             If myReader("F_AA") Is DBNull.Value Then
@@ -475,11 +489,13 @@ Public Class Globals
             Next_F_AA = 1
         End If
 
-        myReader.Close()
-        mySQLCommand.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            mySQLCommand.Dispose()
 
-        Myconnection.Close()
-        Myconnection.Dispose()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
         Return Next_F_AA
 
@@ -495,7 +511,9 @@ Public Class Globals
         mySQLCommand.Connection = Myconnection
 
         mySQLCommand.CommandText = "Select max(R_AA) as R_AA from Repair"
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
 
         If myReader.Read Then
             If myReader("R_AA") Is DBNull.Value Then
@@ -508,11 +526,13 @@ Public Class Globals
             Next_R_AA = 1
         End If
 
-        myReader.Close()
-        mySQLCommand.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            mySQLCommand.Dispose()
 
-        Myconnection.Close()
-        Myconnection.Dispose()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
         Return Next_R_AA
 
@@ -528,7 +548,9 @@ Public Class Globals
         mySQLCommand.Connection = Myconnection
 
         mySQLCommand.CommandText = "Select max(Action_Order_No) as AA_Kin from F_Action"
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
 
         If myReader.Read Then
             If myReader("AA_Kin") Is DBNull.Value Then
@@ -541,11 +563,13 @@ Public Class Globals
             Next_AA_KIN = 1
         End If
 
-        myReader.Close()
-        mySQLCommand.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            mySQLCommand.Dispose()
 
-        Myconnection.Close()
-        Myconnection.Dispose()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
         Return Next_AA_KIN
 
@@ -561,13 +585,17 @@ Public Class Globals
 
         mySQLCommand.CommandText = "Update Torlafen_Ota_Params set Icon_Dimou = @Icon_Dimou"
         mySQLCommand.Parameters.AddWithValue("@Icon_Dimou", If(path, ""))
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
 
-        myReader.Close()
-        mySQLCommand.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            mySQLCommand.Dispose()
 
-        Myconnection.Close()
-        Myconnection.Dispose()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
     End Sub
 
@@ -580,13 +608,17 @@ Public Class Globals
         mySQLCommand.Connection = Myconnection
 
         mySQLCommand.CommandText = "Update Torlafen_Ota_Params set Do_T = " & enable
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
 
-        myReader.Close()
-        mySQLCommand.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            mySQLCommand.Dispose()
 
-        Myconnection.Close()
-        Myconnection.Dispose()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
     End Sub
 
@@ -599,7 +631,9 @@ Public Class Globals
         mySQLCommand.Connection = Myconnection
 
         mySQLCommand.CommandText = "Select Do_T from Torlafen_Ota_Params"
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
         Dim Enable As Integer
 
         If myReader.Read Then
@@ -613,11 +647,13 @@ Public Class Globals
             Do_Trace = False
         End If
 
-        myReader.Close()
-        mySQLCommand.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            mySQLCommand.Dispose()
 
-        Myconnection.Close()
-        Myconnection.Dispose()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
     End Sub
 
@@ -711,7 +747,7 @@ Public Class Globals
 
         Dim Myconnection As SqlConnection
         Dim mySQLCommand As SqlCommand
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
         Dim pWhere_c As String = ""
 
         Myconnection = GetNewConnection()
@@ -726,21 +762,20 @@ Public Class Globals
         mySQLCommand = New SqlCommand("SELECT * FROM " & Table & pWhere_c, Myconnection)
         mySQLCommand.Parameters.AddWithValue("@AFM", If(AFM, ""))
 
+        Try
         myReader = mySQLCommand.ExecuteReader()
 
         If myReader.Read = True Then
-            mySQLCommand.Dispose()
-            myReader.Close()
-            Myconnection.Close()
-            Myconnection.Dispose()
             Return True
         Else
-            mySQLCommand.Dispose()
-            myReader.Close()
-            Myconnection.Close()
-            Myconnection.Dispose()
             Return False
         End If
+        Finally
+            mySQLCommand.Dispose()
+            If myReader IsNot Nothing Then myReader.Close()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
     End Function
 
@@ -751,7 +786,9 @@ Public Class Globals
         Dim OEObj As Driver
 
         mySQLCommand = New SqlCommand("select d.Driver_ID, d.Dr_LName, d.Dr_FName from Vehicle as v inner join Driver as D on v.Driver_ID=D.Driver_ID where v.Vehicle_ID = " & V_ID, Myconnection)
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
         OEObj = New Driver
 
         If myReader.Read Then
@@ -764,10 +801,12 @@ Public Class Globals
             OEObj.Dr_LName = Nothing
         End If
 
-        mySQLCommand.Dispose()
-        myReader.Close()
-        Myconnection.Close()
-        Myconnection.Dispose()
+        Finally
+            mySQLCommand.Dispose()
+            If myReader IsNot Nothing Then myReader.Close()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
         Return OEObj
 
@@ -780,7 +819,9 @@ Public Class Globals
         Dim OEObj As Fuel_Type
 
         mySQLCommand = New SqlCommand("select v.fuel_type_id,f.fuel_type_descr from vehicle as v inner join fuel_type as f on v.fuel_type_id=f.fuel_type_id where vehicle_id=" & V_ID, Myconnection)
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
         OEObj = New Fuel_Type
 
         If myReader.Read Then
@@ -791,10 +832,12 @@ Public Class Globals
             OEObj.Fuel_Type_Descr = Nothing
         End If
 
-        mySQLCommand.Dispose()
-        myReader.Close()
-        Myconnection.Close()
-        Myconnection.Dispose()
+        Finally
+            mySQLCommand.Dispose()
+            If myReader IsNot Nothing Then myReader.Close()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
         Return OEObj
 
@@ -808,20 +851,20 @@ Public Class Globals
         mySQLCommand = New SqlCommand("SELECT * FROM VEHICLE WHERE VEHICLE_PLATENO=@P_No", Myconnection)
         mySQLCommand.Parameters.AddWithValue("@P_No", If(P_No, ""))
 
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
         If myReader.Read = True Then
             If myReader("Vehicle_PlateNo") = P_No Then
-                mySQLCommand.Dispose()
-                myReader.Close()
-                Myconnection.Close()
-                Myconnection.Dispose()
                 Return True
             End If
         End If
-        mySQLCommand.Dispose()
-        myReader.Close()
-        Myconnection.Close()
-        Myconnection.Dispose()
+        Finally
+            mySQLCommand.Dispose()
+            If myReader IsNot Nothing Then myReader.Close()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
         Return False
 
@@ -830,7 +873,7 @@ Public Class Globals
     Public Shared Function Licence_Expired(ByVal Dr_ID As String, ByVal Action_Date_Start As String, ByVal Action_Date_End As String) As Boolean
         Dim Myconnection As SqlConnection = GetNewConnection()
         Dim mySQLCommand As SqlCommand
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
         Dim d1 As String = Action_Date_Start
         Dim d2 As String = Action_Date_End
         If d1 <> "" Then
@@ -841,20 +884,19 @@ Public Class Globals
         End If
         mySQLCommand = New SqlCommand("SELECT * FROM DRIVER WHERE " & d1 & IIf(d2 = "" AndAlso d1 <> "", " And ", "") & d2 & " Driver_ID=@Driver_ID", Myconnection)
         mySQLCommand.Parameters.AddWithValue("@Driver_ID", Dr_ID)
+        Try
         myReader = mySQLCommand.ExecuteReader()
         If myReader.Read = True Then
-            mySQLCommand.Dispose()
-            myReader.Close()
-            Myconnection.Close()
-            Myconnection.Dispose()
             Return False
         Else
-            mySQLCommand.Dispose()
-            myReader.Close()
-            Myconnection.Close()
-            Myconnection.Dispose()
             Return True
         End If
+        Finally
+            mySQLCommand.Dispose()
+            If myReader IsNot Nothing Then myReader.Close()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
     End Function
 
     Public Shared Function LicenceNo_Exists(ByVal L_No As String) As Boolean
@@ -865,27 +907,22 @@ Public Class Globals
         mySQLCommand = New SqlCommand("SELECT * FROM DRIVER WHERE Dr_LicenceNo=@L_No", Myconnection)
         mySQLCommand.Parameters.AddWithValue("@L_No", If(L_No, ""))
 
-        Dim myReader As SqlDataReader = mySQLCommand.ExecuteReader()
+        Dim myReader As SqlDataReader = Nothing
+        Try
+        myReader = mySQLCommand.ExecuteReader()
         If myReader.Read = True Then
             If myReader("Dr_LicenceNo") = L_No Then
-                mySQLCommand.Dispose()
-                myReader.Close()
-                Myconnection.Close()
-                Myconnection.Dispose()
                 Return True
             Else
-                mySQLCommand.Dispose()
-                myReader.Close()
-                Myconnection.Close()
-                Myconnection.Dispose()
                 Return False
             End If
-        Else
+        End If
+        Finally
             mySQLCommand.Dispose()
-            myReader.Close()
+            If myReader IsNot Nothing Then myReader.Close()
             Myconnection.Close()
             Myconnection.Dispose()
-        End If
+        End Try
 
     End Function
 
@@ -893,7 +930,7 @@ Public Class Globals
 
         Dim Myconnection As SqlConnection = GetNewConnection()
         Dim mySQLCommand As SqlCommand
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
         Dim d1 As String = Action_Date_Start
         Dim d2 As String = Action_Date_End
 
@@ -903,22 +940,21 @@ Public Class Globals
         If d2 <> "" Then
             d2 = IIf(d1 <> "", " And ", "") & "('" & System.Convert.ToDateTime(Action_Date_End).ToString("yyyy-MM-dd") & "' between Ins_FromDate and Ins_ToDate) And "
         End If
-        mySQLCommand = New SqlCommand("SELECT * FROM Insurance WHERE " & d1 & IIf(d2 = "", " And ", "") & d2 & " Vehicle_ID=@Vehicle_ID", Myconnection)
+        mySQLCommand = New SqlCommand("SELECT * FROM Insurance WHERE " & d1 & IIf(d2 = "" AndAlso d1 <> "", " And ", "") & d2 & " Vehicle_ID=@Vehicle_ID", Myconnection)
         mySQLCommand.Parameters.AddWithValue("@Vehicle_ID", Ins_Veh_ID)
+        Try
         myReader = mySQLCommand.ExecuteReader()
         If myReader.Read = True Then
-            mySQLCommand.Dispose()
-            myReader.Close()
-            Myconnection.Close()
-            Myconnection.Dispose()
             Return False
         Else
-            mySQLCommand.Dispose()
-            myReader.Close()
-            Myconnection.Close()
-            Myconnection.Dispose()
             Return True
         End If
+        Finally
+            mySQLCommand.Dispose()
+            If myReader IsNot Nothing Then myReader.Close()
+            Myconnection.Close()
+            Myconnection.Dispose()
+        End Try
 
     End Function
 

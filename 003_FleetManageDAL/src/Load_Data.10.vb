@@ -33,7 +33,9 @@ Partial Public Class Load_Data
         cmd.Parameters.Add(param)
 
 
-        Dim dr As SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
 
         ' Only the first row is read; if the key matches more than one, the rest are ignored.
         If (dr.Read()) Then
@@ -58,10 +60,12 @@ Partial Public Class Load_Data
         End If
 
         ' The reader is closed before the connection it reads from.
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myGarage
 
@@ -95,6 +99,7 @@ Partial Public Class Load_Data
         cmd = New SqlCommand("SELECT " & TopStr & " " & Garage.SQL_Script & _
                               " ORDER BY Gar_Descr", cn)
 
+        Try
         dr = cmd.ExecuteReader()
         myGarageCollection = New GarageCollection()
 
@@ -117,10 +122,12 @@ Partial Public Class Load_Data
             myGarageCollection.Add(myGarage)
         End While
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myGarageCollection
     End Function
@@ -248,7 +255,9 @@ Partial Public Class Load_Data
         param.Value = GazSt_ID
         cmd.Parameters.Add(param)
 
-        Dim dr As SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
 
         If (dr.Read()) Then
 
@@ -269,10 +278,12 @@ Partial Public Class Load_Data
 
         End If
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myGaz_Station
 
@@ -302,6 +313,7 @@ Partial Public Class Load_Data
         cmd = New SqlCommand("SELECT " & TopStr & " " & Gaz_Station.SQL_Script & _
                               " ORDER BY GazSt_Descr", cn)
 
+        Try
         dr = cmd.ExecuteReader()
         myGaz_StationCollection = New Gaz_StationCollection()
 
@@ -322,10 +334,12 @@ Partial Public Class Load_Data
             myGaz_StationCollection.Add(myGaz_Station)
         End While
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myGaz_StationCollection
     End Function
@@ -447,7 +461,9 @@ Partial Public Class Load_Data
         cmd.Parameters.Add(param)
 
 
-        Dim dr As SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
 
         If (dr.Read()) Then
 
@@ -456,10 +472,12 @@ Partial Public Class Load_Data
 
         End If
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myInsur_Co
 
@@ -489,6 +507,7 @@ Partial Public Class Load_Data
         cmd = New SqlCommand("SELECT " & TopStr & " " & Insur_Co.SQL_Script & _
                               " ORDER BY Insur_Co_Descr", cn)
 
+        Try
         dr = cmd.ExecuteReader()
         myInsur_CoCollection = New Insur_CoCollection()
 
@@ -499,10 +518,12 @@ Partial Public Class Load_Data
             myInsur_CoCollection.Add(myInsur_Co)
         End While
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myInsur_CoCollection
     End Function
@@ -598,7 +619,9 @@ Partial Public Class Load_Data
         cmd.Parameters.Add(param)
 
 
-        Dim dr As SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
 
         If (dr.Read()) Then
 
@@ -608,10 +631,12 @@ Partial Public Class Load_Data
 
         End If
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myAction_Type
 
@@ -641,6 +666,7 @@ Partial Public Class Load_Data
         cmd = New SqlCommand("SELECT " & TopStr & " " & Action_Type.SQL_Script & _
                               " ORDER BY Action_Type_Descr", cn)
 
+        Try
         dr = cmd.ExecuteReader()
         myAction_TypeCollection = New Action_TypeCollection()
 
@@ -651,10 +677,12 @@ Partial Public Class Load_Data
             myAction_TypeCollection.Add(myAction_Type)
         End While
 
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         Return myAction_TypeCollection
     End Function

@@ -25,23 +25,27 @@ Partial Public Class Load_Data
         mySelectRoute.Parameters.Add(parameterRoute_ID)
 
         ' Execute the command and copy the value of the Row.
-        Dim RouteReader As SqlDataReader = mySelectRoute.ExecuteReader()
+        Dim RouteReader As SqlDataReader = Nothing
+        Try
+            RouteReader = mySelectRoute.ExecuteReader()
 
-        ' Only the first matching row is read. With no match the method still returns a new
-        ' Route with default values, never Nothing, so callers must check the ID rather than
-        ' test for Nothing.
-        If RouteReader.Read() Then
-            ' Convert.ToInt32 throws on a null ID and on values above 2,147,483,647, even
-            ' though the lookup accepts a Long.
-            objRoute.Route_ID = Convert.ToInt32(RouteReader("Route_ID"))
-            ' Concatenating with "" turns a DBNull description into an empty string instead of
-            ' throwing.
-            objRoute.Route_Descr = "" & RouteReader("Route_Descr")
-        End If
-        RouteReader.Close()
-        mySelectRoute.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+            ' Only the first matching row is read. With no match the method still returns a new
+            ' Route with default values, never Nothing, so callers must check the ID rather than
+            ' test for Nothing.
+            If RouteReader.Read() Then
+                ' Convert.ToInt32 throws on a null ID and on values above 2,147,483,647, even
+                ' though the lookup accepts a Long.
+                objRoute.Route_ID = Convert.ToInt32(RouteReader("Route_ID"))
+                ' Concatenating with "" turns a DBNull description into an empty string instead of
+                ' throwing.
+                objRoute.Route_Descr = "" & RouteReader("Route_Descr")
+            End If
+        Finally
+            If RouteReader IsNot Nothing Then RouteReader.Close()
+            mySelectRoute.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return objRoute
     End Function
 
@@ -61,20 +65,24 @@ Partial Public Class Load_Data
         Dim mySelectRoute As New SqlCommand("SELECT " & TopCount & " " & Route.SQL_Script & " ORDER BY Route_Descr", myConnection)
 
         ' Execute the command and copy the value of the Row.
-        Dim RouteReader As SqlDataReader = mySelectRoute.ExecuteReader()
-        ' When no rows match, the collection is returned empty, not Nothing.
-        col = New RouteCollection()
-        Dim obj As Route
-        While RouteReader.Read()
-            obj = New Route()
-            obj.Route_ID = Convert.ToInt32(RouteReader("Route_ID"))
-            obj.Route_Descr = "" & RouteReader("Route_Descr")
-            col.Add(obj)
-        End While
-        RouteReader.Close()
-        mySelectRoute.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Dim RouteReader As SqlDataReader = Nothing
+        Try
+            RouteReader = mySelectRoute.ExecuteReader()
+            ' When no rows match, the collection is returned empty, not Nothing.
+            col = New RouteCollection()
+            Dim obj As Route
+            While RouteReader.Read()
+                obj = New Route()
+                obj.Route_ID = Convert.ToInt32(RouteReader("Route_ID"))
+                obj.Route_Descr = "" & RouteReader("Route_Descr")
+                col.Add(obj)
+            End While
+        Finally
+            If RouteReader IsNot Nothing Then RouteReader.Close()
+            mySelectRoute.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return col
     End Function
 
@@ -156,16 +164,20 @@ Partial Public Class Load_Data
         mySelectEvent_Type.Parameters.Add(parameterEvent_Type_ID)
 
         ' Execute the command and copy the value of the Row.
-        Dim Event_TypeReader As SqlDataReader = mySelectEvent_Type.ExecuteReader()
+        Dim Event_TypeReader As SqlDataReader = Nothing
+        Try
+            Event_TypeReader = mySelectEvent_Type.ExecuteReader()
 
-        If Event_TypeReader.Read() Then
-            objEvent_Type.Event_Type_ID = Convert.ToInt32(Event_TypeReader("Event_Type_ID"))
-            objEvent_Type.Event_Type_Descr = "" & Event_TypeReader("Event_Type_Descr")
-        End If
-        Event_TypeReader.Close()
-        mySelectEvent_Type.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+            If Event_TypeReader.Read() Then
+                objEvent_Type.Event_Type_ID = Convert.ToInt32(Event_TypeReader("Event_Type_ID"))
+                objEvent_Type.Event_Type_Descr = "" & Event_TypeReader("Event_Type_Descr")
+            End If
+        Finally
+            If Event_TypeReader IsNot Nothing Then Event_TypeReader.Close()
+            mySelectEvent_Type.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return objEvent_Type
     End Function
 
@@ -181,19 +193,23 @@ Partial Public Class Load_Data
         Dim mySelectEvent_Type As New SqlCommand("SELECT " & TopCount & " " & Event_Type.SQL_Script & " ORDER BY Event_Type_Descr", myConnection)
 
         ' Execute the command and copy the value of the Row.
-        Dim Event_TypeReader As SqlDataReader = mySelectEvent_Type.ExecuteReader()
-        col = New Event_TypeCollection()
-        Dim obj As Event_Type
-        While Event_TypeReader.Read()
-            obj = New Event_Type()
-            obj.Event_Type_ID = Convert.ToInt32(Event_TypeReader("Event_Type_ID"))
-            obj.Event_Type_Descr = "" & Event_TypeReader("Event_Type_Descr")
-            col.Add(obj)
-        End While
-        Event_TypeReader.Close()
-        mySelectEvent_Type.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Dim Event_TypeReader As SqlDataReader = Nothing
+        Try
+            Event_TypeReader = mySelectEvent_Type.ExecuteReader()
+            col = New Event_TypeCollection()
+            Dim obj As Event_Type
+            While Event_TypeReader.Read()
+                obj = New Event_Type()
+                obj.Event_Type_ID = Convert.ToInt32(Event_TypeReader("Event_Type_ID"))
+                obj.Event_Type_Descr = "" & Event_TypeReader("Event_Type_Descr")
+                col.Add(obj)
+            End While
+        Finally
+            If Event_TypeReader IsNot Nothing Then Event_TypeReader.Close()
+            mySelectEvent_Type.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return col
     End Function
 
@@ -227,19 +243,23 @@ Partial Public Class Load_Data
         End If
 
         ' Execute the command and copy the value of the Row.
-        Dim Event_TypeReader As SqlDataReader = mySelectEvent_Type.ExecuteReader()
-        col = New Event_TypeCollection()
-        Dim obj As Event_Type
-        While Event_TypeReader.Read()
-            obj = New Event_Type()
-            obj.Event_Type_ID = Convert.ToInt32(Event_TypeReader("Event_Type_ID"))
-            obj.Event_Type_Descr = "" & Event_TypeReader("Event_Type_Descr")
-            col.Add(obj)
-        End While
-        Event_TypeReader.Close()
-        mySelectEvent_Type.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Dim Event_TypeReader As SqlDataReader = Nothing
+        Try
+            Event_TypeReader = mySelectEvent_Type.ExecuteReader()
+            col = New Event_TypeCollection()
+            Dim obj As Event_Type
+            While Event_TypeReader.Read()
+                obj = New Event_Type()
+                obj.Event_Type_ID = Convert.ToInt32(Event_TypeReader("Event_Type_ID"))
+                obj.Event_Type_Descr = "" & Event_TypeReader("Event_Type_Descr")
+                col.Add(obj)
+            End While
+        Finally
+            If Event_TypeReader IsNot Nothing Then Event_TypeReader.Close()
+            mySelectEvent_Type.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return col
     End Function
 
@@ -262,39 +282,43 @@ Partial Public Class Load_Data
         mySelectEvent.Parameters.Add(parameterEvent_ID)
 
         ' Execute the command and copy the value of the Row.
-        Dim EventReader As SqlDataReader = mySelectEvent.ExecuteReader()
+        Dim EventReader As SqlDataReader = Nothing
+        Try
+            EventReader = mySelectEvent.ExecuteReader()
 
-        If EventReader.Read() Then
-            objEvent.Event_ID = Convert.ToInt32(EventReader("Event_ID"))
-            ' Assigning Nothing stores the default value of the property's type. If the
-            ' property is a plain Integer, a null type ID becomes 0 and cannot be told apart
-            ' from a real 0.
-            If DBNull.Value Is EventReader("Event_Type_ID") Then
-                objEvent.Event_Type_ID = Nothing
-            Else
-                objEvent.Event_Type_ID = Convert.ToInt32(EventReader("Event_Type_ID"))
+            If EventReader.Read() Then
+                objEvent.Event_ID = Convert.ToInt32(EventReader("Event_ID"))
+                ' Assigning Nothing stores the default value of the property's type. If the
+                ' property is a plain Integer, a null type ID becomes 0 and cannot be told apart
+                ' from a real 0.
+                If DBNull.Value Is EventReader("Event_Type_ID") Then
+                    objEvent.Event_Type_ID = Nothing
+                Else
+                    objEvent.Event_Type_ID = Convert.ToInt32(EventReader("Event_Type_ID"))
+                End If
+                ' A null type description becomes an empty string, even when the type ID itself is
+                ' null.
+                objEvent.Event_Type_Descr = "" & EventReader("Event_Type_Descr")
+                If DBNull.Value Is EventReader("Event_Date") Then
+                    ' If the property is a plain Date, Nothing stores DateTime.MinValue rather
+                    ' than an empty value.
+                    objEvent.Event_Date = Nothing
+                Else
+                    objEvent.Event_Date = Convert.ToDateTime(EventReader("Event_Date"))
+                End If
+                If DBNull.Value Is EventReader("Event_Time") Then
+                    objEvent.Event_Time = Nothing
+                Else
+                    objEvent.Event_Time = Convert.ToDateTime(EventReader("Event_Time"))
+                End If
+                objEvent.Event_Text = "" & EventReader("Event_Text")
             End If
-            ' A null type description becomes an empty string, even when the type ID itself is
-            ' null.
-            objEvent.Event_Type_Descr = "" & EventReader("Event_Type_Descr")
-            If DBNull.Value Is EventReader("Event_Date") Then
-                ' If the property is a plain Date, Nothing stores DateTime.MinValue rather
-                ' than an empty value.
-                objEvent.Event_Date = Nothing
-            Else
-                objEvent.Event_Date = Convert.ToDateTime(EventReader("Event_Date"))
-            End If
-            If DBNull.Value Is EventReader("Event_Time") Then
-                objEvent.Event_Time = Nothing
-            Else
-                objEvent.Event_Time = Convert.ToDateTime(EventReader("Event_Time"))
-            End If
-            objEvent.Event_Text = "" & EventReader("Event_Text")
-        End If
-        EventReader.Close()
-        mySelectEvent.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Finally
+            If EventReader IsNot Nothing Then EventReader.Close()
+            mySelectEvent.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return objEvent
     End Function
 
@@ -312,35 +336,39 @@ Partial Public Class Load_Data
         Dim mySelectEvent As New SqlCommand("SELECT " & TopCount & " " & F_Event.SQL_Script & " ORDER BY e.Event_ID", myConnection)
 
         ' Execute the command and copy the value of the Row.
-        Dim EventReader As SqlDataReader = mySelectEvent.ExecuteReader()
-        col = New F_EventCollection()
-        Dim obj As F_Event
-        While EventReader.Read()
-            obj = New F_Event()
-            obj.Event_ID = Convert.ToInt32(EventReader("Event_ID"))
-            If DBNull.Value Is EventReader("Event_Type_ID") Then
-                obj.Event_Type_ID = Nothing
-            Else
-                obj.Event_Type_ID = Convert.ToInt32(EventReader("Event_Type_ID"))
-            End If
-            obj.Event_Type_Descr = "" & EventReader("Event_Type_Descr")
-            If DBNull.Value Is EventReader("Event_Date") Then
-                obj.Event_Date = Nothing
-            Else
-                obj.Event_Date = Convert.ToDateTime(EventReader("Event_Date"))
-            End If
-            If DBNull.Value Is EventReader("Event_Time") Then
-                obj.Event_Time = Nothing
-            Else
-                obj.Event_Time = Convert.ToDateTime(EventReader("Event_Time"))
-            End If
-            obj.Event_Text = "" & EventReader("Event_Text")
-            col.Add(obj)
-        End While
-        EventReader.Close()
-        mySelectEvent.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Dim EventReader As SqlDataReader = Nothing
+        Try
+            EventReader = mySelectEvent.ExecuteReader()
+            col = New F_EventCollection()
+            Dim obj As F_Event
+            While EventReader.Read()
+                obj = New F_Event()
+                obj.Event_ID = Convert.ToInt32(EventReader("Event_ID"))
+                If DBNull.Value Is EventReader("Event_Type_ID") Then
+                    obj.Event_Type_ID = Nothing
+                Else
+                    obj.Event_Type_ID = Convert.ToInt32(EventReader("Event_Type_ID"))
+                End If
+                obj.Event_Type_Descr = "" & EventReader("Event_Type_Descr")
+                If DBNull.Value Is EventReader("Event_Date") Then
+                    obj.Event_Date = Nothing
+                Else
+                    obj.Event_Date = Convert.ToDateTime(EventReader("Event_Date"))
+                End If
+                If DBNull.Value Is EventReader("Event_Time") Then
+                    obj.Event_Time = Nothing
+                Else
+                    obj.Event_Time = Convert.ToDateTime(EventReader("Event_Time"))
+                End If
+                obj.Event_Text = "" & EventReader("Event_Text")
+                col.Add(obj)
+            End While
+        Finally
+            If EventReader IsNot Nothing Then EventReader.Close()
+            mySelectEvent.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return col
     End Function
 
@@ -430,16 +458,20 @@ Partial Public Class Load_Data
         mySelectDr_LicenceCateg.Parameters.Add(parameterDr_LCateg_ID)
 
         ' Execute the command and copy the value of the Row.
-        Dim Dr_LicenceCategReader As SqlDataReader = mySelectDr_LicenceCateg.ExecuteReader()
+        Dim Dr_LicenceCategReader As SqlDataReader = Nothing
+        Try
+            Dr_LicenceCategReader = mySelectDr_LicenceCateg.ExecuteReader()
 
-        If Dr_LicenceCategReader.Read() Then
-            objDr_LicenceCateg.Dr_LCateg_ID = Convert.ToInt32(Dr_LicenceCategReader("Dr_LCateg_ID"))
-            objDr_LicenceCateg.Dr_LCateg_Descr = "" & Dr_LicenceCategReader("Dr_LCateg_Descr")
-        End If
-        Dr_LicenceCategReader.Close()
-        mySelectDr_LicenceCateg.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+            If Dr_LicenceCategReader.Read() Then
+                objDr_LicenceCateg.Dr_LCateg_ID = Convert.ToInt32(Dr_LicenceCategReader("Dr_LCateg_ID"))
+                objDr_LicenceCateg.Dr_LCateg_Descr = "" & Dr_LicenceCategReader("Dr_LCateg_Descr")
+            End If
+        Finally
+            If Dr_LicenceCategReader IsNot Nothing Then Dr_LicenceCategReader.Close()
+            mySelectDr_LicenceCateg.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return objDr_LicenceCateg
     End Function
 
@@ -455,19 +487,23 @@ Partial Public Class Load_Data
         Dim mySelectDr_LicenceCateg As New SqlCommand("SELECT " & TopCount & " " & Dr_LicenceCateg.SQL_Script & " ORDER BY Dr_LCateg_Descr", myConnection)
 
         ' Execute the command and copy the value of the Row.
-        Dim Dr_LicenceCategReader As SqlDataReader = mySelectDr_LicenceCateg.ExecuteReader()
-        col = New Dr_LicenceCategCollection()
-        Dim obj As Dr_LicenceCateg
-        While Dr_LicenceCategReader.Read()
-            obj = New Dr_LicenceCateg()
-            obj.Dr_LCateg_ID = Convert.ToInt32(Dr_LicenceCategReader("Dr_LCateg_ID"))
-            obj.Dr_LCateg_Descr = "" & Dr_LicenceCategReader("Dr_LCateg_Descr")
-            col.Add(obj)
-        End While
-        Dr_LicenceCategReader.Close()
-        mySelectDr_LicenceCateg.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Dim Dr_LicenceCategReader As SqlDataReader = Nothing
+        Try
+            Dr_LicenceCategReader = mySelectDr_LicenceCateg.ExecuteReader()
+            col = New Dr_LicenceCategCollection()
+            Dim obj As Dr_LicenceCateg
+            While Dr_LicenceCategReader.Read()
+                obj = New Dr_LicenceCateg()
+                obj.Dr_LCateg_ID = Convert.ToInt32(Dr_LicenceCategReader("Dr_LCateg_ID"))
+                obj.Dr_LCateg_Descr = "" & Dr_LicenceCategReader("Dr_LCateg_Descr")
+                col.Add(obj)
+            End While
+        Finally
+            If Dr_LicenceCategReader IsNot Nothing Then Dr_LicenceCategReader.Close()
+            mySelectDr_LicenceCateg.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return col
     End Function
 
@@ -501,19 +537,23 @@ Partial Public Class Load_Data
         End If
 
         ' Execute the command and copy the value of the Row.
-        Dim Dr_LicenceCategReader As SqlDataReader = mySelectDr_LicenceCateg.ExecuteReader()
-        col = New Dr_LicenceCategCollection()
-        Dim obj As Dr_LicenceCateg
-        While Dr_LicenceCategReader.Read()
-            obj = New Dr_LicenceCateg()
-            obj.Dr_LCateg_ID = Convert.ToInt32(Dr_LicenceCategReader("Dr_LCateg_ID"))
-            obj.Dr_LCateg_Descr = "" & Dr_LicenceCategReader("Dr_LCateg_Descr")
-            col.Add(obj)
-        End While
-        Dr_LicenceCategReader.Close()
-        mySelectDr_LicenceCateg.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Dim Dr_LicenceCategReader As SqlDataReader = Nothing
+        Try
+            Dr_LicenceCategReader = mySelectDr_LicenceCateg.ExecuteReader()
+            col = New Dr_LicenceCategCollection()
+            Dim obj As Dr_LicenceCateg
+            While Dr_LicenceCategReader.Read()
+                obj = New Dr_LicenceCateg()
+                obj.Dr_LCateg_ID = Convert.ToInt32(Dr_LicenceCategReader("Dr_LCateg_ID"))
+                obj.Dr_LCateg_Descr = "" & Dr_LicenceCategReader("Dr_LCateg_Descr")
+                col.Add(obj)
+            End While
+        Finally
+            If Dr_LicenceCategReader IsNot Nothing Then Dr_LicenceCategReader.Close()
+            mySelectDr_LicenceCateg.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return col
     End Function
 
@@ -534,16 +574,20 @@ Partial Public Class Load_Data
         mySelectEmpl_Status.Parameters.Add(parameterEmpl_Status_ID)
 
         ' Execute the command and copy the value of the Row.
-        Dim Empl_StatusReader As SqlDataReader = mySelectEmpl_Status.ExecuteReader()
+        Dim Empl_StatusReader As SqlDataReader = Nothing
+        Try
+            Empl_StatusReader = mySelectEmpl_Status.ExecuteReader()
 
-        If Empl_StatusReader.Read() Then
-            objEmpl_Status.Empl_Status_ID = Convert.ToInt32(Empl_StatusReader("Empl_Status_ID"))
-            objEmpl_Status.Empl_Status_Descr = "" & Empl_StatusReader("Empl_Status_Descr")
-        End If
-        Empl_StatusReader.Close()
-        mySelectEmpl_Status.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+            If Empl_StatusReader.Read() Then
+                objEmpl_Status.Empl_Status_ID = Convert.ToInt32(Empl_StatusReader("Empl_Status_ID"))
+                objEmpl_Status.Empl_Status_Descr = "" & Empl_StatusReader("Empl_Status_Descr")
+            End If
+        Finally
+            If Empl_StatusReader IsNot Nothing Then Empl_StatusReader.Close()
+            mySelectEmpl_Status.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return objEmpl_Status
     End Function
 
@@ -559,19 +603,23 @@ Partial Public Class Load_Data
         Dim mySelectEmpl_Status As New SqlCommand("SELECT " & TopCount & " " & Empl_Status.SQL_Script & " ORDER BY Empl_Status_Descr", myConnection)
 
         ' Execute the command and copy the value of the Row.
-        Dim Empl_StatusReader As SqlDataReader = mySelectEmpl_Status.ExecuteReader()
-        col = New Empl_StatusCollection()
-        Dim obj As Empl_Status
-        While Empl_StatusReader.Read()
-            obj = New Empl_Status()
-            obj.Empl_Status_ID = Convert.ToInt32(Empl_StatusReader("Empl_Status_ID"))
-            obj.Empl_Status_Descr = "" & Empl_StatusReader("Empl_Status_Descr")
-            col.Add(obj)
-        End While
-        Empl_StatusReader.Close()
-        mySelectEmpl_Status.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Dim Empl_StatusReader As SqlDataReader = Nothing
+        Try
+            Empl_StatusReader = mySelectEmpl_Status.ExecuteReader()
+            col = New Empl_StatusCollection()
+            Dim obj As Empl_Status
+            While Empl_StatusReader.Read()
+                obj = New Empl_Status()
+                obj.Empl_Status_ID = Convert.ToInt32(Empl_StatusReader("Empl_Status_ID"))
+                obj.Empl_Status_Descr = "" & Empl_StatusReader("Empl_Status_Descr")
+                col.Add(obj)
+            End While
+        Finally
+            If Empl_StatusReader IsNot Nothing Then Empl_StatusReader.Close()
+            mySelectEmpl_Status.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return col
     End Function
 
@@ -605,19 +653,23 @@ Partial Public Class Load_Data
         End If
 
         ' Execute the command and copy the value of the Row.
-        Dim Empl_StatusReader As SqlDataReader = mySelectEmpl_Status.ExecuteReader()
-        col = New Empl_StatusCollection()
-        Dim obj As Empl_Status
-        While Empl_StatusReader.Read()
-            obj = New Empl_Status()
-            obj.Empl_Status_ID = Convert.ToInt32(Empl_StatusReader("Empl_Status_ID"))
-            obj.Empl_Status_Descr = "" & Empl_StatusReader("Empl_Status_Descr")
-            col.Add(obj)
-        End While
-        Empl_StatusReader.Close()
-        mySelectEmpl_Status.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Dim Empl_StatusReader As SqlDataReader = Nothing
+        Try
+            Empl_StatusReader = mySelectEmpl_Status.ExecuteReader()
+            col = New Empl_StatusCollection()
+            Dim obj As Empl_Status
+            While Empl_StatusReader.Read()
+                obj = New Empl_Status()
+                obj.Empl_Status_ID = Convert.ToInt32(Empl_StatusReader("Empl_Status_ID"))
+                obj.Empl_Status_Descr = "" & Empl_StatusReader("Empl_Status_Descr")
+                col.Add(obj)
+            End While
+        Finally
+            If Empl_StatusReader IsNot Nothing Then Empl_StatusReader.Close()
+            mySelectEmpl_Status.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return col
     End Function
 

@@ -8,7 +8,7 @@ Partial Public Class Load_Data
     Public Shared Function LoadInsuranceFromDb(ByVal Insurance_ID As Long) As Insurance
         Dim cmd As SqlClient.SqlCommand
         Dim cn As SqlClient.SqlConnection = GetNewConnection()
-        Dim dr As SqlClient.SqlDataReader
+        Dim dr As SqlClient.SqlDataReader = Nothing
         Dim obj_CurrentRecord As New Insurance
 
 
@@ -21,6 +21,7 @@ Partial Public Class Load_Data
 
         ' ExecuteReader needs an open connection, so GetNewConnection must return one already
         ' opened.
+        Try
         dr = cmd.ExecuteReader()
 
         ' When no row matches, an empty Insurance is still returned, not Nothing. Callers can tell
@@ -71,17 +72,19 @@ Partial Public Class Load_Data
         End If
         ' The reader is closed before the command and connection are released, because the
         ' connection stays busy while a reader is open on it.
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
         Return obj_CurrentRecord
     End Function
 
     Public Shared Function LoadAllInsuranceFromDb(ByVal iCount As Integer) As InsuranceCollection
         Dim cmd As SqlClient.SqlCommand
         Dim cn As SqlClient.SqlConnection = GetNewConnection()
-        Dim dr As SqlClient.SqlDataReader
+        Dim dr As SqlClient.SqlDataReader = Nothing
         Dim sCount As String = ""
         Dim obj_CurrentRecord As Insurance
 
@@ -94,6 +97,7 @@ Partial Public Class Load_Data
         ' ORDER BY fixes which rows TOP keeps and the order they are added to the collection.
         cmd = New SqlClient.SqlCommand("SELECT " & sCount & " " & Insurance.SQL_Script & " ORDER BY i.Insurance_ID", cn)
 
+        Try
         dr = cmd.ExecuteReader()
 
         Dim coll_Insurance As New InsuranceCollection
@@ -140,11 +144,13 @@ Partial Public Class Load_Data
             End If
             coll_Insurance.Add(obj_CurrentRecord)
         Loop
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
         Return coll_Insurance
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
     End Function
 
 
@@ -154,7 +160,7 @@ Partial Public Class Load_Data
         ' and iCount follows the same -1 rule as the unfiltered overload.
         Dim cmd As SqlClient.SqlCommand
         Dim cn As SqlClient.SqlConnection = GetNewConnection()
-        Dim dr As SqlClient.SqlDataReader
+        Dim dr As SqlClient.SqlDataReader = Nothing
         Dim sCount As String = ""
         Dim obj_CurrentRecord As Insurance
         Dim lstParams As New List(Of SqlClient.SqlParameter)
@@ -199,20 +205,22 @@ Partial Public Class Load_Data
         If pFrom_ToDate <> "" Then
             Try
                 ' A date that Convert.ToDateTime cannot parse under the current culture is
-                ' swallowed by the empty Catch, so that bound is simply not applied and the query
-                ' returns rows without it.
+                ' passed on to the caller by the Catch, so the query does not run without this
+                ' bound.
                 sWHERE = sWHERE & " AND i.Ins_ToDate>='" & Convert.ToDateTime(pFrom_ToDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
-
+                cn.Dispose()
+                Throw
             End Try
         End If
         If pTo_ToDate <> "" Then
             Try
-                ' Same as the lower bound: an unparseable date drops this filter silently. The
+                ' Same as the lower bound: an unparseable date raises an error. The
                 ' value is cut to yyyy-MM-dd, so any time part the caller passes is ignored.
                 sWHERE = sWHERE & " AND i.Ins_ToDate<='" & Convert.ToDateTime(pTo_ToDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
-
+                cn.Dispose()
+                Throw
             End Try
         End If
 
@@ -223,6 +231,7 @@ Partial Public Class Load_Data
         ' the placeholders in sWHERE.
         cmd.Parameters.AddRange(lstParams.ToArray())
 
+        Try
         dr = cmd.ExecuteReader()
 
         Dim coll_Insurance As New InsuranceCollection
@@ -267,11 +276,13 @@ Partial Public Class Load_Data
             End If
             coll_Insurance.Add(obj_CurrentRecord)
         Loop
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
         Return coll_Insurance
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
     End Function
 
     '    Fuel_Purchase
@@ -279,7 +290,7 @@ Partial Public Class Load_Data
     Public Shared Function LoadFuel_PurchaseFromDb(ByVal F_Purchase_ID As Long) As Fuel_Purchase
         Dim cmd As SqlClient.SqlCommand
         Dim cn As SqlClient.SqlConnection = GetNewConnection()
-        Dim dr As SqlClient.SqlDataReader
+        Dim dr As SqlClient.SqlDataReader = Nothing
         Dim obj_CurrentRecord As New Fuel_Purchase
 
 
@@ -288,6 +299,7 @@ Partial Public Class Load_Data
         objParam.Value = F_Purchase_ID
         cmd.Parameters.Add(objParam)
 
+        Try
         dr = cmd.ExecuteReader()
 
         ' When no row matches, an empty Fuel_Purchase is returned rather than Nothing.
@@ -366,17 +378,19 @@ Partial Public Class Load_Data
             obj_CurrentRecord.F_KA = "" & dr("F_KA")
 
         End If
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
         Return obj_CurrentRecord
     End Function
 
     Public Shared Function LoadAllFuel_PurchaseFromDb(ByVal iCount As Integer) As Fuel_PurchaseCollection
         Dim cmd As SqlClient.SqlCommand
         Dim cn As SqlClient.SqlConnection = GetNewConnection()
-        Dim dr As SqlClient.SqlDataReader
+        Dim dr As SqlClient.SqlDataReader = Nothing
         Dim sCount As String = ""
         Dim obj_CurrentRecord As Fuel_Purchase
 
@@ -388,6 +402,7 @@ Partial Public Class Load_Data
         ' subset, in any order.
         cmd = New SqlClient.SqlCommand("SELECT " & sCount & " " & Fuel_Purchase.SQL_Script, cn)
 
+        Try
         dr = cmd.ExecuteReader()
 
         Dim coll_Fuel_Purchase As New Fuel_PurchaseCollection
@@ -466,11 +481,13 @@ Partial Public Class Load_Data
 
             coll_Fuel_Purchase.Add(obj_CurrentRecord)
         Loop
-        dr.Close()
-        cmd.Dispose()
-        cn.Close()
-        cn.Dispose()
         Return coll_Fuel_Purchase
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
     End Function
 
 End Class

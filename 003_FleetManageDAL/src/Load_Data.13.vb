@@ -22,7 +22,7 @@ Partial Public Class Load_Data
 
 
         Dim myCommand As SqlCommand
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
         Dim new_Fuel_Purchase As Fuel_Purchase
         Dim Fuel_PurchaseCollection As Fuel_PurchaseCollection
         Dim [sTop] As String = ""
@@ -75,11 +75,13 @@ Partial Public Class Load_Data
         End If
         ' Only the parsed date, formatted as yyyy-MM-dd, goes into the SQL text, so nothing the
         ' caller typed reaches it directly. Parsing follows the current culture. If parsing fails,
-        ' the empty Catch leaves the filter off and the query runs without that bound.
+        ' the Catch passes the exception on to the caller and the query does not run.
         If (pFrom_Date <> "") Then
             Try
                 sSQL = sSQL & " AND fp.F_Purchase_Date>='" & Convert.ToDateTime(pFrom_Date).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                myConnection.Dispose()
+                Throw
             End Try
         End If
         ' The literal carries no time, so the bound is midnight of that day. A purchase stored at
@@ -88,6 +90,8 @@ Partial Public Class Load_Data
             Try
                 sSQL = sSQL & " AND fp.F_Purchase_Date<='" & Convert.ToDateTime(pTo_Date).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                myConnection.Dispose()
+                Throw
             End Try
         End If
         ' Create the SQL Command 
@@ -95,6 +99,7 @@ Partial Public Class Load_Data
         myCommand.Parameters.AddRange(sqlParams.ToArray())
 
         ' Execute the command
+        Try
         myReader = myCommand.ExecuteReader()
 
         ' Create instance of of Fuel_PurchaseCollection
@@ -187,10 +192,12 @@ Partial Public Class Load_Data
             Fuel_PurchaseCollection.Add(new_Fuel_Purchase)
         Loop
         ' Close the reader now we are 
-        myReader.Close()
-        myCommand.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            myCommand.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
         Return Fuel_PurchaseCollection
     End Function
 
@@ -207,11 +214,12 @@ Partial Public Class Load_Data
         ' The Long is sent as a Decimal parameter. Convert.ToInt32 below throws OverflowException
         ' if the stored ID is outside the Int32 range.
         Dim idParam As New SqlParameter("@Kteo_ID", SqlDbType.Decimal)
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
 
         idParam.Value = Kteo_ID
         myCommand.Parameters.Add(idParam)
 
+        Try
         myReader = myCommand.ExecuteReader()
         ' Only the first row is read. Kteo_ID is expected to be unique, and any further rows are
         ' ignored.
@@ -246,10 +254,12 @@ Partial Public Class Load_Data
             myKteo.Kteo_Comment = "" & myReader("Kteo_Comment")
 
         End If
-        myReader.Close()
-        myCommand.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            myCommand.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
 
         Return myKteo
     End Function
@@ -264,7 +274,7 @@ Partial Public Class Load_Data
 
 
         Dim myCommand As SqlCommand
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
         Dim myData As Kteo
         Dim myDataCollection As KteoCollection
         Dim [sTop] As String = ""
@@ -277,6 +287,7 @@ Partial Public Class Load_Data
         myCommand = New SqlCommand("SELECT " & [sTop] & " " & Kteo.SQL_Script & " ORDER BY k.Kteo_ID", myConnection)
 
         ' Execute the command
+        Try
         myReader = myCommand.ExecuteReader()
 
         ' Create instance of of KteoCollection
@@ -320,10 +331,12 @@ Partial Public Class Load_Data
         Loop
 
         ' Close the reader now we are 
-        myReader.Close()
-        myCommand.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            myCommand.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
 
         Return myDataCollection
     End Function
@@ -344,7 +357,7 @@ Partial Public Class Load_Data
 
 
         Dim myCommand As SqlCommand
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
         Dim myData As Kteo
         Dim myDataCollection As KteoCollection
         Dim [sTop] As String = ""
@@ -371,9 +384,11 @@ Partial Public Class Load_Data
         End If
         If (pFrom_CDate <> "") Then
             Try
-                ' A date that fails to parse drops only this bound. The other filters still apply.
+                ' A date that fails to parse raises an error instead of dropping this bound.
                 sSQL = sSQL & " AND k.Kteo_CheckDate>='" & Convert.ToDateTime(pFrom_CDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                myConnection.Dispose()
+                Throw
             End Try
         End If
         If (pTo_CDate <> "") Then
@@ -382,6 +397,8 @@ Partial Public Class Load_Data
                 ' excluded.
                 sSQL = sSQL & " AND k.Kteo_CheckDate<='" & Convert.ToDateTime(pTo_CDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                myConnection.Dispose()
+                Throw
             End Try
         End If
 
@@ -389,12 +406,16 @@ Partial Public Class Load_Data
             Try
                 sSQL = sSQL & " AND k.Kteo_ExpireDate>='" & Convert.ToDateTime(pFrom_EDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                myConnection.Dispose()
+                Throw
             End Try
         End If
         If (pTo_EDate <> "") Then
             Try
                 sSQL = sSQL & " AND k.Kteo_ExpireDate<='" & Convert.ToDateTime(pTo_EDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                myConnection.Dispose()
+                Throw
             End Try
         End If
 
@@ -402,12 +423,16 @@ Partial Public Class Load_Data
             Try
                 sSQL = sSQL & " AND k.Kteo_AppointmentDate>='" & Convert.ToDateTime(pFrom_ADate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                myConnection.Dispose()
+                Throw
             End Try
         End If
         If (pTo_ADate <> "") Then
             Try
                 sSQL = sSQL & " AND k.Kteo_AppointmentDate<='" & Convert.ToDateTime(pTo_ADate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                myConnection.Dispose()
+                Throw
             End Try
         End If
 
@@ -416,6 +441,7 @@ Partial Public Class Load_Data
         myCommand.Parameters.AddRange(sqlParams.ToArray())
 
         ' Execute the command
+        Try
         myReader = myCommand.ExecuteReader()
 
         ' Create instance of of KteoCollection
@@ -460,10 +486,12 @@ Partial Public Class Load_Data
         Loop
 
         ' Close the reader now we are 
-        myReader.Close()
-        myCommand.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            myCommand.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
 
         Return myDataCollection
     End Function
@@ -482,20 +510,23 @@ Partial Public Class Load_Data
         ' expose Work_ID without a prefix.
         Dim myCommand As New SqlCommand("SELECT " & Works.SQL_Script & " WHERE Work_ID=@Work_ID", myConnection)
         Dim idParam As New SqlParameter("@Work_ID", SqlDbType.Decimal)
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
 
         idParam.Value = Work_ID
         myCommand.Parameters.Add(idParam)
 
+        Try
         myReader = myCommand.ExecuteReader()
         If (myReader.Read) Then
             myWorks.Work_ID = Convert.ToInt32(myReader("Work_ID"))
             myWorks.Work_Descr = "" & myReader("Work_Descr")
         End If
-        myReader.Close()
-        myCommand.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            myCommand.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
 
         Return myWorks
     End Function
@@ -509,7 +540,7 @@ Partial Public Class Load_Data
 
 
         Dim myCommand As SqlCommand
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
         Dim myData As Works
         Dim myDataCollection As WorkCollection
         Dim [sTop] As String = ""
@@ -522,6 +553,7 @@ Partial Public Class Load_Data
         myCommand = New SqlCommand("SELECT " & [sTop] & " " & Works.SQL_Script & " ORDER BY Work_Descr", myConnection)
 
         ' Execute the command
+        Try
         myReader = myCommand.ExecuteReader()
 
         ' Create instance of of WorkCollection
@@ -539,10 +571,12 @@ Partial Public Class Load_Data
         Loop
 
         ' Close the reader now we are 
-        myReader.Close()
-        myCommand.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            myCommand.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
 
         Return myDataCollection
     End Function
@@ -556,7 +590,7 @@ Partial Public Class Load_Data
 
         Dim myCommand As SqlCommand
         Dim sSQL As String
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
         Dim myData As Works
         Dim myDataCollection As WorkCollection
         Dim [sTop] As String = ""
@@ -583,6 +617,7 @@ Partial Public Class Load_Data
         myCommand.Parameters.AddRange(sqlParams.ToArray())
 
         ' Execute the command
+        Try
         myReader = myCommand.ExecuteReader()
 
         ' Create instance of of WorkCollection
@@ -600,10 +635,12 @@ Partial Public Class Load_Data
         Loop
 
         ' Close the reader now we are 
-        myReader.Close()
-        myCommand.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            myCommand.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
 
         Return myDataCollection
     End Function
@@ -634,7 +671,7 @@ Partial Public Class Load_Data
         End If
 
         Dim myCommand As SqlCommand
-        Dim myReader As SqlDataReader
+        Dim myReader As SqlDataReader = Nothing
 
         Dim myData As Works
         Dim myDataCollection As WorkCollection
@@ -645,6 +682,7 @@ Partial Public Class Load_Data
 
 
         ' Execute the command
+        Try
         myReader = myCommand.ExecuteReader()
 
         ' Create instance of of WorkCollection
@@ -662,10 +700,12 @@ Partial Public Class Load_Data
         Loop
 
         ' Close the reader now we are 
-        myReader.Close()
-        myCommand.Dispose()
-        myConnection.Close()
-        myConnection.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            myCommand.Dispose()
+            myConnection.Close()
+            myConnection.Dispose()
+        End Try
 
         Return myDataCollection
     End Function

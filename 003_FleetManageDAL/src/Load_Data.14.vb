@@ -148,24 +148,26 @@ Partial Public Class Load_Data
         'Copy the database connection
         oCMD = New SqlCommand("SELECT " & [sTop] & " " & Repair_Works.SQL_Script & " ORDER BY Repair_ID", oDB)
 
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        Dim oRepair_WorksCollection As New Repair_WorksCollection()
-        While dr.Read()
-            oRepair_Works = New Repair_Works()
-            oRepair_Works.Repair_ID = Convert.ToInt32(dr("Repair_ID"))
-            oRepair_Works.Work_ID = Convert.ToInt32(dr("Work_ID"))
+            Dim oRepair_WorksCollection As New Repair_WorksCollection()
+            While dr.Read()
+                oRepair_Works = New Repair_Works()
+                oRepair_Works.Repair_ID = Convert.ToInt32(dr("Repair_ID"))
+                oRepair_Works.Work_ID = Convert.ToInt32(dr("Work_ID"))
 
-            oRepair_WorksCollection.Add(oRepair_Works)
-        End While
+                oRepair_WorksCollection.Add(oRepair_Works)
+            End While
 
-        dr.Close()
+            dr.Close()
 
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
-
-        Return oRepair_WorksCollection
+            Return oRepair_WorksCollection
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
     End Function
 
 
@@ -232,24 +234,26 @@ Partial Public Class Load_Data
         'Copy the database connection
         oCMD = New SqlCommand("SELECT " & [sTop] & " " & Department.SQL_Script & " ORDER BY Dep_Descr", oDB)
 
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        Dim oDepartmentCollection As New DepartmentCollection()
-        While dr.Read()
-            oDepartment = New Department()
-            oDepartment.Dep_ID = Convert.ToInt32(dr("Dep_ID"))
-            oDepartment.Dep_Descr = "" & dr("Dep_Descr")
+            Dim oDepartmentCollection As New DepartmentCollection()
+            While dr.Read()
+                oDepartment = New Department()
+                oDepartment.Dep_ID = Convert.ToInt32(dr("Dep_ID"))
+                oDepartment.Dep_Descr = "" & dr("Dep_Descr")
 
-            oDepartmentCollection.Add(oDepartment)
-        End While
+                oDepartmentCollection.Add(oDepartment)
+            End While
 
-        dr.Close()
+            dr.Close()
 
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
-
-        Return oDepartmentCollection
+            Return oDepartmentCollection
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
     End Function
 
     '**********************************************************************
@@ -294,24 +298,26 @@ Partial Public Class Load_Data
         ' and a prefix match is used.
         If pDep_Descr <> "" Then oCMD.Parameters.AddWithValue("@Dep_Descr", pDep_Descr.Replace("*", "%") & "%")
 
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        Dim oDepartmentCollection As New DepartmentCollection()
-        While dr.Read()
-            oDepartment = New Department()
-            oDepartment.Dep_ID = Convert.ToInt32(dr("Dep_ID"))
-            oDepartment.Dep_Descr = "" & dr("Dep_Descr")
+            Dim oDepartmentCollection As New DepartmentCollection()
+            While dr.Read()
+                oDepartment = New Department()
+                oDepartment.Dep_ID = Convert.ToInt32(dr("Dep_ID"))
+                oDepartment.Dep_Descr = "" & dr("Dep_Descr")
 
-            oDepartmentCollection.Add(oDepartment)
-        End While
+                oDepartmentCollection.Add(oDepartment)
+            End While
 
-        dr.Close()
+            dr.Close()
 
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
-
-        Return oDepartmentCollection
+            Return oDepartmentCollection
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
     End Function
 
 
@@ -340,30 +346,32 @@ Partial Public Class Load_Data
         Dim prmS_ID As New SqlParameter("@S_ID", SqlDbType.Decimal)
         prmS_ID.Value = S_ID
         oCMD.Parameters.Add(prmS_ID)
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        ' A missing signature yields a new Torlafen_Signatures with default values rather than
-        ' Nothing.
-        If dr.Read() Then
-            oTorlafen_Signatures.S_ID = Convert.ToInt32(dr("S_ID"))
-            oTorlafen_Signatures.S_Title = "" & dr("S_Title")
-            oTorlafen_Signatures.S_Text = "" & dr("S_Text")
+            ' A missing signature yields a new Torlafen_Signatures with default values rather than
+            ' Nothing.
+            If dr.Read() Then
+                oTorlafen_Signatures.S_ID = Convert.ToInt32(dr("S_ID"))
+                oTorlafen_Signatures.S_Title = "" & dr("S_Title")
+                oTorlafen_Signatures.S_Text = "" & dr("S_Text")
 
-            ' A NULL default flag is read as False, because Convert.ToBoolean would fail on
-            ' DBNull. The same rule applies in both list loaders below.
-            If (System.DBNull.Value Is dr("S_Def")) Then
-                oTorlafen_Signatures.S_Def = False
-            Else
-                oTorlafen_Signatures.S_Def = Convert.ToBoolean(dr("S_Def"))
+                ' A NULL default flag is read as False, because Convert.ToBoolean would fail on
+                ' DBNull. The same rule applies in both list loaders below.
+                If (System.DBNull.Value Is dr("S_Def")) Then
+                    oTorlafen_Signatures.S_Def = False
+                Else
+                    oTorlafen_Signatures.S_Def = Convert.ToBoolean(dr("S_Def"))
+                End If
+
             End If
 
-        End If
-
-        dr.Close()
-
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
+            dr.Close()
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
 
         Return oTorlafen_Signatures
 
@@ -387,30 +395,32 @@ Partial Public Class Load_Data
         'Copy the database connection
         oCMD = New SqlCommand("SELECT " & [sTop] & " " & Torlafen_Signatures.SQL_Script & " ORDER BY S_Title", oDB)
 
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        Dim oTorlafen_SignaturesCollection As New Torlafen_SignaturesCollection()
-        While dr.Read()
-            oTorlafen_Signatures = New Torlafen_Signatures()
-            oTorlafen_Signatures.S_ID = Convert.ToInt32(dr("S_ID"))
-            oTorlafen_Signatures.S_Title = "" & dr("S_Title")
-            oTorlafen_Signatures.S_Text = "" & dr("S_Text")
-            If (System.DBNull.Value Is dr("S_Def")) Then
-                oTorlafen_Signatures.S_Def = False
-            Else
-                oTorlafen_Signatures.S_Def = Convert.ToBoolean(dr("S_Def"))
-            End If
+            Dim oTorlafen_SignaturesCollection As New Torlafen_SignaturesCollection()
+            While dr.Read()
+                oTorlafen_Signatures = New Torlafen_Signatures()
+                oTorlafen_Signatures.S_ID = Convert.ToInt32(dr("S_ID"))
+                oTorlafen_Signatures.S_Title = "" & dr("S_Title")
+                oTorlafen_Signatures.S_Text = "" & dr("S_Text")
+                If (System.DBNull.Value Is dr("S_Def")) Then
+                    oTorlafen_Signatures.S_Def = False
+                Else
+                    oTorlafen_Signatures.S_Def = Convert.ToBoolean(dr("S_Def"))
+                End If
 
-            oTorlafen_SignaturesCollection.Add(oTorlafen_Signatures)
-        End While
+                oTorlafen_SignaturesCollection.Add(oTorlafen_Signatures)
+            End While
 
-        dr.Close()
+            dr.Close()
 
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
-
-        Return oTorlafen_SignaturesCollection
+            Return oTorlafen_SignaturesCollection
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
     End Function
 
     '**********************************************************************
@@ -453,30 +463,32 @@ Partial Public Class Load_Data
         If pS_ID <> "" Then oCMD.Parameters.AddWithValue("@S_ID", pS_ID)
         If pS_Title <> "" Then oCMD.Parameters.AddWithValue("@S_Title", pS_Title.Replace("*", "%") & "%")
 
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        Dim oTorlafen_SignaturesCollection As New Torlafen_SignaturesCollection()
-        While dr.Read()
-            oTorlafen_Signatures = New Torlafen_Signatures()
-            oTorlafen_Signatures.S_ID = Convert.ToInt32(dr("S_ID"))
-            oTorlafen_Signatures.S_Title = "" & dr("S_Title")
-            oTorlafen_Signatures.S_Text = "" & dr("S_Text")
-            If (System.DBNull.Value Is dr("S_Def")) Then
-                oTorlafen_Signatures.S_Def = False
-            Else
-                oTorlafen_Signatures.S_Def = Convert.ToBoolean(dr("S_Def"))
-            End If
+            Dim oTorlafen_SignaturesCollection As New Torlafen_SignaturesCollection()
+            While dr.Read()
+                oTorlafen_Signatures = New Torlafen_Signatures()
+                oTorlafen_Signatures.S_ID = Convert.ToInt32(dr("S_ID"))
+                oTorlafen_Signatures.S_Title = "" & dr("S_Title")
+                oTorlafen_Signatures.S_Text = "" & dr("S_Text")
+                If (System.DBNull.Value Is dr("S_Def")) Then
+                    oTorlafen_Signatures.S_Def = False
+                Else
+                    oTorlafen_Signatures.S_Def = Convert.ToBoolean(dr("S_Def"))
+                End If
 
-            oTorlafen_SignaturesCollection.Add(oTorlafen_Signatures)
-        End While
+                oTorlafen_SignaturesCollection.Add(oTorlafen_Signatures)
+            End While
 
-        dr.Close()
+            dr.Close()
 
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
-
-        Return oTorlafen_SignaturesCollection
+            Return oTorlafen_SignaturesCollection
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
     End Function
 
 
@@ -562,32 +574,34 @@ Partial Public Class Load_Data
         'Copy the database connection
         oCMD = New SqlCommand("SELECT " & [sTop] & " " & OikProm.SelectStatement, oDB)
 
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        Dim oOikPromCollection As New OikPromCollection()
-        While dr.Read()
-            oOikProm = New OikProm()
-            oOikProm.OikPromID = Convert.ToInt32(dr("OikPromID"))
-            oOikProm.OikPromEponymia = "" & dr("OikPromEponymia")
-            oOikProm.OikDoyDescr = "" & dr("OikDoyDescr")
-            oOikProm.OikPoliDescr = "" & dr("OikPoliDescr")
-            oOikProm.OikPromAddress = "" & dr("OikPromAddress")
-            oOikProm.OikPromZip = "" & dr("OikPromZip")
-            oOikProm.OikPromTel = "" & dr("OikPromTel")
-            oOikProm.OikPromAFM = "" & dr("OikPromAFM")
-            oOikProm.OikPromEponymo = "" & dr("OikPromEponymo")
-            oOikProm.OikPromOnoma = "" & dr("OikPromOnoma")
+            Dim oOikPromCollection As New OikPromCollection()
+            While dr.Read()
+                oOikProm = New OikProm()
+                oOikProm.OikPromID = Convert.ToInt32(dr("OikPromID"))
+                oOikProm.OikPromEponymia = "" & dr("OikPromEponymia")
+                oOikProm.OikDoyDescr = "" & dr("OikDoyDescr")
+                oOikProm.OikPoliDescr = "" & dr("OikPoliDescr")
+                oOikProm.OikPromAddress = "" & dr("OikPromAddress")
+                oOikProm.OikPromZip = "" & dr("OikPromZip")
+                oOikProm.OikPromTel = "" & dr("OikPromTel")
+                oOikProm.OikPromAFM = "" & dr("OikPromAFM")
+                oOikProm.OikPromEponymo = "" & dr("OikPromEponymo")
+                oOikProm.OikPromOnoma = "" & dr("OikPromOnoma")
 
-            oOikPromCollection.Add(oOikProm)
-        End While
+                oOikPromCollection.Add(oOikProm)
+            End While
 
-        dr.Close()
+            dr.Close()
 
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
-
-        Return oOikPromCollection
+            Return oOikPromCollection
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
     End Function
 
     '**********************************************************************
@@ -643,32 +657,34 @@ Partial Public Class Load_Data
         If pOikPromEponymia <> "" Then oCMD.Parameters.AddWithValue("@OikPromEponymia", pOikPromEponymia.Replace("*", "%").Replace("*", "%") & "%")
         If pOikPromAFM <> "" Then oCMD.Parameters.AddWithValue("@OikPromAFM", pOikPromAFM)
 
-        dr = oCMD.ExecuteReader()
+        Try
+            dr = oCMD.ExecuteReader()
 
-        Dim oOikPromCollection As New OikPromCollection()
-        While dr.Read()
-            oOikProm = New OikProm()
-            oOikProm.OikPromID = Convert.ToInt32(dr("OikPromID"))
-            oOikProm.OikPromEponymia = "" & dr("OikPromEponymia")
-            oOikProm.OikDoyDescr = "" & dr("OikDoyDescr")
-            oOikProm.OikPoliDescr = "" & dr("OikPoliDescr")
-            oOikProm.OikPromAddress = "" & dr("OikPromAddress")
-            oOikProm.OikPromZip = "" & dr("OikPromZip")
-            oOikProm.OikPromTel = "" & dr("OikPromTel")
-            oOikProm.OikPromAFM = "" & dr("OikPromAFM")
-            oOikProm.OikPromEponymo = "" & dr("OikPromEponymo")
-            oOikProm.OikPromOnoma = "" & dr("OikPromOnoma")
+            Dim oOikPromCollection As New OikPromCollection()
+            While dr.Read()
+                oOikProm = New OikProm()
+                oOikProm.OikPromID = Convert.ToInt32(dr("OikPromID"))
+                oOikProm.OikPromEponymia = "" & dr("OikPromEponymia")
+                oOikProm.OikDoyDescr = "" & dr("OikDoyDescr")
+                oOikProm.OikPoliDescr = "" & dr("OikPoliDescr")
+                oOikProm.OikPromAddress = "" & dr("OikPromAddress")
+                oOikProm.OikPromZip = "" & dr("OikPromZip")
+                oOikProm.OikPromTel = "" & dr("OikPromTel")
+                oOikProm.OikPromAFM = "" & dr("OikPromAFM")
+                oOikProm.OikPromEponymo = "" & dr("OikPromEponymo")
+                oOikProm.OikPromOnoma = "" & dr("OikPromOnoma")
 
-            oOikPromCollection.Add(oOikProm)
-        End While
+                oOikPromCollection.Add(oOikProm)
+            End While
 
-        dr.Close()
+            dr.Close()
 
-        oCMD.Dispose()
-        oDB.Close()
-        oDB.Dispose()
-
-        Return oOikPromCollection
+            Return oOikPromCollection
+        Finally
+            oCMD.Dispose()
+            oDB.Close()
+            oDB.Dispose()
+        End Try
     End Function
 
 

@@ -44,33 +44,33 @@ Partial Public Class Load_Data
         If pFrom_Paral <> "" Then
             Try
                 ' The whole append sits inside the Try, so a value Convert.ToDateTime cannot parse
-                ' under the current culture leaves sWHERE unchanged and the range filter is
-                ' silently dropped. The date is inlined as a yyyy-MM-dd literal with no time part,
+                ' under the current culture leaves sWHERE unchanged and the error is passed on to
+                ' the caller. The date is inlined as a yyyy-MM-dd literal with no time part,
                 ' so the bound is midnight of that day.
                 sWHERE &= " AND " & Pro_Timol_Properties.Header.TimoldateParal.Replace(",", "") & ">='" & Convert.ToDateTime(pFrom_Paral).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
-
+                Throw
             End Try
         End If
         If pTo_Paral <> "" Then
             Try
                 sWHERE &= " AND " & Pro_Timol_Properties.Header.TimoldateParal.Replace(",", "") & "<='" & Convert.ToDateTime(pTo_Paral).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
-
+                Throw
             End Try
         End If
         If pFrom_Ekdosi <> "" Then
             Try
                 sWHERE &= " AND " & Pro_Timol_Properties.Header.TimolDateEkdos.Replace(",", "") & ">='" & Convert.ToDateTime(pFrom_Ekdosi).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
-
+                Throw
             End Try
         End If
         If pTo_Ekdosi <> "" Then
             Try
                 sWHERE &= " AND " & Pro_Timol_Properties.Header.TimolDateEkdos.Replace(",", "") & "<='" & Convert.ToDateTime(pTo_Ekdosi).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
-
+                Throw
             End Try
         End If
         If pSeira <> "" Then

@@ -29,9 +29,10 @@ Partial Public Class Load_Data
         End If
         Oik_Cmd = New SqlCommand("SELECT " & tmpTopStrOik & " " & Pro_Timol_Detail.sSQL, Oik_Con)
         Dim rdr As SqlDataReader
-        rdr = Oik_Cmd.ExecuteReader()
         Dim oTimol_Detail As Pro_Timol_Detail
         Dim oTimol_DetailColl As New Pro_Timol_DetailCollection
+        Try
+        rdr = Oik_Cmd.ExecuteReader()
 
         While rdr.Read
 
@@ -102,9 +103,11 @@ Partial Public Class Load_Data
             oTimol_DetailColl.Add(oTimol_Detail)
         End While
         rdr.Close()
+        Finally
         Oik_Cmd.Dispose()
         Oik_Con.Close()
         Oik_Con.Dispose()
+        End Try
         Return oTimol_DetailColl
 
     End Function
@@ -262,6 +265,7 @@ Partial Public Class Load_Data
         pparamP_ID.Value = P_ID
         Oik_Cmd.Parameters.Add(pparamP_ID)
         Dim rdr As SqlDataReader
+        Try
         rdr = Oik_Cmd.ExecuteReader()
         ' Only the first row is read, and any further matches are ignored.
         If rdr.Read Then
@@ -271,9 +275,11 @@ Partial Public Class Load_Data
             oPro_Timol_Cat_KA.P_KA = "" & rdr("P_KA")
         End If
         rdr.Close()
+        Finally
         Oik_Cmd.Dispose()
         Oik_Con.Close()
         Oik_Con.Dispose()
+        End Try
         Return oPro_Timol_Cat_KA
 
     End Function
@@ -299,9 +305,10 @@ Partial Public Class Load_Data
         End If
         Oik_Cmd = New SqlCommand("SELECT " & tmpTopStrOik & " " & Pro_Timol_Cat_KA.sSQL & " Where P_App_ID = 71", Oik_Con)
         Dim rdr As SqlDataReader
-        rdr = Oik_Cmd.ExecuteReader()
         Dim oPro_Timol_Cat_KA As Pro_Timol_Cat_KA
         Dim oPro_Timol_Cat_KAColl As New Pro_Timol_Cat_KACollection
+        Try
+        rdr = Oik_Cmd.ExecuteReader()
 
         While rdr.Read
 
@@ -315,9 +322,11 @@ Partial Public Class Load_Data
             oPro_Timol_Cat_KAColl.Add(oPro_Timol_Cat_KA)
         End While
         rdr.Close()
+        Finally
         Oik_Cmd.Dispose()
         Oik_Con.Close()
         Oik_Con.Dispose()
+        End Try
         Return oPro_Timol_Cat_KAColl
 
     End Function
@@ -417,6 +426,7 @@ Partial Public Class Load_Data
         Fleet_Cmd.Parameters.Add(pparamE_ID)
 
         Dim rdr As SqlDataReader
+        Try
         rdr = Fleet_Cmd.ExecuteReader()
 
         If rdr.Read Then
@@ -444,9 +454,11 @@ Partial Public Class Load_Data
 
         End If
         rdr.Close()
+        Finally
         Fleet_Cmd.Dispose()
         Fleet_Con.Close()
         Fleet_Con.Dispose()
+        End Try
         Return pExhaustGas_Card
     End Function
 
@@ -463,10 +475,11 @@ Partial Public Class Load_Data
         End If
         fleet_Cmd = New SqlCommand("SELECT " & tmpTopStr & " " & ExhaustGas_Card.Select_Statement & " ORDER BY T1.E_ID", fleet_Con)
         Dim rdr As SqlDataReader
-        rdr = fleet_Cmd.ExecuteReader()
 
         Dim pExhaustGas_Card As ExhaustGas_Card
         Dim pExhaustGas_CardColl As New ExhaustGas_CardCollection
+        Try
+        rdr = fleet_Cmd.ExecuteReader()
 
         While rdr.Read
             pExhaustGas_Card = New ExhaustGas_Card
@@ -493,9 +506,11 @@ Partial Public Class Load_Data
             pExhaustGas_CardColl.Add(pExhaustGas_Card)
         End While
         rdr.Close()
+        Finally
         fleet_Cmd.Dispose()
         fleet_Con.Close()
         fleet_Con.Dispose()
+        End Try
         Return pExhaustGas_CardColl
     End Function
 

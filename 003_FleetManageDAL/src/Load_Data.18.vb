@@ -22,28 +22,36 @@ Partial Public Class Load_Data
         If pVehicle_PlateNo <> "" Then WhereClause &= " AND T2.Vehicle_PlateNo LIKE @Vehicle_PlateNo"
         If pFrom_CDate <> "" Then
             Try
-                ' Only the date part is compared. A value that cannot be parsed leaves that bound
-                ' out of the filter.
+                ' Only the date part is compared. A value that cannot be parsed raises an error
+                ' instead of leaving that bound out of the filter.
                 WhereClause &= " AND T1.E_CheckDate>='" & Convert.ToDateTime(pFrom_CDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                conn.Dispose()
+                Throw
             End Try
         End If
         If pTo_CDate <> "" Then
             Try
                 WhereClause &= " AND T1.E_CheckDate<='" & Convert.ToDateTime(pTo_CDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                conn.Dispose()
+                Throw
             End Try
         End If
         If pFrom_EDate <> "" Then
             Try
                 WhereClause &= " AND T1.E_ExpireDate>='" & Convert.ToDateTime(pFrom_EDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                conn.Dispose()
+                Throw
             End Try
         End If
         If pTo_EDate <> "" Then
             Try
                 WhereClause &= " AND T1.E_ExpireDate<='" & Convert.ToDateTime(pTo_EDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                conn.Dispose()
+                Throw
             End Try
         End If
 

@@ -170,6 +170,7 @@ Partial Public Class Load_Data
         oCommand.Parameters.Add(oParameter)
 
         ' load the results in a data reader
+        Try
         oDataReader = oCommand.ExecuteReader()
 
         ' if the reader contains data, then set the values
@@ -192,10 +193,12 @@ Partial Public Class Load_Data
         End If
 
         ' cleanup
-        oDataReader.Close()
-        oCommand.Dispose()
-        oConnection.Close()
-        oConnection.Dispose()
+        Finally
+            If oDataReader IsNot Nothing Then oDataReader.Close()
+            oCommand.Dispose()
+            oConnection.Close()
+            oConnection.Dispose()
+        End Try
 
         Return oAction
 
@@ -220,7 +223,9 @@ Partial Public Class Load_Data
         Dim oCommand As New SqlCommand("SELECT " & sTopSql & " " & Action.SelectStatement & " ORDER BY T1.ActionID", oConnection)
 
         ' create a reader
-        Dim oDataReader As SqlDataReader = oCommand.ExecuteReader()
+        Dim oDataReader As SqlDataReader = Nothing
+        Try
+        oDataReader = oCommand.ExecuteReader()
 
         ' create the types collection
         Dim oActions As New ActionCollection
@@ -247,13 +252,14 @@ Partial Public Class Load_Data
             oActions.Add(oAction)
         End While
 
-        ' cleanup (VERY IMPORTANT)
-        oDataReader.Close()
-        oCommand.Dispose()
-        oConnection.Close()
-        oConnection.Dispose()
-
         Return oActions
+        ' cleanup (VERY IMPORTANT)
+        Finally
+            If oDataReader IsNot Nothing Then oDataReader.Close()
+            oCommand.Dispose()
+            oConnection.Close()
+            oConnection.Dispose()
+        End Try
 
     End Function
 
@@ -296,6 +302,8 @@ Partial Public Class Load_Data
             Try
                 sFilterSql &= " AND ActionDateIn ='" & System.Convert.ToDateTime(pActionDateIn).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                oConnection.Dispose()
+                Throw
             End Try
         End If
         ' create the command inside using the connection
@@ -303,6 +311,7 @@ Partial Public Class Load_Data
         oCommand.Parameters.AddRange(cParams.ToArray())
 
         ' load the results in a data reader
+        Try
         oDataReader = oCommand.ExecuteReader()
         cActions = New ActionCollection()
 
@@ -327,10 +336,12 @@ Partial Public Class Load_Data
         End While
 
         'cleanup
-        oDataReader.Close()
-        oCommand.Dispose()
-        oConnection.Close()
-        oConnection.Dispose()
+        Finally
+            If oDataReader IsNot Nothing Then oDataReader.Close()
+            oCommand.Dispose()
+            oConnection.Close()
+            oConnection.Dispose()
+        End Try
 
         Return cActions
 
@@ -411,6 +422,7 @@ Partial Public Class Load_Data
         oCommand.Parameters.Add(oParameter)
 
         ' load the results in a data reader
+        Try
         oDataReader = oCommand.ExecuteReader()
 
         ' if the reader contains data, then set the values
@@ -438,10 +450,12 @@ Partial Public Class Load_Data
         End If
 
         ' cleanup
-        oDataReader.Close()
-        oCommand.Dispose()
-        oConnection.Close()
-        oConnection.Dispose()
+        Finally
+            If oDataReader IsNot Nothing Then oDataReader.Close()
+            oCommand.Dispose()
+            oConnection.Close()
+            oConnection.Dispose()
+        End Try
 
         Return oApplication
 
@@ -466,7 +480,9 @@ Partial Public Class Load_Data
         Dim oCommand As New SqlCommand("SELECT " & sTopSql & " " & Fleet_Manage.Objects.Application.SelectStatement & " ORDER BY AppName", oConnection)
 
         ' create a reader
-        Dim oDataReader As SqlDataReader = oCommand.ExecuteReader()
+        Dim oDataReader As SqlDataReader = Nothing
+        Try
+        oDataReader = oCommand.ExecuteReader()
 
         ' create the types collection
         Dim oApplications As New ApplicationCollection
@@ -498,13 +514,14 @@ Partial Public Class Load_Data
             oApplications.Add(oApplication)
         End While
 
-        ' cleanup (VERY IMPORTANT)
-        oDataReader.Close()
-        oCommand.Dispose()
-        oConnection.Close()
-        oConnection.Dispose()
-
         Return oApplications
+        ' cleanup (VERY IMPORTANT)
+        Finally
+            If oDataReader IsNot Nothing Then oDataReader.Close()
+            oCommand.Dispose()
+            oConnection.Close()
+            oConnection.Dispose()
+        End Try
 
     End Function
 
@@ -551,6 +568,8 @@ Partial Public Class Load_Data
             Try
                 sFilterSql &= " AND AppDate ='" & System.Convert.ToDateTime(pAppDate).ToString("yyyy-MM-dd") & "'"
             Catch ex As Exception
+                oConnection.Dispose()
+                Throw
             End Try
         End If
         If pIsActive <> "" Then
@@ -562,6 +581,7 @@ Partial Public Class Load_Data
         oCommand.Parameters.AddRange(cParams.ToArray())
 
         ' load the results in a data reader
+        Try
         oDataReader = oCommand.ExecuteReader()
         cApplications = New ApplicationCollection()
 
@@ -591,10 +611,12 @@ Partial Public Class Load_Data
         End While
 
         'cleanup
-        oDataReader.Close()
-        oCommand.Dispose()
-        oConnection.Close()
-        oConnection.Dispose()
+        Finally
+            If oDataReader IsNot Nothing Then oDataReader.Close()
+            oCommand.Dispose()
+            oConnection.Close()
+            oConnection.Dispose()
+        End Try
 
         Return cApplications
 
@@ -623,6 +645,7 @@ Partial Public Class Load_Data
         oCommand.Parameters.Add(oParameter)
 
         ' load the results in a data reader
+        Try
         oDataReader = oCommand.ExecuteReader()
 
         ' if the reader contains data, then set the values
@@ -636,10 +659,12 @@ Partial Public Class Load_Data
         End If
 
         ' cleanup
-        oDataReader.Close()
-        oCommand.Dispose()
-        oConnection.Close()
-        oConnection.Dispose()
+        Finally
+            If oDataReader IsNot Nothing Then oDataReader.Close()
+            oCommand.Dispose()
+            oConnection.Close()
+            oConnection.Dispose()
+        End Try
 
         Return oRole
 
@@ -664,7 +689,9 @@ Partial Public Class Load_Data
         Dim oCommand As New SqlCommand("SELECT " & sTopSql & " " & Role.SelectStatement & " ORDER BY RoleDescr", oConnection)
 
         ' create a reader
-        Dim oDataReader As SqlDataReader = oCommand.ExecuteReader()
+        Dim oDataReader As SqlDataReader = Nothing
+        Try
+        oDataReader = oCommand.ExecuteReader()
 
         ' create the types collection
         Dim oRoles As New RoleCollection
@@ -683,13 +710,14 @@ Partial Public Class Load_Data
             oRoles.Add(oRole)
         End While
 
-        ' cleanup (VERY IMPORTANT)
-        oDataReader.Close()
-        oCommand.Dispose()
-        oConnection.Close()
-        oConnection.Dispose()
-
         Return oRoles
+        ' cleanup (VERY IMPORTANT)
+        Finally
+            If oDataReader IsNot Nothing Then oDataReader.Close()
+            oCommand.Dispose()
+            oConnection.Close()
+            oConnection.Dispose()
+        End Try
 
     End Function
 
@@ -733,6 +761,7 @@ Partial Public Class Load_Data
         oCommand.Parameters.AddRange(cParams.ToArray())
 
         ' load the results in a data reader
+        Try
         oDataReader = oCommand.ExecuteReader()
         cRoles = New RoleCollection()
 
@@ -749,10 +778,12 @@ Partial Public Class Load_Data
         End While
 
         'cleanup
-        oDataReader.Close()
-        oCommand.Dispose()
-        oConnection.Close()
-        oConnection.Dispose()
+        Finally
+            If oDataReader IsNot Nothing Then oDataReader.Close()
+            oCommand.Dispose()
+            oConnection.Close()
+            oConnection.Dispose()
+        End Try
 
         Return cRoles
 

@@ -25,6 +25,7 @@ Partial Public Class Load_Data
         Dim objReport As New Report()
         ' GetNewConnection must return a connection that is already open, because ExecuteReader is
         ' called here without any Open.
+        Try
         myReader = objCommand.ExecuteReader()
         ' Only the first matching row is read. When no row matches, the new Report is returned
         ' with its properties at their defaults rather than Nothing, so callers must check the ID
@@ -50,9 +51,11 @@ Partial Public Class Load_Data
 
         ' Close the reader and the database connection
         myReader.Close()
+        Finally
         objCommand.Dispose()
         objConnection.Close()
         objConnection.Dispose()
+        End Try
         Return objReport
     End Function
 
@@ -74,6 +77,7 @@ Partial Public Class Load_Data
 
         Dim objReportCollection As New ReportCollection()
 
+        Try
         myReader = objCommand.ExecuteReader()
 
         While myReader.Read()
@@ -97,9 +101,11 @@ Partial Public Class Load_Data
 
         ' Close the reader and the database connection
         myReader.Close()
+        Finally
         objCommand.Dispose()
         objConnection.Close()
         objConnection.Dispose()
+        End Try
         Return objReportCollection
     End Function
 
@@ -203,6 +209,7 @@ Partial Public Class Load_Data
         Dim myReader As SqlDataReader
         ' Execute the command
         Dim objReportParameter As New ReportParameter()
+        Try
         myReader = objCommand.ExecuteReader()
         If myReader.Read() Then
             ' Only the first matching row is read. NULL text columns become "" and a NULL Sequence
@@ -222,9 +229,11 @@ Partial Public Class Load_Data
 
         ' Close the reader and the database connection
         myReader.Close()
+        Finally
         objCommand.Dispose()
         objConnection.Close()
         objConnection.Dispose()
+        End Try
         Return objReportParameter
     End Function
 
@@ -244,6 +253,7 @@ Partial Public Class Load_Data
 
         Dim objReportParameterCollection As New ReportParameterCollection()
 
+        Try
         myReader = objCommand.ExecuteReader()
 
         While myReader.Read()
@@ -265,9 +275,11 @@ Partial Public Class Load_Data
 
         ' Close the reader and the database connection
         myReader.Close()
+        Finally
         objCommand.Dispose()
         objConnection.Close()
         objConnection.Dispose()
+        End Try
         Return objReportParameterCollection
     End Function
 
@@ -365,6 +377,7 @@ Partial Public Class Load_Data
         Dim myReader As SqlDataReader
         ' Execute the command
         Dim objDefaultValue As New DefaultValue()
+        Try
         myReader = objCommand.ExecuteReader()
         If myReader.Read() Then
             objDefaultValue.DefValID = Convert.ToInt32(myReader("DefValID"))
@@ -381,9 +394,11 @@ Partial Public Class Load_Data
 
         ' Close the reader and the database connection
         myReader.Close()
+        Finally
         objCommand.Dispose()
         objConnection.Close()
         objConnection.Dispose()
+        End Try
         Return objDefaultValue
     End Function
 
@@ -403,6 +418,7 @@ Partial Public Class Load_Data
 
         Dim objDefaultValueCollection As New DefaultValueCollection()
 
+        Try
         myReader = objCommand.ExecuteReader()
 
         While myReader.Read()
@@ -422,9 +438,11 @@ Partial Public Class Load_Data
 
         ' Close the reader and the database connection
         myReader.Close()
+        Finally
         objCommand.Dispose()
         objConnection.Close()
         objConnection.Dispose()
+        End Try
         Return objDefaultValueCollection
     End Function
 
@@ -508,6 +526,7 @@ Partial Public Class Load_Data
         Dim oSQLCommand As SqlCommand = New SqlCommand("SELECT " & Ota_Params.SelectStatement, oSQLConnection)
         Dim oSQLDataReader As SqlDataReader
         Dim p_Ota_Params As New Ota_Params()
+        Try
         oSQLDataReader = oSQLCommand.ExecuteReader()
         If oSQLDataReader.Read() Then
             ' A NULL Ota_IsDimos is read as False.
@@ -545,18 +564,17 @@ Partial Public Class Load_Data
             End If
             p_Ota_Params.Def_GazSt_Descr = "" & oSQLDataReader("Def_GazSt_Descr")
 
-            ' Cleanup is repeated here because this branch returns early. The copy below runs only
-            ' when no row was read.
+            ' The reader is closed here because this branch returns early. The Finally below
+            ' releases the command and connection on every path.
             oSQLDataReader.Close()
-            oSQLCommand.Dispose()
-            oSQLConnection.Close()
-            oSQLConnection.Dispose()
             Return p_Ota_Params
         End If
         oSQLDataReader.Close()
+        Finally
         oSQLCommand.Dispose()
         oSQLConnection.Close()
         oSQLConnection.Dispose()
+        End Try
         Return Nothing
     End Function
 

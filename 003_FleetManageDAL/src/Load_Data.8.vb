@@ -95,7 +95,9 @@ Partial Public Class Load_Data
         End If
 
         cmd = New SqlClient.SqlCommand("SELECT " & TOPNum & " " & Objects.Employee.SQL_Script & " ORDER BY e.Empl_ID", con)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
         Dim objColl As New Objects.EmployeeCollection
         While dr.Read()
             Dim obj As New Objects.Employee
@@ -119,11 +121,13 @@ Partial Public Class Load_Data
             obj.Empl_Expertise = "" & dr("Empl_Expertise")
             objColl.Add(obj)
         End While
-        dr.Close()
+        Return objColl
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return objColl
+        End Try
     End Function
 
     ''' <summary>
@@ -313,7 +317,9 @@ Partial Public Class Load_Data
         End If
 
         cmd = New SqlClient.SqlCommand("SELECT " & Objects.Employee_Action.SQL_Script & " " & SQL, con)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
         Dim objColl As New Objects.Employee_ActionCollection
         While dr.Read()
             Dim obj As New Objects.Employee_Action
@@ -321,11 +327,13 @@ Partial Public Class Load_Data
             obj.Empl_ID = Convert.ToInt32(dr("Empl_ID"))
             objColl.Add(obj)
         End While
-        dr.Close()
+        Return objColl
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return objColl
+        End Try
     End Function
 
     Public Shared Function LoadAllEmployee_ActionFromDb(ByVal iCount As Integer) As Objects.Employee_ActionCollection
@@ -340,7 +348,9 @@ Partial Public Class Load_Data
         ' Pairs are ordered by action only, so the order of employees within one action is not
         ' fixed.
         cmd = New SqlClient.SqlCommand("SELECT " & TOPNum & " " & Objects.Employee_Action.SQL_Script & " ORDER BY ea.Action_ID", con)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
         Dim objColl As New Objects.Employee_ActionCollection
         While dr.Read()
             Dim obj As New Objects.Employee_Action
@@ -348,11 +358,13 @@ Partial Public Class Load_Data
             obj.Empl_ID = Convert.ToInt32(dr("Empl_ID"))
             objColl.Add(obj)
         End While
-        dr.Close()
+        Return objColl
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return objColl
+        End Try
     End Function
 
     ''' <summary>
@@ -368,7 +380,9 @@ Partial Public Class Load_Data
         Dim p1 As New SqlClient.SqlParameter("@Vehicle_Categ_ID", SqlDbType.Decimal)
         p1.Value = Vehicle_Categ_ID
         cmd.Parameters.Add(p1)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
         ' Only the first matching row is read. Any others are ignored.
         If dr.Read() Then
             ' The id is narrowed to Int32, so a stored value above Int32.MaxValue throws
@@ -377,11 +391,13 @@ Partial Public Class Load_Data
             obj.Vehicle_Categ_Code = "" & dr("Vehicle_Categ_Code")
             obj.Vehicle_Categ_Descr = "" & dr("Vehicle_Categ_Descr")
         End If
-        dr.Close()
+        Return obj
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return obj
+        End Try
     End Function
 
     ''' <summary>
@@ -397,7 +413,9 @@ Partial Public Class Load_Data
         End If
 
         cmd = New SqlClient.SqlCommand("SELECT " & TOPNum & " " & Objects.Vehicle_Categ.SQL_Script & " ORDER BY Vehicle_Categ_Code, Vehicle_Categ_Descr", con)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
         Dim objColl As New Objects.Vehicle_CategCollection
         While dr.Read()
             Dim obj As New Objects.Vehicle_Categ
@@ -406,11 +424,13 @@ Partial Public Class Load_Data
             obj.Vehicle_Categ_Descr = "" & dr("Vehicle_Categ_Descr")
             objColl.Add(obj)
         End While
-        dr.Close()
+        Return objColl
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return objColl
+        End Try
     End Function
 
     ''' <summary>
@@ -476,18 +496,22 @@ Partial Public Class Load_Data
         Dim p1 As New SqlClient.SqlParameter("@Manuf_Co_ID", SqlDbType.Decimal)
         p1.Value = Manuf_Co_ID
         cmd.Parameters.Add(p1)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
         If dr.Read() Then
             ' The id is narrowed to Int32, so a stored value above Int32.MaxValue throws
             ' OverflowException.
             obj.Manuf_Co_ID = Convert.ToInt32(dr("Manuf_Co_ID"))
             obj.Manuf_Co_Descr = "" & dr("Manuf_Co_Descr")
         End If
-        dr.Close()
+        Return obj
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return obj
+        End Try
     End Function
 
     ''' <summary>
@@ -503,7 +527,9 @@ Partial Public Class Load_Data
         End If
 
         cmd = New SqlClient.SqlCommand("SELECT " & TOPNum & " " & Objects.Manuf_Co.SQL_Script & " ORDER BY Manuf_Co_Descr", con)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+        dr = cmd.ExecuteReader()
         Dim objColl As New Objects.Manuf_CoCollection
         While dr.Read()
             Dim obj As New Objects.Manuf_Co
@@ -511,11 +537,13 @@ Partial Public Class Load_Data
             obj.Manuf_Co_Descr = "" & dr("Manuf_Co_Descr")
             objColl.Add(obj)
         End While
-        dr.Close()
+        Return objColl
+        Finally
+        If dr IsNot Nothing Then dr.Close()
         cmd.Dispose()
         con.Close()
         con.Dispose()
-        Return objColl
+        End Try
     End Function
 
 End Class

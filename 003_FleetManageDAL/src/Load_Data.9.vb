@@ -77,6 +77,7 @@ Partial Public Class Load_Data
 		Dim vParam2 As New SqlParameter("@Vehicle_Type_ID", System.Data.SqlDbType.Decimal)
 		vParam2.Value = Vehicle_Type_ID
 		objSqlCommand.Parameters.Add(vParam2)
+		Try
 		oData = objSqlCommand.ExecuteReader()
 		' When no row matches, the caller gets a new object with its fields left at their
 		' defaults, not Nothing.
@@ -85,10 +86,12 @@ Partial Public Class Load_Data
 			oVehicle_Type.Vehicle_Type_Descr = "" & oData("Vehicle_Type_Descr")
 		End If
 
-		oData.Close()
-		objSqlCommand.Dispose()
-		objConnection.Close()
-		objConnection.Dispose()
+		Finally
+			If oData IsNot Nothing Then oData.Close()
+			objSqlCommand.Dispose()
+			objConnection.Close()
+			objConnection.Dispose()
+		End Try
 		Return oVehicle_Type
 	End Function
 
@@ -106,6 +109,7 @@ Partial Public Class Load_Data
 		Dim objSqlCommand As SqlCommand
 		If iCount <> -1 Then sTopSQL = " TOP " & iCount & " "
 		objSqlCommand = New SqlCommand("SELECT " & sTopSQL & " " & Vehicle_Type.SQL_Script & " ORDER BY Vehicle_Type_Descr", objConnection)
+		Try
 		oData = objSqlCommand.ExecuteReader()
 		objArrayList = New Vehicle_TypeCollection()
 		Do While oData.Read()
@@ -115,10 +119,12 @@ Partial Public Class Load_Data
 			objArrayList.Add(oVehicle_Type)
 		Loop
 
-		oData.Close()
-		objSqlCommand.Dispose()
-		objConnection.Close()
-		objConnection.Dispose()
+		Finally
+			If oData IsNot Nothing Then oData.Close()
+			objSqlCommand.Dispose()
+			objConnection.Close()
+			objConnection.Dispose()
+		End Try
 		Return objArrayList
 	End Function
 
@@ -172,16 +178,19 @@ Partial Public Class Load_Data
 		Dim vParam2 As New SqlParameter("@Fuel_Type_ID", System.Data.SqlDbType.Decimal)
 		vParam2.Value = Fuel_Type_ID
 		objSqlCommand.Parameters.Add(vParam2)
+		Try
 		oData = objSqlCommand.ExecuteReader()
 		If oData.Read() Then
 			oFuel_Type.Fuel_Type_ID = Convert.ToInt32(oData("Fuel_Type_ID"))
 			oFuel_Type.Fuel_Type_Descr = "" & oData("Fuel_Type_Descr")
 		End If
 
-		oData.Close()
-		objSqlCommand.Dispose()
-		objConnection.Close()
-		objConnection.Dispose()
+		Finally
+			If oData IsNot Nothing Then oData.Close()
+			objSqlCommand.Dispose()
+			objConnection.Close()
+			objConnection.Dispose()
+		End Try
 		Return oFuel_Type
 	End Function
 
@@ -195,6 +204,7 @@ Partial Public Class Load_Data
 		Dim objSqlCommand As SqlCommand
 		If iCount <> -1 Then sTopSQL = " TOP " & iCount & " "
 		objSqlCommand = New SqlCommand("SELECT " & sTopSQL & " " & Fuel_Type.SQL_Script & " ORDER BY Fuel_Type_Descr", objConnection)
+		Try
 		oData = objSqlCommand.ExecuteReader()
 		objArrayList = New Fuel_TypeCollection()
 		Do While oData.Read()
@@ -204,10 +214,12 @@ Partial Public Class Load_Data
 			objArrayList.Add(oFuel_Type)
 		Loop
 
-		oData.Close()
-		objSqlCommand.Dispose()
-		objConnection.Close()
-		objConnection.Dispose()
+		Finally
+			If oData IsNot Nothing Then oData.Close()
+			objSqlCommand.Dispose()
+			objConnection.Close()
+			objConnection.Dispose()
+		End Try
 		Return objArrayList
 	End Function
 
@@ -229,6 +241,7 @@ Partial Public Class Load_Data
 		objSqlCommand = New SqlCommand("SELECT " & sTopSQL & " " & Fuel_Type.SQL_Script & " " & sSql & " ORDER BY Fuel_Type_Descr", objConnection)
 		If pFuel_Type_ID <> "" Then objSqlCommand.Parameters.AddWithValue("@pFuel_Type_ID", pFuel_Type_ID)
 		If pFuel_Type_Descr <> "" Then objSqlCommand.Parameters.AddWithValue("@pFuel_Type_Descr", pFuel_Type_Descr.Replace("*", "%") & "%")
+		Try
 		oData = objSqlCommand.ExecuteReader()
 		objArrayList = New Fuel_TypeCollection()
 		Do While oData.Read()
@@ -238,10 +251,12 @@ Partial Public Class Load_Data
 			objArrayList.Add(oFuel_Type)
 		Loop
 
-		oData.Close()
-		objSqlCommand.Dispose()
-		objConnection.Close()
-		objConnection.Dispose()
+		Finally
+			If oData IsNot Nothing Then oData.Close()
+			objSqlCommand.Dispose()
+			objConnection.Close()
+			objConnection.Dispose()
+		End Try
 		Return objArrayList
 	End Function
 
@@ -308,6 +323,7 @@ Partial Public Class Load_Data
 		' There is no ORDER BY here or in the filtered overload, so which rows a TOP cap keeps is
 		' up to the server.
 		objSqlCommand = New SqlCommand("SELECT " & sTopSQL & " " & Repair.SQL_Script, objConnection)
+		Try
 		oData = objSqlCommand.ExecuteReader()
 		objArrayList = New RepairCollection()
 		Do While oData.Read()
@@ -332,10 +348,12 @@ Partial Public Class Load_Data
 			objArrayList.Add(oRepair)
 		Loop
 
-		oData.Close()
-		objSqlCommand.Dispose()
-		objConnection.Close()
-		objConnection.Dispose()
+		Finally
+			If oData IsNot Nothing Then oData.Close()
+			objSqlCommand.Dispose()
+			objConnection.Close()
+			objConnection.Dispose()
+		End Try
 		Return objArrayList
 	End Function
 
