@@ -349,6 +349,9 @@ Public Class AdminAndReportJobsTests
         Assert.Equal("07:00 - 15:00", CStr(Scalar("select DefValue from Torlafen_DefaultValues where DefValueName = @p0", shift)))
 
         ' The shifts are deleted from the reopened form, which shows the district and saves it again.
+        ' With ten shifts stored, one more is added after the tenth, not in its place.
+        Exec("insert into Torlafen_DefaultValues (AppID, DefValueName, DefValue) values (71, 'Vardia_9', 'Νυχτερινή')")
+        Exec("insert into Torlafen_DefaultValues (AppID, DefValueName, DefValue) values (71, 'Vardia_10', 'Διπλοβάρδια')")
         f = New frm_EditParamsOTA
         f.Show()
         System.Windows.Forms.Application.DoEvents()
@@ -361,6 +364,11 @@ Public Class AdminAndReportJobsTests
             Ctl(Of Button)(f, "ubt_Del_Vardia").PerformClick()
             Assert.Equal(0, CInt(Scalar("select count(*) from Torlafen_DefaultValues where DefValueName = @p0", name)))
         Next
+        shifts.SelectedIndex = Enumerable.Range(0, shifts.Items.Count).First(Function(i) CStr(shifts.Items(i).Value) = "Vardia_10")
+        Ctl(Of Button)(f, "ubt_Add_Vardia").PerformClick()
+        Assert.Equal(1, CInt(Scalar("select count(*) from Torlafen_DefaultValues where DefValueName = 'Vardia_11'")))
+        Assert.Equal("Διπλοβάρδια", CStr(Scalar("select DefValue from Torlafen_DefaultValues where DefValueName = 'Vardia_10'")))
+        Exec("delete from Torlafen_DefaultValues where DefValueName in ('Vardia_9', 'Vardia_10', 'Vardia_11')")
         Using New Answerer(messages)
             Ctl(Of Button)(f, "Button1").PerformClick()
         End Using
@@ -419,6 +427,8 @@ Public Class AdminAndReportJobsTests
             act.InitData(-1)
             act.MdiParent = main
             act.Show()
+            ' A blank record is saved as new: Edit would turn the save into an update.
+            Assert.False(Tool(act, API.ButtonTag.tagEdit).Enabled)
             Dim apps = Ctl(Of Janus.Windows.EditControls.UIComboBox)(act, "cmb_Application")
             apps.SelectedValue = appId
             Assert.Equal(appName, apps.Text)

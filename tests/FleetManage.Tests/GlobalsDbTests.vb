@@ -41,6 +41,7 @@ Public Class GlobalsDbTests
         Assert.False(Globals.Licence_Expired(CStr(did), "2030-06-01", ""))
         Assert.True(Globals.Licence_Expired(CStr(did), "2030-06-01", "2030-07-01"))
         Assert.True(Globals.Licence_Expired(CStr(did), "", "2030-07-01"))
+        Assert.False(Globals.Licence_Expired(CStr(did), "", ""))
     End Sub
 
     <Fact>
@@ -50,6 +51,7 @@ Public Class GlobalsDbTests
         Assert.False(Globals.Insurance_HasExpired(CStr(vid), "2024-01-01", "2024-06-30"))
         Assert.True(Globals.Insurance_HasExpired(CStr(vid), "2024-06-30", "2024-07-01"))
         Assert.True(Globals.Insurance_HasExpired(CStr(vid), "2023-12-31", ""))
+        Assert.False(Globals.Insurance_HasExpired(CStr(vid), "", ""))
     End Sub
 
     <Fact>

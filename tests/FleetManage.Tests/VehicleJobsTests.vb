@@ -281,6 +281,8 @@ Public Class VehicleJobsTests
                                                       PickDate(f, d, #9/2/2024#)
                                                   Next
                                                   Typed(f, "txt_Destination", "ΧΥΤΑ Ταγαράδων")
+                                                  Typed(f, "txt_S_Place", "Δημαρχείο")
+                                                  Typed(f, "txt_E_Place", "Αμαξοστάσιο")
                                                   Ctl(Of Janus.Windows.EditControls.UIComboBox)(f, "cmb_Vardies").SelectedIndex = 0
                                                   Ctl(Of Torlafen_NumericTextBox)(f, "txt_Num_Start_Km").Num_Text = "12500"
                                                   Ctl(Of Torlafen_NumericTextBox)(f, "txt_Num_End_Km").Num_Text = "12580"
@@ -298,6 +300,9 @@ Public Class VehicleJobsTests
                 ' Edit: passengers ("Επιλογή") and an incident ("Νέα Εγγραφή" on the events tab).
                 Using ui As New Screen
                     ui.On("frm_EditF_Action", Sub(f)
+                                                  ' The stored end place and shift are shown again.
+                                                  Assert.Equal("Αμαξοστάσιο", Ctl(f, "txt_E_Place").Text)
+                                                  Assert.Equal("Πρωινή", Ctl(f, "cmb_Vardies").Text)
                                                   Tool(f, API.ButtonTag.tagEdit)
                                                   ui.Next("frm_SelectEmployees", Sub(w)
                                                                                      Dim list As Janus.Windows.GridEX.GridEX = Ctl(w, "GridEX2")
@@ -315,6 +320,10 @@ Public Class VehicleJobsTests
                                                   Click(f, "ubt_NewEvent")
                                                   Assert.Equal(1, Ctl(Of Janus.Windows.GridEX.GridEX)(f, "GridEX2").RowCount)
                                                   Typed(f, "txt_Destination", "ΧΥΤΑ Θεσσαλονίκης")
+                                                  ' New, cancelled at the question on the unsaved change, keeps the edit.
+                                                  ui.Next("MessageBox", Sub(b) b.Controls.OfType(Of Button)().First(Function(x) x.Text = "Cancel").PerformClick())
+                                                  Tool(f, API.ButtonTag.tagNew)
+                                                  Assert.Equal("ΧΥΤΑ Θεσσαλονίκης", Ctl(f, "txt_Destination").Text)
                                                   Tool(f, API.ButtonTag.tagSave)
                                                   Tool(f, API.ButtonTag.tagClose)
                                               End Sub)
@@ -323,6 +332,7 @@ Public Class VehicleJobsTests
                 End Using
                 Assert.Equal("ΧΥΤΑ Θεσσαλονίκης", CStr(Scalar("select Action_Destination from F_Action where Action_ID = @p0", id)))
                 Assert.Equal("Πρωινή", CStr(Scalar("select Vardia from F_Action where Action_ID = @p0", id)))
+                Assert.Equal("Αμαξοστάσιο", CStr(Scalar("select Action_End_Place from F_Action where Action_ID = @p0", id)))
                 Assert.Equal(1, CInt(Scalar("select count(*) from Employee_Action where Action_ID = @p0", id)))
                 Assert.Equal("Γρατζουνιά στον προφυλακτήρα", CStr(Scalar("select Event_Text from Event where Action_ID = @p0", id)))
 
