@@ -70,7 +70,7 @@ Public Class frm_EditEvent_Type
 
     Public Overloads Overrides Function SaveRecord() As Boolean
         Dim R As New Objects.Event_Type()
-        Dim kkk As Integer
+        Dim newID As Integer
 
         Try
             ' Only an empty string is rejected; a description of spaces passes.
@@ -86,11 +86,11 @@ Public Class frm_EditEvent_Type
                 R.Event_Type_ID = txt_ID.Text
                 R.Event_Type_Descr = txt_Descr.Text
 
-                kkk = AddSqlEvent_Type(R)
+                newID = AddSqlEvent_Type(R)
 
                 ' txt_ID must hold the new key before the trace and before the Save handler
                 ' reloads by it.
-                txt_ID.Text = kkk
+                txt_ID.Text = newID
                 R.Event_Type_ID = txt_ID.Text
                 Trace("Insert", OLD_o, R)
 
@@ -102,7 +102,7 @@ Public Class frm_EditEvent_Type
                     ReDim Preserve IDs(IDs.Length)
                 End If
 
-                IDs(IDs.Length - 1) = kkk
+                IDs(IDs.Length - 1) = newID
                 CurrentIndex = IDs.Length - 1
 
             Else

@@ -265,8 +265,8 @@ Public Class frm_EditExhaustGas_Card
         If txt_ID.Text = "" Then
             MessageBox.Show("Η εγγραφή δεν έχει αποθηκευτεί")
         Else
-            Dim rez As DialogResult = MessageBox.Show("Είστε σίγουρος για τη διαγραφή;", "Επιβεβαίωση", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-            If rez <> Windows.Forms.DialogResult.Yes Then Exit Sub
+            Dim answer As DialogResult = MessageBox.Show("Είστε σίγουρος για τη διαγραφή;", "Επιβεβαίωση", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            If answer <> Windows.Forms.DialogResult.Yes Then Exit Sub
 
             Try
                 Provide_Data.DeleteSqlExhaustGas_Card(txt_ID.Text)

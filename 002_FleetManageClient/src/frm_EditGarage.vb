@@ -122,7 +122,7 @@ Public Class frm_EditGarage
             If txt_ID.Text = "" Then
                 ' A True result means another garage already has this AFM. The check runs only for
                 ' new records with an AFM typed, not on update.
-                If txt_afm.Num_Text <> "" AndAlso Uniq_AFM("Garage", txt_afm.Num_Text) Then
+                If txt_afm.Num_Text <> "" AndAlso AFM_Exists("Garage", txt_afm.Num_Text) Then
                     MessageBox.Show("Υπάρχει καταχώρηση με το ίδιο ΑΦΜ.", "Σφάλμα Καταχώρησης...", MessageBoxButtons.OK, _
                                                                         MessageBoxIcon.Exclamation)
                     txt_afm.Focus()

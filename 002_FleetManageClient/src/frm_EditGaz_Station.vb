@@ -124,7 +124,7 @@ Public Class frm_EditGaz_Station
             End If
             If Me.txt_ID.Text = "" Then
                 ' The duplicate tax number check runs only for new records with one typed, not on update.
-                If Me.txt_afm.Num_Text <> "" AndAlso Globals.Uniq_AFM("Gaz_Station", txt_afm.Num_Text) Then
+                If Me.txt_afm.Num_Text <> "" AndAlso Globals.AFM_Exists("Gaz_Station", txt_afm.Num_Text) Then
                     MessageBox.Show("Υπάρχει καταχώρηση με το ίδιο ΑΦΜ.", "Σφάλμα Καταχώρησης...", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Me.txt_afm.Focus()
                     Return False

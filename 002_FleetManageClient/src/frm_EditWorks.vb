@@ -200,10 +200,10 @@ Public Class frm_EditWorks
 
 
             ' The after-image for a delete carries only the ID.
-            Dim nnew As New Objects.Works
-            nnew.Work_ID = txt_ID.Text
+            Dim oWorks As New Objects.Works
+            oWorks.Work_ID = txt_ID.Text
 
-            DAL.Globals.Trace("Delete", OLD_o, nnew)
+            DAL.Globals.Trace("Delete", OLD_o, oWorks)
             ChangesMade = True
 
             Me.Close()

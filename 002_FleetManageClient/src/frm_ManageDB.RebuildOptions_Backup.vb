@@ -84,9 +84,9 @@ Partial Public Class frm_ManageDB
 
         Dim bDir As Boolean
 
-        Dim Backstst, pdbName, server_machine_name, server_machine_name_bar_bar, server_name_bar_bar, Path_of_db, sBackup_File_Name As String
+        Dim pdbName, server_machine_name, server_machine_name_bar_bar, server_name_bar_bar, Path_of_db, sBackup_File_Name As String
 
-        server_machine_name_bar_bar = "" : Backstst = "" : pdbName = "" : server_machine_name = "" : Path_of_db = "" : sBackup_File_Name = "" : server_name_bar_bar = ""
+        server_machine_name_bar_bar = "" : pdbName = "" : server_machine_name = "" : Path_of_db = "" : sBackup_File_Name = "" : server_name_bar_bar = ""
 
         Dim oArrayStr() As String
 

@@ -75,12 +75,12 @@ Public Class frm_SearchDriver
             Try
                 Dim i As Integer
                 Dim grRow As GridEXRow
-                Dim JobTypes As Driver
+                Dim oDriver As Driver
                 For i = 0 To GridEX1.SelectedItems.Count - 1
                     grRow = GridEX1.SelectedItems(i).GetRow
                     If Not grRow Is Nothing Then
-                        JobTypes = grRow.DataRow
-                        DeleteSqlDriver(JobTypes.Driver_ID)
+                        oDriver = grRow.DataRow
+                        DeleteSqlDriver(oDriver.Driver_ID)
                     End If
                 Next
                 ShowData()

@@ -123,8 +123,8 @@ Public Class frm_SearchF_Action
                     row = GridEX1.SelectedItems(i).GetRow()
                     ' Selected items that give no row are skipped.
                     If Not row Is Nothing Then
-                        Dim Objekt As F_Action = CType(row.DataRow, F_Action)
-                        DAL.Provide_Data.DeleteSqlF_Action(Objekt.Action_ID)
+                        Dim oF_Action As F_Action = CType(row.DataRow, F_Action)
+                        DAL.Provide_Data.DeleteSqlF_Action(oF_Action.Action_ID)
                     End If
                 Next i
                 ShowData()
@@ -319,7 +319,7 @@ Public Class frm_SearchF_Action
             For i = 0 To GridEX1.RowCount - 1
                 IDs(i) = GridEX1.GetRow(i).Cells("Action_ID").Value
             Next i
-            Dim Objekt As F_Action = CType(row.DataRow, F_Action)
+            Dim oF_Action As F_Action = CType(row.DataRow, F_Action)
             Dim VIEW As New frm_EditF_Action
             VIEW.CurrentIndex = GridEX1.Row
             VIEW.IDs = IDs
@@ -327,10 +327,10 @@ Public Class frm_SearchF_Action
             ' vehicle text.
             If Edit_ID > 0 AndAlso Edit_Vehicle <> "" Then
                 VIEW.PreloadData(Edit_ID, Edit_Vehicle)
-                VIEW.InitData(Objekt.Action_ID)
+                VIEW.InitData(oF_Action.Action_ID)
             Else
                 VIEW.PreloadData(0, "")
-                VIEW.InitData(Objekt.Action_ID)
+                VIEW.InitData(oF_Action.Action_ID)
             End If
             Me.Cursor = Cursors.Default
             Dim result As DialogResult = VIEW.ShowDialog(Me)

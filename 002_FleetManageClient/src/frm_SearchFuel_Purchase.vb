@@ -29,8 +29,8 @@ Public Class frm_SearchFuel_Purchase
 
     Private Sub frm_SearchFuel_Purchase_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim Gaz_Library As Gaz_Station()
-        Dim Fuel_Type_Library As Fuel_Type()
+        Dim Gaz_Stations As Gaz_Station()
+        Dim Fuel_Types As Fuel_Type()
 
         Dim MyFilestream As System.IO.Stream
         Dim th As Integer
@@ -72,19 +72,19 @@ Public Class frm_SearchFuel_Purchase
         ' 1000000 limit.
         cmb_Count.SelectedIndex = -1
 
-        Fuel_Type_Library = Load_Data.LoadAllFuel_TypeFromDb("", "", -1).ToArray
+        Fuel_Types = Load_Data.LoadAllFuel_TypeFromDb("", "", -1).ToArray
 
         cmb_Fuel.ValueMember = "Fuel_Type_ID"
         cmb_Fuel.DisplayMember = "Fuel_Type_Descr"
 
-        cmb_Fuel.DataSource = Fuel_Type_Library
+        cmb_Fuel.DataSource = Fuel_Types
         cmb_Fuel.SelectedIndex = -1
 
-        Gaz_Library = Load_Data.LoadAllGaz_StationFromDb("", "", "", "", -1).ToArray
+        Gaz_Stations = Load_Data.LoadAllGaz_StationFromDb("", "", "", "", -1).ToArray
         cmb_Gaz.ValueMember = "GazSt_ID"
         cmb_Gaz.DisplayMember = "GazSt_Descr"
 
-        cmb_Gaz.DataSource = Gaz_Library
+        cmb_Gaz.DataSource = Gaz_Stations
         cmb_Gaz.SelectedIndex = -1
 
         dt_From_Date.BindableValue = Nothing
@@ -111,7 +111,7 @@ Public Class frm_SearchFuel_Purchase
         Dim th As Integer
         Dim row As Janus.Windows.GridEX.GridEXRow
         Dim FP As Fuel_Purchase
-        Dim je As Exception
+        Dim ex As Exception
 
         If (MessageBox.Show("Να διαγραφούν οι επιλεγμένες εγγραφές;", "Διαγραφή...", MessageBoxButtons.YesNo) = DialogResult.Yes) Then
 
@@ -131,9 +131,9 @@ Public Class frm_SearchFuel_Purchase
 
                 ShowData()
 
-            Catch je
+            Catch ex
 
-                MessageBox.Show(je.Message)
+                MessageBox.Show(ex.Message)
 
             End Try
 
@@ -327,11 +327,11 @@ Public Class frm_SearchFuel_Purchase
     Private Sub EditFuel_Purchase()
 
         Dim row As Janus.Windows.GridEX.GridEXRow
-        Dim Fuel_Purchases_Library As Fuel_Purchase
+        Dim oFuel_Purchase As Fuel_Purchase
         Dim Edit_Form As frm_EditFuel_Purchase
         Dim result As DialogResult
         Dim th As Integer
-        Dim HashIds() As Integer
+        Dim Purchase_IDs() As Integer
 
         row = Me.GridEX1.GetRow
 
@@ -343,28 +343,28 @@ Public Class frm_SearchFuel_Purchase
 
         ' Collect the IDs of all grid rows in display order, together with the current position,
         ' so the edit form can step through the same list.
-        ReDim HashIds(GridEX1.RowCount - 1)
+        ReDim Purchase_IDs(GridEX1.RowCount - 1)
 
         For th = 0 To Me.GridEX1.RowCount - 1
-            HashIds(th) = CInt(Me.GridEX1.GetRow(th).Cells("F_Purchase_ID").Value)
+            Purchase_IDs(th) = CInt(Me.GridEX1.GetRow(th).Cells("F_Purchase_ID").Value)
         Next
 
-        Fuel_Purchases_Library = CType(row.DataRow, Fuel_Purchase)
+        oFuel_Purchase = CType(row.DataRow, Fuel_Purchase)
 
         Edit_Form = New frm_EditFuel_Purchase()
 
         Edit_Form.CurrentIndex = GridEX1.Row
 
-        Edit_Form.IDs = HashIds
+        Edit_Form.IDs = Purchase_IDs
 
         ' Preloading applies only when Init supplied both an ID above zero and a non-empty
         ' vehicle.
         If Edit_ID > 0 AndAlso Not Edit_Vehicle = "" Then
             Edit_Form.PreloadData(Edit_ID, Edit_Vehicle)
-            Edit_Form.InitData(Fuel_Purchases_Library.F_Purchase_ID)
+            Edit_Form.InitData(oFuel_Purchase.F_Purchase_ID)
         Else
             Edit_Form.PreloadData(0, "")
-            Edit_Form.InitData(Fuel_Purchases_Library.F_Purchase_ID)
+            Edit_Form.InitData(oFuel_Purchase.F_Purchase_ID)
         End If
 
         Me.Cursor = Cursors.Default
@@ -446,7 +446,7 @@ Public Class frm_SearchFuel_Purchase
     ''' </summary>
     Private Sub Save_Gridex_Layout()
 
-        Dim dummie As Boolean
+        Dim IsDifferent As Boolean
 
         Try
             If GridEX1.RootTable.Columns.Count = Me.OLD_RootTable.Count Then
@@ -454,11 +454,11 @@ Public Class frm_SearchFuel_Purchase
                 Dim th As Integer
                 For th = 0 To Me.OLD_RootTable.Count - 1
                     If Not GridEX1.RootTable.Columns(th).DataMember = OLD_RootTable(th).DataMember Then
-                        dummie = True
+                        IsDifferent = True
                     End If
                 Next
 
-                If dummie Then
+                If IsDifferent Then
                     System.IO.File.Delete(System.Windows.Forms.Application.StartupPath & "\1032\" & UserName & "_Fuel_Purchase.gxl")
                 Else
                     Dim MyFilestream As System.IO.Stream

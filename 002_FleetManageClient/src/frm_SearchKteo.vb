@@ -383,13 +383,13 @@ Public Class frm_SearchKteo
     Private Sub Save_Gridex_Layout()
         Try
             If GridEX1.RootTable.Columns.Count = OLD_RootTable.Count Then
-                Dim I As Integer, IsDiferent As Boolean
+                Dim I As Integer, IsDifferent As Boolean
                 For I = 0 To OLD_RootTable.Count - 1
                     If GridEX1.RootTable.Columns(I).DataMember <> OLD_RootTable(I).DataMember Then
-                        IsDiferent = True
+                        IsDifferent = True
                     End If
                 Next
-                If IsDiferent = True Then
+                If IsDifferent = True Then
                     IO.File.Delete(Application.StartupPath & "\1032\" & DAL.Globals.UserName & "_Kteo.gxl")
                 Else
                     Dim oStream As IO.Stream

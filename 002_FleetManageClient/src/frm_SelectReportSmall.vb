@@ -258,10 +258,10 @@ Public Class frm_SelectReportSmall
                     newCol.LimitToList = False
 
                     If InStr(p.SQLQuery, "Torlafen_Signatures") <> 0 Then
-                        Dim dsSing As DataSet = DAL.Globals.Get_Def_Signature
-                        If dsSing.Tables.Count > 0 Then
-                            DefUserText = dsSing.Tables(0).Rows(0).Item("S_Text")
-                            DefText = dsSing.Tables(0).Rows(0).Item("S_Title")
+                        Dim dsSignature As DataSet = DAL.Globals.Get_Def_Signature
+                        If dsSignature.Tables.Count > 0 Then
+                            DefUserText = dsSignature.Tables(0).Rows(0).Item("S_Text")
+                            DefText = dsSignature.Tables(0).Rows(0).Item("S_Title")
                             pCol.DefaultValue = DefUserText
                             newCol.ValueList.Add(New Janus.Windows.GridEX.GridEXValueListItem(DefUserText, "" & DefText))
                         End If

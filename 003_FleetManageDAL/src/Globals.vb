@@ -370,7 +370,7 @@ Public Class Globals
 
     Public Shared Function Check_F_AA_Exist(ByVal pF_AA As Integer) As Boolean
 
-        Dim OElines As Boolean
+        Dim bExists As Boolean
         Dim Myconnection As SqlConnection = GetNewConnection()
         Dim mySQLCommand As SqlCommand
 
@@ -383,9 +383,9 @@ Public Class Globals
         myReader = mySQLCommand.ExecuteReader()
 
         If myReader.Read Then
-            OElines = True
+            bExists = True
         Else
-            OElines = False
+            bExists = False
         End If
 
         Finally
@@ -396,13 +396,13 @@ Public Class Globals
             Myconnection.Dispose()
         End Try
 
-        Return OElines
+        Return bExists
 
     End Function
 
     Public Shared Function Check_R_AA_Exist(ByVal pR_AA As Integer) As Boolean
 
-        Dim OElines As Boolean
+        Dim bExists As Boolean
         Dim Myconnection As SqlConnection = GetNewConnection()
         Dim mySQLCommand As SqlCommand
 
@@ -415,9 +415,9 @@ Public Class Globals
         myReader = mySQLCommand.ExecuteReader()
 
         If myReader.Read Then
-            OElines = True
+            bExists = True
         Else
-            OElines = False
+            bExists = False
         End If
 
         Finally
@@ -428,13 +428,13 @@ Public Class Globals
             Myconnection.Dispose()
         End Try
 
-        Return OElines
+        Return bExists
 
     End Function
 
     Public Shared Function Check_Action_OrderNo_Exist(ByVal pAction_No As Integer) As Boolean
 
-        Dim OElines As Boolean
+        Dim bExists As Boolean
         Dim Myconnection As SqlConnection = GetNewConnection()
         Dim mySQLCommand As SqlCommand
 
@@ -447,9 +447,9 @@ Public Class Globals
         myReader = mySQLCommand.ExecuteReader()
 
         If myReader.Read Then
-            OElines = True
+            bExists = True
         Else
-            OElines = False
+            bExists = False
         End If
 
         Finally
@@ -460,7 +460,7 @@ Public Class Globals
             Myconnection.Dispose()
         End Try
 
-        Return OElines
+        Return bExists
 
     End Function
 
@@ -743,7 +743,7 @@ Public Class Globals
 
     End Function
 
-    Public Shared Function Uniq_AFM(ByVal Table As String, ByVal AFM As String) As Boolean
+    Public Shared Function AFM_Exists(ByVal Table As String, ByVal AFM As String) As Boolean
 
         Dim Myconnection As SqlConnection
         Dim mySQLCommand As SqlCommand
@@ -783,22 +783,22 @@ Public Class Globals
 
         Dim Myconnection As SqlConnection = GetNewConnection()
         Dim mySQLCommand As SqlCommand
-        Dim OEObj As Driver
+        Dim oDriver As Driver
 
         mySQLCommand = New SqlCommand("select d.Driver_ID, d.Dr_LName, d.Dr_FName from Vehicle as v inner join Driver as D on v.Driver_ID=D.Driver_ID where v.Vehicle_ID = " & V_ID, Myconnection)
         Dim myReader As SqlDataReader = Nothing
         Try
         myReader = mySQLCommand.ExecuteReader()
-        OEObj = New Driver
+        oDriver = New Driver
 
         If myReader.Read Then
-            OEObj.Driver_ID = myReader("Driver_ID")
-            OEObj.Dr_FName = myReader("Dr_FName")
-            OEObj.Dr_LName = myReader("Dr_LName")
+            oDriver.Driver_ID = myReader("Driver_ID")
+            oDriver.Dr_FName = myReader("Dr_FName")
+            oDriver.Dr_LName = myReader("Dr_LName")
         Else
-            OEObj.Driver_ID = Nothing
-            OEObj.Dr_FName = Nothing
-            OEObj.Dr_LName = Nothing
+            oDriver.Driver_ID = Nothing
+            oDriver.Dr_FName = Nothing
+            oDriver.Dr_LName = Nothing
         End If
 
         Finally
@@ -808,7 +808,7 @@ Public Class Globals
             Myconnection.Dispose()
         End Try
 
-        Return OEObj
+        Return oDriver
 
     End Function
 
@@ -816,20 +816,20 @@ Public Class Globals
 
         Dim Myconnection As SqlConnection = GetNewConnection()
         Dim mySQLCommand As SqlCommand
-        Dim OEObj As Fuel_Type
+        Dim oFuel_Type As Fuel_Type
 
         mySQLCommand = New SqlCommand("select v.fuel_type_id,f.fuel_type_descr from vehicle as v inner join fuel_type as f on v.fuel_type_id=f.fuel_type_id where vehicle_id=" & V_ID, Myconnection)
         Dim myReader As SqlDataReader = Nothing
         Try
         myReader = mySQLCommand.ExecuteReader()
-        OEObj = New Fuel_Type
+        oFuel_Type = New Fuel_Type
 
         If myReader.Read Then
-            OEObj.Fuel_Type_ID = myReader("fuel_type_id")
-            OEObj.Fuel_Type_Descr = myReader("fuel_type_descr")
+            oFuel_Type.Fuel_Type_ID = myReader("fuel_type_id")
+            oFuel_Type.Fuel_Type_Descr = myReader("fuel_type_descr")
         Else
-            OEObj.Fuel_Type_ID = Nothing
-            OEObj.Fuel_Type_Descr = Nothing
+            oFuel_Type.Fuel_Type_ID = Nothing
+            oFuel_Type.Fuel_Type_Descr = Nothing
         End If
 
         Finally
@@ -839,7 +839,7 @@ Public Class Globals
             Myconnection.Dispose()
         End Try
 
-        Return OEObj
+        Return oFuel_Type
 
     End Function
 
@@ -961,9 +961,9 @@ Public Class Globals
     Public Shared Function Trace(ByVal Tipos As String, ByVal OLD_o As Object, ByVal o As Object) As Boolean
 
         Dim i As Integer
-        Dim rTace As Fleet_Manage.Objects.Trace
-        Dim uTace As Fleet_Manage.Objects.Trace
-        Dim dTace As Fleet_Manage.Objects.Trace
+        Dim insTrace As Fleet_Manage.Objects.Trace
+        Dim updTrace As Fleet_Manage.Objects.Trace
+        Dim delTrace As Fleet_Manage.Objects.Trace
 
         If Do_Trace = False Then
         Else
@@ -972,16 +972,16 @@ Public Class Globals
 
                 If Tipos = "Delete" Then
 
-                    dTace = New Fleet_Manage.Objects.Trace
-                    dTace.Trace_App_ID = App_ID
-                    dTace.Trace_UserID = User_ID
-                    dTace.Trace_RecID = o.value(0)
-                    dTace.Trace_Procedure = "ΔΙΑΓΡΑΦΗ ΣΕ ΠΙΝΑΚΑ: " & o.table_name
-                    dTace.Trace_Column_Name = ""
-                    dTace.Trace_Old_Value = ""
-                    dTace.Trace_New_Value = ""
+                    delTrace = New Fleet_Manage.Objects.Trace
+                    delTrace.Trace_App_ID = App_ID
+                    delTrace.Trace_UserID = User_ID
+                    delTrace.Trace_RecID = o.value(0)
+                    delTrace.Trace_Procedure = "ΔΙΑΓΡΑΦΗ ΣΕ ΠΙΝΑΚΑ: " & o.table_name
+                    delTrace.Trace_Column_Name = ""
+                    delTrace.Trace_Old_Value = ""
+                    delTrace.Trace_New_Value = ""
 
-                    Provide_Data.AddSqlTrace(dTace)
+                    Provide_Data.AddSqlTrace(delTrace)
 
                 Else
 
@@ -991,31 +991,31 @@ Public Class Globals
 
                             Case "Insert"
 
-                                rTace = New Fleet_Manage.Objects.Trace
-                                rTace.Trace_App_ID = App_ID
-                                rTace.Trace_UserID = User_ID
-                                rTace.Trace_RecID = o.value(0)
-                                rTace.Trace_Procedure = "ΕΙΣΑΓΩΓΗ ΣΕ ΠΙΝΑΚΑ: " & o.table_name
-                                rTace.Trace_Column_Name = o.item(i + 1)
-                                rTace.Trace_Old_Value = ""
-                                rTace.Trace_New_Value = o.value(i + 1)
+                                insTrace = New Fleet_Manage.Objects.Trace
+                                insTrace.Trace_App_ID = App_ID
+                                insTrace.Trace_UserID = User_ID
+                                insTrace.Trace_RecID = o.value(0)
+                                insTrace.Trace_Procedure = "ΕΙΣΑΓΩΓΗ ΣΕ ΠΙΝΑΚΑ: " & o.table_name
+                                insTrace.Trace_Column_Name = o.item(i + 1)
+                                insTrace.Trace_Old_Value = ""
+                                insTrace.Trace_New_Value = o.value(i + 1)
 
-                                Provide_Data.AddSqlTrace(rTace)
+                                Provide_Data.AddSqlTrace(insTrace)
 
                             Case "UpDate"
 
                                 If OLD_o.value(i + 1) <> o.value(i + 1) Then
 
-                                    uTace = New Fleet_Manage.Objects.Trace
-                                    uTace.Trace_App_ID = App_ID
-                                    uTace.Trace_UserID = User_ID
-                                    uTace.Trace_RecID = o.value(0)
-                                    uTace.Trace_Procedure = "ΕΝΗΜΕΡΩΣΗ ΠΙΝΑΚΑ: " & o.table_name
-                                    uTace.Trace_Column_Name = o.item(i + 1)
-                                    uTace.Trace_Old_Value = OLD_o.value(i + 1)
-                                    uTace.Trace_New_Value = o.value(i + 1)
+                                    updTrace = New Fleet_Manage.Objects.Trace
+                                    updTrace.Trace_App_ID = App_ID
+                                    updTrace.Trace_UserID = User_ID
+                                    updTrace.Trace_RecID = o.value(0)
+                                    updTrace.Trace_Procedure = "ΕΝΗΜΕΡΩΣΗ ΠΙΝΑΚΑ: " & o.table_name
+                                    updTrace.Trace_Column_Name = o.item(i + 1)
+                                    updTrace.Trace_Old_Value = OLD_o.value(i + 1)
+                                    updTrace.Trace_New_Value = o.value(i + 1)
 
-                                    Provide_Data.AddSqlTrace(uTace)
+                                    Provide_Data.AddSqlTrace(updTrace)
 
                                 End If
 

@@ -161,7 +161,7 @@ Public Class DataJobsTests
         Provide_Data.UpdateSqlGarage(g)
         Dim gf As Garage = Find(Load_Data.LoadAllGarageFromDb("", g.Gar_Descr, "24109", "", -1), "Gar_ID", g.Gar_ID)
         Assert.Equal("Α΄ Λάρισας", gf.Gar_DOY_Descr)
-        Assert.True(Globals.Uniq_AFM("Garage", "094012345"))
+        Assert.True(Globals.AFM_Exists("Garage", "094012345"))
         Provide_Data.DeleteSqlGarage(g.Gar_ID)
         Assert.Null(Load_Data.LoadGarageFromDb(g.Gar_ID).Gar_ID)
 
@@ -173,7 +173,7 @@ Public Class DataJobsTests
         Assert.Equal("2410111111", sf.GazSt_Tel)
         Assert.Equal("Α΄ Λάρισας", sf.GazSt_DOY_Descr)
         Provide_Data.DeleteSqlGaz_Station(s.GazSt_ID)
-        Assert.False(Globals.Uniq_AFM("Gaz_Station", "998877665"))
+        Assert.False(Globals.AFM_Exists("Gaz_Station", "998877665"))
     End Sub
 
     <Fact>
