@@ -91,7 +91,7 @@ Public Class frm_Edit_Prot_Timol_Cat
             ' otherwise the existing row is updated.
             If txt_ID.Text = "" Then
                 o.P_Cat_Descr = txt_P_Cat_Descr.Text
-                o.P_App_ID = 71
+                o.P_App_ID = DAL.Globals.App_ID
                 o.P_KA = cmb_Exoda.BoundText
 
                 newID = Fleet_Manage.DAL.Provide_Data.AddSqlPro_Timol_Cat_KA(o)
@@ -116,7 +116,7 @@ Public Class frm_Edit_Prot_Timol_Cat
 
                 o.P_ID = txt_ID.Text
                 o.P_Cat_Descr = txt_P_Cat_Descr.Text
-                o.P_App_ID = 71
+                o.P_App_ID = DAL.Globals.App_ID
                 o.P_KA = cmb_Exoda.BoundText
 
                 Fleet_Manage.DAL.Provide_Data.UpdateSqlPro_Timol_Cat_KA(o)

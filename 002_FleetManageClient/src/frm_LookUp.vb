@@ -647,7 +647,7 @@ Public Class frm_LookUp
             Select Case Obj
                 Case "Timol_Cat_KA"
                     Dim proTimolCatKa As New Pro_Timol_Cat_KA
-                    proTimolCatKa.P_App_ID = 71
+                    proTimolCatKa.P_App_ID = Globals.App_ID
                     proTimolCatKa.P_Cat_Descr = txt_Filter.Text
                     Provide_Data.AddSqlPro_Timol_Cat_KA(proTimolCatKa)
                     ' Init is re-run only for types whose layout adds no columns, so the grid

@@ -92,7 +92,7 @@ Public Class frm_SearchDriver
     Private Sub Read_Actions()
         ' Action 0 adds the delete entry to the context menu, action 5 enables ToolBarButton1
         ' (NEW) and action 6 enables ToolBarButton2 (EDIT).
-        If HasAction(0) Then
+        If HasAction(Actions.Delete) Then
             mnu_Delete.MenuItems.Add("Απόκρυψη Στήλης", New EventHandler(AddressOf Hide_Column))
             mnu_Delete.MenuItems.Add("-")
             mnu_Delete.MenuItems.Add("Διαγραφή εγγραφών", New EventHandler(AddressOf Mass_Del))
@@ -100,12 +100,12 @@ Public Class frm_SearchDriver
             mnu_Delete.MenuItems.Add("Απόκρυψη Στήλης", New EventHandler(AddressOf Hide_Column))
 
         End If
-        If HasAction(5) Then
+        If HasAction(Actions.Add) Then
             ToolBarButton1.Enabled = True
         Else
             ToolBarButton1.Enabled = False
         End If
-        If HasAction(6) Then
+        If HasAction(Actions.Edit) Then
             ToolBarButton2.Enabled = True
         Else
             ToolBarButton2.Enabled = False

@@ -84,7 +84,7 @@ Public Class frm_SearchF_Action
 
         Try
             cmb_Vardia.Items.Clear()
-            Dim cols3 As DefaultValueCollection = DAL.Load_Data.LoadAllDefaultValueFromDb("", "71", "Vardia%", "", -1)
+            Dim cols3 As DefaultValueCollection = DAL.Load_Data.LoadAllDefaultValueFromDb("", CStr(App_ID), "Vardia%", "", -1)
             If cols3.Count > 0 Then
                 For c As Integer = 0 To cols3.Count - 1
                     ' The item value is DefValue and its text is DefValueName. ShowData sends the
@@ -135,7 +135,7 @@ Public Class frm_SearchF_Action
     End Sub
     Private Sub Read_Actions()
         '///проверка за права
-        If API.HasAction(0) = True Then
+        If API.HasAction(Actions.Delete) = True Then
             mnu_Delete.MenuItems.Add("Απόκρυψη Στήλης", AddressOf Hide_Column)
             mnu_Delete.MenuItems.Add("-")
             mnu_Delete.MenuItems.Add("Διαγραφή εγγραφών", AddressOf Mass_Del)
@@ -146,12 +146,12 @@ Public Class frm_SearchF_Action
 
         ' ToolBar1 holds ToolBarButton1 to 8. ToolBarButton1 carries NEW and ToolBarButton2
         ' carries EDIT, so rights 5 and 6 gate those two.
-        If API.HasAction(5) = True Then
+        If API.HasAction(Actions.Add) = True Then
             ToolBarButton1.Enabled = True
         Else
             ToolBarButton1.Enabled = False
         End If
-        If API.HasAction(6) = True Then
+        If API.HasAction(Actions.Edit) = True Then
             ToolBarButton2.Enabled = True
         Else
             ToolBarButton2.Enabled = False
@@ -393,7 +393,7 @@ Public Class frm_SearchF_Action
         Edit_Vehicle = sVehicle
         Try
             cmb_Vardia.Items.Clear()
-            Dim cols3 As DefaultValueCollection = DAL.Load_Data.LoadAllDefaultValueFromDb("", "71", "Vardia%", "", -1)
+            Dim cols3 As DefaultValueCollection = DAL.Load_Data.LoadAllDefaultValueFromDb("", CStr(App_ID), "Vardia%", "", -1)
             If cols3.Count > 0 Then
                 For c As Integer = 0 To cols3.Count - 1
                     cmb_Vardia.Items.Add(cols3(c).DefValue, cols3(c).DefValueName)

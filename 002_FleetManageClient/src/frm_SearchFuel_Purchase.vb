@@ -143,8 +143,8 @@ Public Class frm_SearchFuel_Purchase
 
     Private Sub Read_Actions()
 
-        ' The delete item is added only when HasAction(0) is true. Hide Column is always added.
-        If API.HasAction(0) Then
+        ' The delete item is added only when HasAction(Actions.Delete) is true. Hide Column is always added.
+        If API.HasAction(Actions.Delete) Then
             Me.mnu_Delete.MenuItems.Add("Απόκρυψη Στήλης", New EventHandler(AddressOf Hide_Column))
             Me.mnu_Delete.MenuItems.Add("-")
             Me.mnu_Delete.MenuItems.Add("Διαγραφή εγγραφών", New EventHandler(AddressOf Mass_Del))
@@ -153,13 +153,13 @@ Public Class frm_SearchFuel_Purchase
         End If
 
 
-        If API.HasAction(5) Then
+        If API.HasAction(Actions.Add) Then
             ToolBarButton1.Enabled = True
         Else
             ToolBarButton1.Enabled = False
         End If
 
-        If API.HasAction(6) Then
+        If API.HasAction(Actions.Edit) Then
             ToolBarButton2.Enabled = True
         Else
             ToolBarButton2.Enabled = False

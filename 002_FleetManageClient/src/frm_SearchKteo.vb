@@ -114,7 +114,7 @@ Public Class frm_SearchKteo
 
     Private Sub Read_Actions()
         ' Only action 0 adds bulk delete to the context menu. Hide column is always offered.
-        If API.HasAction(0) = True Then
+        If API.HasAction(Objects.Actions.Delete) = True Then
             mnu_Delete.MenuItems.Add("Απόκρυψη Στήλης", New System.EventHandler(AddressOf Hide_Column))
             mnu_Delete.MenuItems.Add("-")
             mnu_Delete.MenuItems.Add("Διαγραφή εγγραφών", New System.EventHandler(AddressOf Mass_Del))
@@ -122,13 +122,13 @@ Public Class frm_SearchKteo
             mnu_Delete.MenuItems.Add("Απόκρυψη Στήλης", New System.EventHandler(AddressOf Hide_Column))
         End If
 
-        If API.HasAction(5) = True Then
+        If API.HasAction(Objects.Actions.Add) = True Then
             ToolBarButton1.Enabled = True
         Else
             ToolBarButton1.Enabled = False
         End If
 
-        If API.HasAction(6) = True Then
+        If API.HasAction(Objects.Actions.Edit) = True Then
             ToolBarButton2.Enabled = True
         Else
             ToolBarButton2.Enabled = False

@@ -26,7 +26,7 @@ Public Class StartTests
         End Using
         Assert.Equal("admin", Globals.UserName)
         Assert.Equal(1, Globals.User_ID)
-        Assert.True(API.HasAction(5))
+        Assert.True(API.HasAction(Actions.Add))
     End Sub
 
     <Fact>
@@ -39,7 +39,7 @@ Public Class StartTests
         End Using
         Assert.Null(Globals.UserName)
         Assert.Equal(0, Globals.User_ID)
-        Assert.False(API.HasAction(5))
+        Assert.False(API.HasAction(Actions.Add))
     End Sub
 
     <Fact>
