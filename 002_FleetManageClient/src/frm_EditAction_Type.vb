@@ -1,4 +1,3 @@
-Imports Fleet_Manage.API
 Imports Fleet_Manage.Objects
 Imports Fleet_Manage.DAL
 Imports System

@@ -1,4 +1,3 @@
-Imports Fleet_Manage.API
 Imports Fleet_Manage.DAL.Provide_Data
 Imports Fleet_Manage.DAL
 Imports Fleet_Manage.Objects

@@ -1,5 +1,4 @@
 Imports Fleet_Manage.Objects
-Imports Fleet_Manage.API
 Imports Fleet_Manage.DAL
 Imports System.ComponentModel
 Public Class frm_EditGarage

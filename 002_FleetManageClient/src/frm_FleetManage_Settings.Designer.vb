@@ -1,4 +1,3 @@
-Imports Torlafen_Controls.Torlafen_Controls
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frm_FleetManage_Settings

@@ -1,7 +1,6 @@
 Imports System.Windows.Forms
 Imports System.Data.SqlClient
 Imports Fleet_Manage.Objects
-Imports Torlafen_Controls.Torlafen_Controls
 
 Public Class frm_FleetManage_Settings
 

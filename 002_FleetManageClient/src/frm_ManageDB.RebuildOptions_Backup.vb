@@ -1,7 +1,6 @@
 Imports Fleet_Manage.DAL
 Imports Fleet_Manage.DAL.Globals
 Imports Fleet_Manage.Objects
-Imports Fleet_Manage.Objects.Globals
 Imports System.IO
 Imports System.Data.SqlClient
 Imports Microsoft.SqlServer.Management.Smo

@@ -1,7 +1,5 @@
-Imports Fleet_Manage.Client.Torlafen_Data_Grid
 #Region " Imports "
 Imports Fleet_Manage.DAL.Globals
-Imports Fleet_Manage.Client.Constants
 Imports Fleet_Manage.Objects
 #End Region
 Public Class frm_SearchF_Action

@@ -5,9 +5,7 @@ Imports System.Data.SqlClient
 Imports System.Exception
 Imports System.Math
 Imports Fleet_Manage.DAL
-Imports Fleet_Manage.Reports
 Imports Fleet_Manage.Objects
-Imports Fleet_Manage.API
 
 Public Class frm_SearchFuel_Purchase
     Inherits System.Windows.Forms.Form

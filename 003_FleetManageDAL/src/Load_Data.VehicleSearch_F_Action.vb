@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports [LIB] = Fleet_Manage.Library
 Imports Fleet_Manage.Objects
 
 Partial Public Class Load_Data
