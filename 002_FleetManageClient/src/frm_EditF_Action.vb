@@ -833,7 +833,7 @@ Partial Public Class frm_EditF_Action
         Dim a As New frm_EditF_Event
         a.CurrentIndex = 0
         a.IDs = Nothing
-        a.InitData(CInt(0), txt_ID.Text)
+        a.InitData(0, txt_ID.Text)
         Me.Cursor = Cursors.Default
         Dim ans As DialogResult
         ans = a.ShowDialog(Me)

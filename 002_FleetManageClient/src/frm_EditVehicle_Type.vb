@@ -24,8 +24,7 @@ Public Class frm_EditVehicle_Type
             Changed = False
             Me.EnableFields(False)
         Else
-            Dim nUll As Fleet_Manage.Objects.Vehicle_Type = Nothing
-            Me.InitData(nUll)
+            Me.InitData(CType(Nothing, Fleet_Manage.Objects.Vehicle_Type))
             Changed = False
             Me.EnableFields(True)
         End If
@@ -148,8 +147,7 @@ Public Class frm_EditVehicle_Type
     End Sub
     Private Sub NewRecord()
         If Me.Toolbar1.bt_New.Enabled = True Then
-            Dim nUll As Fleet_Manage.Objects.Vehicle_Type = Nothing
-            Me.InitData(nUll)
+            Me.InitData(CType(Nothing, Fleet_Manage.Objects.Vehicle_Type))
             Changed = False
             Me.EnableFields(True)
             ' -1 is no position in IDs. First and Previous are disabled, and Next moves to index

@@ -269,8 +269,7 @@ Partial Public Class frm_ManageDB
     Private Sub TabControl1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TabControl1.KeyDown
         If e.KeyCode = Keys.F1 Then
             ' F1 opens help only on the tab with this title. Other tabs do nothing.
-            Dim stab As String = TabControl1.SelectedTab.Text
-            If stab = "Επανακαθορισμός" Then
+            If TabControl1.SelectedTab.Text = "Επανακαθορισμός" Then
                 ShowHelp("enter")
             End If
         End If

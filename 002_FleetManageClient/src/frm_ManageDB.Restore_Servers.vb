@@ -415,7 +415,7 @@ Partial Public Class frm_ManageDB
 
             If rdbWindowsAuthentication.Checked Then
 
-                pServer = New Microsoft.SqlServer.Management.Smo.Server(txt_SQLServer.Text.ToString)
+                pServer = New Microsoft.SqlServer.Management.Smo.Server(txt_SQLServer.Text)
 
                 If pServer.ConnectionContext.IsOpen = True Then
                     pServer.ConnectionContext.Disconnect()
@@ -431,7 +431,7 @@ Partial Public Class frm_ManageDB
                 '@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@
             Else
 
-                pServer = New Microsoft.SqlServer.Management.Smo.Server(txt_SQLServer.Text.ToString)
+                pServer = New Microsoft.SqlServer.Management.Smo.Server(txt_SQLServer.Text)
                 If pServer.ConnectionContext.IsOpen = True Then
                     pServer.ConnectionContext.Disconnect()
                 End If

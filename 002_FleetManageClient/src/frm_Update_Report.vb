@@ -14,7 +14,7 @@ Public Class frm_Update_Report
     End Sub
 
     Private Sub frm_Update_Report_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lbl_Version.Text = "Έκδοση Βάσης :     " & CStr(Globals.Database_Ver)
+        lbl_Version.Text = "Έκδοση Βάσης :     " & Globals.Database_Ver
         Dim t As New DataTable
         t.Columns.Add("Αναβάθμιση", GetType(Integer))
         t.Columns.Add("Κατάσταση", GetType(String))
