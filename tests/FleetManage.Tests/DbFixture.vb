@@ -25,7 +25,7 @@ Public Class DbFixture
     Public Sub New()
         DataFolder = Path.Combine(Path.GetTempPath(), "fleet_tests_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(DataFolder)
-        SqlServerStandIn.TdsServer.CreateDatabase(DataFolder, MainDb, RepoFile("002_FleetManageClient/src/FleetManage.sql"))
+        SqlServerStandIn.TdsServer.CreateDatabase(DataFolder, MainDb, RepoFile("FleetManageClient/FleetManage.sql"))
         SqlServerStandIn.TdsServer.CreateDatabase(DataFolder, OikDb, RepoFile("stubs/SqlServer/Oik.sql"))
         Server = New SqlServerStandIn.TdsServer(0, DataFolder, "sa", "sa")
         Server.Start()
@@ -35,7 +35,7 @@ Public Class DbFixture
 
         Globals.SetConString(MainConString)
         Globals.Oik_ConString = ConString(OikDb)
-        Globals.Update_ConString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & RepoFile("002_FleetManageClient/src/Update.lfw")
+        Globals.Update_ConString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & RepoFile("FleetManageClient/Update.lfw")
         ' As the program starts: no key file, so the tests run in demo mode.
         Fleet_Manage.Client.Start.Check_Licence()
         If Not Globals.Mode_Demo Then Throw New InvalidOperationException("The tests must run without a licence key.")
@@ -47,7 +47,7 @@ Public Class DbFixture
     ''' </summary>
     Public Function FreshConString() As String
         Dim db As String = MainDb & "_" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        SqlServerStandIn.TdsServer.CreateDatabase(DataFolder, db, RepoFile("002_FleetManageClient/src/FleetManage.sql"))
+        SqlServerStandIn.TdsServer.CreateDatabase(DataFolder, db, RepoFile("FleetManageClient/FleetManage.sql"))
         Return ConString(db)
     End Function
 
