@@ -47,9 +47,7 @@ Public Class frm_LookUpVehicle
                 txt_Descr.Text = sFilter
             End If
         End If
-        ' Init sets this regardless of I_Double, so after Init the returned text joins columns 1
-        ' and 2.
-        sDouble = True
+        sDouble = I_Double
         Try
             Dim VehicleCategs() As Vehicle_Categ = Load_Data.LoadAllVehicle_CategFromDb("", "", "", -1).ToArray
             cmb_Categ.ValueMember = "Vehicle_Categ_ID"

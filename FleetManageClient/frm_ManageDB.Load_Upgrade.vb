@@ -181,23 +181,28 @@ Partial Public Class frm_ManageDB
                 If Globals.Pro_Timol_Activated Then
                     ubt_Create_Pro_Timol.Enabled = False
                     ' The menu items are picked by fixed index, so reordering the parent menu
-                    ' changes what is enabled. Without an MdiParent this throws, and the empty
-                    ' catch below ends the load silently, leaving later fields unset.
-                    Me.MdiParent.Menu.MenuItems(1).MenuItems(20).Enabled = True
-                    Me.MdiParent.Menu.MenuItems(0).MenuItems(13).Enabled = True
+                    ' changes what is enabled. Opened without an MdiParent, there is no menu to set.
+                    If Me.MdiParent IsNot Nothing Then
+                        Me.MdiParent.Menu.MenuItems(1).MenuItems(20).Enabled = True
+                        Me.MdiParent.Menu.MenuItems(0).MenuItems(13).Enabled = True
+                    End If
                 Else
                     ubt_Create_Pro_Timol.Enabled = True
-                    Me.MdiParent.Menu.MenuItems(1).MenuItems(20).Enabled = False
-                    Me.MdiParent.Menu.MenuItems(0).MenuItems(13).Enabled = False
+                    If Me.MdiParent IsNot Nothing Then
+                        Me.MdiParent.Menu.MenuItems(1).MenuItems(20).Enabled = False
+                        Me.MdiParent.Menu.MenuItems(0).MenuItems(13).Enabled = False
+                    End If
                 End If
             Else
                 lbl_Status_Oik.Text = "Αδύνατη σύνδεση με βάση Οικονομικής."
                 ubt_Create_Pro_Timol.Enabled = False
-                Me.MdiParent.Menu.MenuItems(1).MenuItems(20).Enabled = False
-                Me.MdiParent.Menu.MenuItems(0).MenuItems(13).Enabled = False
+                If Me.MdiParent IsNot Nothing Then
+                    Me.MdiParent.Menu.MenuItems(1).MenuItems(20).Enabled = False
+                    Me.MdiParent.Menu.MenuItems(0).MenuItems(13).Enabled = False
+                End If
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         Finally
             Create_da.Dispose()
             Con_.Dispose()

@@ -64,7 +64,7 @@ Public Class frm_SearchF_Action
 
         Dim F_Drivers = DAL.Load_Data.LoadAllDriverFromDb("", "", "", "", "", "", "", "", -1).ToArray
         cmb_Driver.ValueMember = "Driver_ID"
-        cmb_Driver.DisplayMember = "Dr_LName Dr_FName"
+        cmb_Driver.DisplayMember = "Dr_LName"
         cmb_Driver.DataSource = F_Drivers
         cmb_Driver.SelectedIndex = -1
 

@@ -151,6 +151,25 @@ Public Class AdminAndReportJobsTests
     End Sub
 
     <Fact>
+    Public Sub Load_AnUpdateFileThatCannotBeOpened_IsReported()
+        ' Update.lfw beside the program, but not a database the engine can read.
+        Dim lfw As String = Path.Combine(System.Windows.Forms.Application.StartupPath, "Update.lfw")
+        Dim kept As String = Globals.Update_ConString
+        File.WriteAllText(lfw, "not a database")
+        Globals.Update_ConString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & lfw
+        Dim messages As New List(Of String)
+        Try
+            Using New Answerer(messages)
+                OpenManageDB("TabPage1", Nothing).Close()
+            End Using
+        Finally
+            File.Delete(lfw)
+            Globals.Update_ConString = kept
+        End Try
+        Assert.Equal(1, messages.Count)
+    End Sub
+
+    <Fact>
     Public Sub ConnectionTab_ListsServersAndDatabases_AndChecksTheConnection()
         Dim f As frm_ManageDB = OpenManageDB("TabPage1", Nothing)
         Dim server = Ctl(Of Janus.Windows.EditControls.UIComboBox)(f, "txt_SQLServer")

@@ -90,6 +90,13 @@ Public Class VehicleJobsTests
                     Assert.Equal(id, CLng(box.BoundID))
                     Assert.Equal(plate & " - Απορριμματοφόρο 16m³", box.BoundText)
                 End Using
+                ' Asked for one column, the lookup returns the plate alone.
+                Using look As New frm_LookUpVehicle
+                    look.Init("Vehicle", False, plate & "%")
+                    look.Show()
+                    Click(look, "bt_OK")
+                    Assert.Equal(plate, look.RetText)
+                End Using
 
                 ' Delete: refused while an inspection points at the vehicle, then done.
                 Exec("insert into Kteo (Kteo_Vehicle_ID, Kteo_Comment) values (@p0, 'εκκρεμεί')", id)
@@ -265,12 +272,17 @@ Public Class VehicleJobsTests
         Exec("insert into Event_Type (Event_Type_Descr) values (@p0)", incident)
         ' A shift of the settings: the movement stores its text.
         Exec("insert into Torlafen_DefaultValues (AppID, DefValueName, DefValue) values (71, 'Vardia_1', @p0)", "Πρωινή")
+        Dim driver As String = Uniq("Καραγιάννης ")
+        Exec("insert into Driver (Dr_FName, Dr_LName) values ('Γιώργος', @p0)", driver)
         Try
             Using card As New frm_EditVehicles
                 card.InitData(CInt(vid))
                 card.Show()
                 Click(card, "ubt_F_Actions")
                 Dim reg As Form = card.OwnedForms.Single(Function(f) f.Name = "frm_SearchF_Action")
+                ' The driver filter lists the drivers by surname.
+                Dim drivers As Janus.Windows.EditControls.UIComboBox = Ctl(reg, "cmb_Driver")
+                Assert.Equal({driver}, Enumerable.Range(0, drivers.Items.Count).Select(Function(i) drivers.Items(i).Text).ToArray())
                 Dim grid As Janus.Windows.GridEX.GridEX = Ctl(reg, "GridEX1")
                 ' New: the trip order with the vehicle preset and the next A/A.
                 Using ui As New Screen
